@@ -1,0 +1,47 @@
+Partial Friend Class CalcWait
+#Region "Upgrade Support "
+    Private Shared m_vb6FormDefInstance As CalcWait
+    Private Shared m_InitializingDefInstance As Boolean
+    ''' <summary>
+    ''' Creates a new form when none exists or the previous one was disposed, so a closed dialog is
+    ''' replaced on the next access.
+    ''' </summary>
+    Public Shared Property DefInstance() As CalcWait
+        Get
+            If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
+                m_InitializingDefInstance = True
+                m_vb6FormDefInstance = New CalcWait()
+                m_InitializingDefInstance = False
+            End If
+            DefInstance = m_vb6FormDefInstance
+        End Get
+        Set(ByVal Value As CalcWait)
+            m_vb6FormDefInstance = Value
+        End Set
+    End Property
+#End Region
+
+    Public Sub New()
+        MyBase.New()
+        If m_vb6FormDefInstance Is Nothing Then
+            ' This flag shows the instance is being built by DefInstance, so the constructor
+            ' registers it.
+            If m_InitializingDefInstance Then
+                m_vb6FormDefInstance = Me
+            Else
+                ' Failures, such as a missing entry point, are ignored and leave no default
+                ' instance.
+                Try
+                    'For the start-up form, the first instance created is the default instance.
+                    If System.Reflection.Assembly.GetExecutingAssembly.EntryPoint.DeclaringType Is Me.GetType Then
+                        m_vb6FormDefInstance = Me
+                    End If
+                Catch
+                End Try
+            End If
+        End If
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+    End Sub
+End Class

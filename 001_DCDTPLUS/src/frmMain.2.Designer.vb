@@ -1,0 +1,62 @@
+Partial Friend Class frmMain
+	Inherits System.Windows.Forms.Form
+#Region "Windows Form Designer generated code "
+	Public WithEvents txtAccuracyInput As System.Windows.Forms.TextBox
+	Public WithEvents _lblGuessLabel_1 As System.Windows.Forms.Label
+	Public WithEvents _lblGuessLabel_0 As System.Windows.Forms.Label
+	Public WithEvents fraConvControl As System.Windows.Forms.GroupBox
+	Public WithEvents cmdPage2 As System.Windows.Forms.Button
+	Public WithEvents cmdSimulate As System.Windows.Forms.Button
+	Public WithEvents _tabFitMon_TabPage0 As System.Windows.Forms.TabPage
+	Public WithEvents lblFitMon2_0 As System.Windows.Forms.Label
+	Public WithEvents _lblFitMon5_1 As System.Windows.Forms.Label
+	Public WithEvents lblAlpha As System.Windows.Forms.Label
+	Public WithEvents lblFitMon3_0 As System.Windows.Forms.Label
+	Public WithEvents lblFitMon1_0 As System.Windows.Forms.Label
+	Public WithEvents cmdFitMonPage2 As System.Windows.Forms.Button
+	Public WithEvents _tabFitMon_TabPage1 As System.Windows.Forms.TabPage
+	Public WithEvents tabFitMon As System.Windows.Forms.TabControl
+	Public WithEvents cmdCancelFit As System.Windows.Forms.Button
+	Public WithEvents cmdNextIter As System.Windows.Forms.Button
+	Public WithEvents cmdFit As System.Windows.Forms.Button
+	Public WithEvents cmdShowConstraint As System.Windows.Forms.Button
+	Public WithEvents cmdComputeConfidence As System.Windows.Forms.Button
+	Public WithEvents cmdViewCorr As System.Windows.Forms.Button
+	Public WithEvents _lblResults1_3 As System.Windows.Forms.Label
+	Public WithEvents lblReducedChiSq As System.Windows.Forms.Label
+	Public WithEvents _lblResults1_2 As System.Windows.Forms.Label
+	Public WithEvents lblResults4 As System.Windows.Forms.Label
+	Public WithEvents lblRMS As System.Windows.Forms.Label
+	Public WithEvents _lblResults1_4 As System.Windows.Forms.Label
+	Public WithEvents lblDegFreedom As System.Windows.Forms.Label
+	Public WithEvents lblSSQ As System.Windows.Forms.Label
+	Public WithEvents _fraFitStatistics_1 As System.Windows.Forms.GroupBox
+	Public WithEvents lblCorrelationMessage As System.Windows.Forms.Label
+	Public WithEvents cmdCopyGraph As System.Windows.Forms.Button
+	Public WithEvents cmdPrintGraph As System.Windows.Forms.Button
+	Public WithEvents cmbGraphList As System.Windows.Forms.ComboBox
+	Public WithEvents _lblAny_19 As System.Windows.Forms.Label
+	Public WithEvents _lblAny_1 As System.Windows.Forms.Label
+	Public WithEvents _lblAny_9 As System.Windows.Forms.Label
+	Public WithEvents cmdLoad As System.Windows.Forms.Button
+	Public WithEvents optInterference As System.Windows.Forms.RadioButton
+	Public WithEvents optAbsorbance As System.Windows.Forms.RadioButton
+	Public WithEvents fraDataType As System.Windows.Forms.GroupBox
+	Public WithEvents fraCell As System.Windows.Forms.GroupBox
+	Public WithEvents txtSpikeThreshold As System.Windows.Forms.TextBox
+	Public WithEvents chkDespike As System.Windows.Forms.CheckBox
+	Public WithEvents chkLoadEveryN As System.Windows.Forms.CheckBox
+	Public WithEvents _lblAny_0 As System.Windows.Forms.Label
+	Public WithEvents fraLoadOptions As System.Windows.Forms.GroupBox
+	Public WithEvents cmdAddMoreScans As System.Windows.Forms.Button
+	Public WithEvents cmdReplaceScans As System.Windows.Forms.Button
+	Public WithEvents cmdRemoveScans As System.Windows.Forms.Button
+	Public WithEvents lstFileList As System.Windows.Forms.ListBox
+	Public WithEvents lstFilesUsed As System.Windows.Forms.ListBox
+	Public WithEvents _pbMeniscusMarker_0 As System.Windows.Forms.PictureBox
+	Public WithEvents optMen3d As System.Windows.Forms.RadioButton
+	Public WithEvents chkShifted As System.Windows.Forms.CheckBox
+	Public WithEvents fraMenDisplay As System.Windows.Forms.GroupBox
+	Public WithEvents chkJitterManual As System.Windows.Forms.CheckBox
+#End Region 
+End Class

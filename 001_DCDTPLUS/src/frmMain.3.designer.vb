@@ -1,0 +1,57 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents chkJitterAuto As System.Windows.Forms.CheckBox
+    Public WithEvents fraJitter As System.Windows.Forms.GroupBox
+    Public WithEvents cmbFringeMethod As System.Windows.Forms.ComboBox
+    Public WithEvents optFringeManual As System.Windows.Forms.RadioButton
+    Public WithEvents optFringeAuto As System.Windows.Forms.RadioButton
+    Public WithEvents fraFringe As System.Windows.Forms.GroupBox
+    Public WithEvents txtBaseCutoff As System.Windows.Forms.TextBox
+    Public WithEvents txtMeniscusClearance As System.Windows.Forms.TextBox
+    Public WithEvents txtMeniscus As System.Windows.Forms.TextBox
+    Public WithEvents chkZoomMeniscus As System.Windows.Forms.CheckBox
+    Public WithEvents _lblAny_6 As System.Windows.Forms.Label
+    Public WithEvents _lblAny_3 As System.Windows.Forms.Label
+    Public WithEvents _lblAny_2 As System.Windows.Forms.Label
+    Public WithEvents _lblAny_14 As System.Windows.Forms.Label
+    Public WithEvents fraDataMarking As System.Windows.Forms.GroupBox
+    Public WithEvents scrScanPosition As System.Windows.Forms.HScrollBar
+    Public WithEvents scrScansUsed As System.Windows.Forms.HScrollBar
+    Public WithEvents lblPeakBroadening As System.Windows.Forms.Label
+    Public WithEvents lblTotalScans As System.Windows.Forms.Label
+    Public WithEvents _lblAny_13 As System.Windows.Forms.Label
+    Public WithEvents lblPeakBroadCaption As System.Windows.Forms.Label
+    Public WithEvents _lblAny_12 As System.Windows.Forms.Label
+    Public WithEvents lblLastScan As System.Windows.Forms.Label
+    Public WithEvents _lblAny_10 As System.Windows.Forms.Label
+    Public WithEvents lblFirstScan As System.Windows.Forms.Label
+    Public WithEvents lblUsedScans As System.Windows.Forms.Label
+    Public WithEvents _lblAny_8 As System.Windows.Forms.Label
+    Public WithEvents _lblAny_7 As System.Windows.Forms.Label
+    Public WithEvents fraDCDTAdjust As System.Windows.Forms.GroupBox
+    Public WithEvents _chkConvertS20w_0 As System.Windows.Forms.CheckBox
+    Public WithEvents chkUseTrueMean As System.Windows.Forms.CheckBox
+    Public WithEvents fraDcdtOptions As System.Windows.Forms.GroupBox
+    Public WithEvents _txtGsLimits_1 As System.Windows.Forms.TextBox
+    Public WithEvents _txtGsLimits_0 As System.Windows.Forms.TextBox
+    Public WithEvents chkGofSRange As System.Windows.Forms.CheckBox
+    Public WithEvents pbGofSLimit As System.Windows.Forms.PictureBox
+    Public WithEvents pbRezeroDCDT As System.Windows.Forms.PictureBox
+    Public WithEvents _chkConvertS20w_1 As System.Windows.Forms.CheckBox
+    Public WithEvents chkAvgErrorBar As System.Windows.Forms.CheckBox
+    Public WithEvents fraAverageDisplay As System.Windows.Forms.GroupBox
+    Public WithEvents chkAutoDeltaS As System.Windows.Forms.CheckBox
+    Public WithEvents txtDeltaS As System.Windows.Forms.TextBox
+    Public WithEvents _lblAny_16 As System.Windows.Forms.Label
+    Public WithEvents fraDeltaS As System.Windows.Forms.GroupBox
+    Public WithEvents chkRezeroDCDT As System.Windows.Forms.CheckBox
+    Public WithEvents cmdUndoAvgZero As System.Windows.Forms.Button
+    Public WithEvents fraAdjustAvg As System.Windows.Forms.GroupBox
+    Public WithEvents _lblAny_18 As System.Windows.Forms.Label
+    Public WithEvents _lblAny_17 As System.Windows.Forms.Label
+    Public WithEvents cmdShowAverages As System.Windows.Forms.Button
+    Public WithEvents chkRezeroGs As System.Windows.Forms.CheckBox
+    Public WithEvents cmdUndoGsZero As System.Windows.Forms.Button
+    Public WithEvents fraAdjustGs As System.Windows.Forms.GroupBox
+End Class
