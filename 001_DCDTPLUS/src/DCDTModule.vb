@@ -21,18 +21,6 @@ Partial Module DCDTModule
     Public gdcCurrentDCDT As DCDTclass
     Public gclvCurrentClavParms As ClaverieSet
 
-    'Global declaration of the record type used to store sample conditions
-    Friend Structure SampleConditions
-        'Enter values as entered in the SampleConditions dialog box
-        Dim Sample As String
-        Dim Density As Single
-        Dim ViscosityRatio As Single
-        Dim PartialSpecificVolume As Single
-        Dim GramSType As Short     'G(s0) normalization used? (1=no; 2=yes(default))
-        Dim vbar As Single         'used only if Gram flag is set to 0 by user 
-        Dim SVal As Single         'Assumed fixed;Value if GramSType = 1  (default=1)
-        Dim GHat As Single         'Asssumed fixed; default = 0
-    End Structure
 
     Friend LastSample As SampleConditions
 
