@@ -484,7 +484,7 @@ GotError:
         'Test to see if top level directory is today's date
         Dim MonDay As String
         ' Six characters: two-digit month, day and year.
-        MonDay = Format(Month(Now), "00") & Format(Day(Now), "00") & Format(Year(Now) Mod 100, "00")
+        MonDay = Format(Month(Now), "00") & Format(Microsoft.VisualBasic.Day(Now), "00") & Format(Year(Now) Mod 100, "00")
         MonDay = Format(MonDay, "00")
 
         If Right$(lStart, 6) <> MonDay Then

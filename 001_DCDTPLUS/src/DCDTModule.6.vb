@@ -139,7 +139,7 @@ Partial Module DCDTModule
                     gGY(i + (TotalSubsets - 1) * NewMaxScans) = fcn(i, 0) * .YScaleFactor
                     If gfitCurrentFit.WasAborted Then
                         gfitCurrentFit.WasAborted = False
-                        MsgBox("Error " & ErrorToString(Err.Number) & " during GraphSpecies routine", MsgBoxStyle.OK + MsgBoxStyle.Exclamation, TheProgram)
+                        MsgBox("Error " & ErrorToString(Err.Number) & " during GraphSpecies routine", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, TheProgram)
                         Return
                     End If
                     For j = 1 To .NumSpecies
@@ -630,7 +630,7 @@ ErrorHandle:
 ' Any error, such as an index past the despiked data, stops matching and leaves later offsets at
 ' 0.
 MatchError:
-        MsgBox("Error during computation of Y matching.", MsgBoxStyle.OK + MsgBoxStyle.Exclamation, TheProgram)
+        MsgBox("Error during computation of Y matching.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, TheProgram)
         Exit Sub
     End Sub
 End Module

@@ -7,6 +7,10 @@ Public Class GofSFit
         Buoyant = 1
         TrueM = 2
     End Enum
+    ' DoConstraints: 0 none; bit 1 s constraints, bit 2 M constraints.
+    Enum ConstraintsEnum
+        IS_NONE = 0
+    End Enum
     Structure SConstraint
         Dim Linked As Short 'boolean; 0 False is off
         Dim LinkedTo As Short
@@ -52,4 +56,8 @@ Public Class GofSFit
         nfit.FitSMin = Me.FitSMin
         nfit.FitSMax = Me.FitSMax
     End Sub
+    ' Writes the fit report into rtb: the issue "Pages 9 and 10 ..." fills it.
+    Public Sub PrintReport(ByVal PrintFlag As Boolean, ByVal HeaderFlag As Boolean, ByVal rtb As MyControls.MyRichTextBox)
+    End Sub
+
 End Class

@@ -194,7 +194,7 @@ Friend Class Splash
                             gfrmCurrentfrmMain.UpdateTreeStatus()
                             gfrmCurrentfrmMain.LoadFileLists() 'must do with new Fit object
                             gfrmCurrentfrmMain.CountScans(gfrmCurrentfrmMain.TotalScans, gfrmCurrentfrmMain.LastScansUsed, gfrmCurrentfrmMain.FirstScan, gfrmCurrentfrmMain.LastScan, _
-                                                    SpeciesSelected:=False)
+                                                    IsContinuous:=False)
                             gfrmCurrentfrmMain.TreeRoot.Text = gfitCurrentFit.SavedFileName
                             gfrmCurrentfrmMain.SetWindowText()
                             gfrmMainForm.Enabled = True

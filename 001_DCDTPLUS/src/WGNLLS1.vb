@@ -95,6 +95,10 @@ Module WGNLLS1
     ''' limit, +1 at the upper limit and 0 inside. ParameterUnbounded is True if any parameter was
     ''' clamped in this call. BoundFlags is indexed by active n, and Parms through ParmsMap(n).
     ''' </summary>
+    ' Fills page 9 from the fit: the issue "Pages 9 and 10 ..." fills it.
+    Public Sub ReportFit(ByVal frm As frmMain)
+    End Sub
+
     Public Sub CheckBounds(ByVal frm As frmMain)
         Dim parm As Single
         Dim p, n As Integer

@@ -47,6 +47,12 @@ Public Class WNLLSQClass
         MonteCarloSigma
         MonteCarloSearch
     End Enum
+    ' Values of ScanClass.DoMatch: no jitter correction, manual alignment, automatic matching.
+    Public Enum JitterCorrection
+        NONE = 0
+        MANUAL = -1
+        AUTO = 2
+    End Enum
     ''' <summary>
     ''' A structure, so assigning it copies every field, but the ExtraData array is shared by both
     ''' copies. ExtraData(j, 0) is the X and ExtraData(j, 1) the Y of extra point j. N is the step

@@ -51,7 +51,7 @@ Partial Friend Class frmMain
                 End If
                 ' Today's folder name in the month, day, two-digit year pattern, always six
                 ' digits.
-                DateDir = Format(Month(Now), "00") & Format(Day(Now), "00") & Format(Year(Now) Mod 100, "00")
+                DateDir = Format(Month(Now), "00") & Format(Microsoft.VisualBasic.Day(Now), "00") & Format(Year(Now) Mod 100, "00")
                 Err.Clear()
                 If Dir(Fit.DataFromDirectory & "\" & DateDir, FileAttribute.Directory) <> "" Then
                     If Err.Number = 0 Then
@@ -93,8 +93,8 @@ Partial Friend Class frmMain
         Do
             ' The fallback search uses the year, month, day order instead of the month, day, year
             ' order above.
-            DateDir = Format(Year(Now) Mod 100, "00") & Format(Month(Now), "00") & Format(Day(Now), "00")
-            AltDateDir = Format(Year(Now) Mod 100, "00") & Format(Month(Now), "00") & Format(Day(Now), "00")
+            DateDir = Format(Year(Now) Mod 100, "00") & Format(Month(Now), "00") & Format(Microsoft.VisualBasic.Day(Now), "00")
+            AltDateDir = Format(Year(Now) Mod 100, "00") & Format(Month(Now), "00") & Format(Microsoft.VisualBasic.Day(Now), "00")
             DateDir = Drive & "xlawin\xlidata" & DateDir
             AltDateDir = Drive & "xlawin\xladata" & AltDateDir
             Err.Clear()

@@ -101,14 +101,14 @@ Partial Friend Class frmMain
     Private Sub chkNormalize_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkNormalize.CheckedChanged
         If mblnSettingButtons Then Exit Sub
         If chkNormalize.Checked Then
-            Normalize()
+            DCDT.Normalize()
         Else
-            IsNormalized = False
+            DCDT.IsNormalized = False
             ' Factors of 1 leave G(s) unscaled when normalization is turned off.
-            GsNormFactor = 1
-            GHatNormFactor = 1
+            DCDT.GsNormFactor = 1
+            DCDT.GHatNormFactor = 1
         End If
-        If FunctionComputed Then
+        If Fit.FunctionComputed Then
             SetScaleTable()
             SetModel()
         End If
@@ -134,7 +134,7 @@ Partial Friend Class frmMain
         End If
 
         If Not chkJitterManual.Checked Then
-            DoMatch = 0
+            Scans.DoMatch = 0
             CheckFringeShift()
             chkShifted.Enabled = True
             UpdateTreeStatus()
@@ -149,7 +149,7 @@ Partial Friend Class frmMain
             mblnSettingButtons = True
             chkJitterAuto.Checked = False
             mblnSettingButtons = False
-            DoMatch = -1
+            Scans.DoMatch = -1
             GraphAllRawData(True, True, graSetMeniscus)
             lblUserPrompt.Text = ("Drag gray bars to alignment position; with SHIFT key to move separately")
             mblnGraphInteractionIsPending = True
@@ -162,7 +162,7 @@ Partial Friend Class frmMain
         If IsInitializing Then Exit Sub
         If mblnSettingButtons Then Exit Sub
         If Not chkJitterAuto.Checked Then
-            DoMatch = 0
+            Scans.DoMatch = 0
             AddtoLog("Automatic jitter correction turned off.")
         Else
             mblnSettingButtons = True
@@ -170,7 +170,7 @@ Partial Friend Class frmMain
             mblnSettingButtons = False
             AutoJitter()
             AddtoLog("Automatic jitter correction performed in the region from " _
-                 & Format(MatchLeft, "") & " to " & Format(MatchRight, "") & " cm.")
+                 & Format(Scans.MatchLeft, "") & " to " & Format(Scans.MatchRight, "") & " cm.")
 
             LogFringeShift()
 
@@ -312,22 +312,22 @@ Partial Friend Class frmMain
 
 
     Friend Sub DisplayGsLimits()
-        txtGsLimits(0).Text = Format(Round(GsSMin * SRatio, 5), "")
+        txtGsLimits(0).Text = Format(Round(DCDT.GsSMin * DCDT.SRatio, 5), "")
         ' Light yellow marks limits still at the full DCDTAverage range, and a resolution still at
         ' the recommended value. Values are shown in display units via SRatio.
-        If GsSMin = DCDTAverage(0, 0) Then
+        If DCDT.GsSMin = DCDT.DCDTAverage(0, 0) Then
             txtGsLimits(0).BackColor = System.Drawing.Color.LightGoldenrodYellow
         Else
             txtGsLimits(0).BackColor = System.Drawing.SystemColors.Window
         End If
-        txtGsLimits(1).Text = Format(Round(GsSMax * SRatio, 5), "")
-        If GsSMax = DCDTAverage(UBound(DCDTAverage, 1), 0) Then
+        txtGsLimits(1).Text = Format(Round(DCDT.GsSMax * DCDT.SRatio, 5), "")
+        If DCDT.GsSMax = DCDT.DCDTAverage(UBound(DCDT.DCDTAverage, 1), 0) Then
             txtGsLimits(1).BackColor = System.Drawing.Color.LightGoldenrodYellow
         Else
             txtGsLimits(1).BackColor = System.Drawing.SystemColors.Window
         End If
-        txtDeltaS.Text = Format(Round(SResolution * SRatio, 3), "")
-        If SResolution = DeltaSRecommended() Then
+        txtDeltaS.Text = Format(Round(DCDT.SResolution * DCDT.SRatio, 3), "")
+        If DCDT.SResolution = DeltaSRecommended() Then
             txtDeltaS.BackColor = System.Drawing.Color.LightGoldenrodYellow
         Else
             txtDeltaS.BackColor = System.Drawing.SystemColors.Window
@@ -435,43 +435,43 @@ Partial Friend Class frmMain
         If mblnSettingButtons Then Exit Sub
         ParmIndex = CShort(Val(txtParmGuess(index).Tag))
         Unhighlight(txtParmGuess(index))
-        formatString = StripForm(ParmFormats(ParmIndex))
-        If Not WasAborted Then
+        formatString = StripForm(Fit.ParmFormats(ParmIndex))
+        If Not Fit.WasAborted Then
             sngProposed = txtParmGuess(index).Value
             ' The value is later stored through CSng, so anything beyond about ±3.4E+38 could not
             ' be held. ±1E+38 is the accepted range.
             If sngProposed > 1.0E+38 Or sngProposed < -1.0E+38 Then
-                MsgBox("The value you input for " & ParmLabels(index) & " is outside the range for single precision values.  Try again.", MsgBoxStyle.Exclamation, WGNLLS1.TheProgram & " - Parameter Out of Bounds")
+                MsgBox("The value you input for " & Fit.ParmLabels(index) & " is outside the range for single precision values.  Try again.", MsgBoxStyle.Exclamation, WGNLLS1.TheProgram & " - Parameter Out of Bounds")
                 ' Returns focus to the box so the user must correct the entry.
                 GoTo LeaveBox
             End If
             'out of bounds checking
-            If sngProposed < ParmBounds(ParmIndex, 0) Then
-                If MsgBox("The value of " & ParmLabels(ParmIndex) & " is below the current lower bound of " & Format(ParmBounds(ParmIndex, 0), ParmFormats(ParmIndex)) & ".  Do you want to use the new value anyway?", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, WGNLLS1.TheProgram & " - Parameter Out of Bounds") = MsgBoxResult.No Then
-                    txtParmGuess(ParmIndex).Text = Format(ParmBounds(ParmIndex, 0), formatString)
+            If sngProposed < Fit.ParmBounds(ParmIndex, 0) Then
+                If MsgBox("The value of " & Fit.ParmLabels(ParmIndex) & " is below the current lower bound of " & Format(Fit.ParmBounds(ParmIndex, 0), Fit.ParmFormats(ParmIndex)) & ".  Do you want to use the new value anyway?", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, WGNLLS1.TheProgram & " - Parameter Out of Bounds") = MsgBoxResult.No Then
+                    txtParmGuess(ParmIndex).Text = Format(Fit.ParmBounds(ParmIndex, 0), formatString)
                 End If
             End If
-            If sngProposed > ParmBounds(ParmIndex, 1) Then
-                If MsgBox("The value of " & ParmLabels(ParmIndex) & " is above the current upper bound of " & Format(ParmBounds(ParmIndex, 1), ParmFormats(ParmIndex)) & ".  Do you want to use the new value anyway?", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, WGNLLS1.TheProgram & " - Parameter Out of Bounds") = MsgBoxResult.No Then
-                    txtParmGuess(ParmIndex).Text = Format(ParmBounds(ParmIndex, 1), formatString)
+            If sngProposed > Fit.ParmBounds(ParmIndex, 1) Then
+                If MsgBox("The value of " & Fit.ParmLabels(ParmIndex) & " is above the current upper bound of " & Format(Fit.ParmBounds(ParmIndex, 1), Fit.ParmFormats(ParmIndex)) & ".  Do you want to use the new value anyway?", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, WGNLLS1.TheProgram & " - Parameter Out of Bounds") = MsgBoxResult.No Then
+                    txtParmGuess(ParmIndex).Text = Format(Fit.ParmBounds(ParmIndex, 1), formatString)
                     GoTo LeaveBox
                 End If
             End If
             ' The value is stored only when the text differs from the current value shown in the
             ' same format. Leaving the box unchanged logs nothing.
-            If CStr(txtParmGuess(index).Text) <> Format(IntToExt(Parms(ParmIndex), ParmIndex), formatString) Then
+            If CStr(txtParmGuess(index).Text) <> Format(IntToExt(Fit.Parms(ParmIndex), ParmIndex), formatString) Then
                 ' Parms holds internal values. ExtToInt and IntToExt convert to and from what the
                 ' user sees.
-                Parms(ParmIndex) = ExtToInt(CSng(sngProposed), ParmIndex)
-                InvalidateFitResults()
+                Fit.Parms(ParmIndex) = ExtToInt(CSng(sngProposed), ParmIndex)
+                Fit.InvalidateFitResults()
                 IsDirty = True
-                AddtoLog("The value of parameter " & ParmLabels(ParmIndex) & " was changed to " & txtParmGuess(index).Text & ".")
+                AddtoLog("The value of parameter " & Fit.ParmLabels(ParmIndex) & " was changed to " & txtParmGuess(index).Text & ".")
                 CheckSequenceStatus()
             End If
         Else
             'Invalid number OR NumInput OR UseParam button
-            txtParmGuess(index).Text = Format(IntToExt(Parms(ParmIndex), ParmIndex), formatString)
-            WasAborted = False
+            txtParmGuess(index).Text = Format(IntToExt(Fit.Parms(ParmIndex), ParmIndex), formatString)
+            Fit.WasAborted = False
         End If
         Exit Sub
 LeaveBox:
@@ -483,7 +483,7 @@ LeaveBox:
         _txtVBarInput_2.Leave, _txtVBarInput_0.Leave, _txtVBarInput_1.Leave
         Dim index As Short, VbarOrig As Single, sngProposed As Single, xindex As Integer
         index = CShort(Val(sender.tag))
-        VbarOrig = [Vbar](index)
+        VbarOrig = DCDT.Vbar(index)
         Unhighlight(txtVBarInput(index))
         ' Reformatting to four decimals before reading back keeps the stored v-bar equal to what
         ' is displayed.
@@ -498,15 +498,15 @@ LeaveBox:
             ' Edits below a relative change of 1E-05 are ignored, so the value is neither stored
             ' nor logged. 0.7300 to 0.7301 is a change of about 1.4E-04 and is accepted.
             If (Abs(VbarOrig - sngProposed) / VbarOrig) > 0.00001 Then
-                [Vbar](index) = sngProposed
+                DCDT.Vbar(index) = sngProposed
                 ' With the shared option checked, the new value is copied to every one of the
                 ' MaxSpecies entries and their boxes.
                 If chkUseSameVbar.CheckState = CheckState.Checked Then
-                    For xindex = 0 To MaxSpecies - 1
+                    For xindex = 0 To Fit.MaxSpecies - 1
                         If xindex <> index Then
-                            [Vbar](xindex) = [Vbar](index)
+                            DCDT.Vbar(xindex) = DCDT.Vbar(index)
                         End If
-                        If xindex <> index Then txtVBarInput(xindex).Text = Format([Vbar](index), "0.0000")
+                        If xindex <> index Then txtVBarInput(xindex).Text = Format(DCDT.Vbar(index), "0.0000")
                     Next
                     AddtoLog("The vbar for all species was changed to " & txtVBarInput(index).Text & "mL/g.")
                 Else
@@ -522,19 +522,19 @@ LeaveBox:
         Dim sngProposed As Single, VbarOrig As Single
         ' VbarOrig here holds the previous solvent density. It is used for the relative-change
         ' test.
-        VbarOrig = SolventDensity
+        VbarOrig = DCDT.SolventDensity
         Unhighlight(txtDensityInput)
         sngProposed = CvSng(txtDensityInput.Text)
         If sngProposed <= 0 Then
             Beep()
             MsgBox("You must enter a positive, non-zero value for solvent density", MsgBoxStyle.Exclamation, WGNLLS1.TheProgram)
-            txtDensityInput.Text = Format(SolventDensity, "0.000000")
+            txtDensityInput.Text = Format(DCDT.SolventDensity, "0.000000")
             txtDensityInput.Focus()
             Exit Sub
         Else
             txtDensityInput.Text = Format(sngProposed, "0.000000")
             If Abs(VbarOrig - sngProposed) / VbarOrig > 0.00001 Then
-                SolventDensity = sngProposed
+                DCDT.SolventDensity = sngProposed
                 ResetUnits()
                 SaveLastSample()
                 AddtoLog("Solvent density changed to " & txtDensityInput.Text & " g/mL.")
@@ -553,20 +553,20 @@ LeaveBox:
 
     Private Sub txtTempInput_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTempInput.Leave
         Dim sngProposed As Single, VbarOrig As Single
-        VbarOrig = SampleTemp
+        VbarOrig = Scans.SampleTemp
         Unhighlight(txtTempInput)
         sngProposed = CvSng(txtTempInput.Text)
         ' Out-of-range temperatures beep and revert without a message. Only -20 to 40 is accepted.
         If sngProposed < -20 Or sngProposed > 40 Then
             Beep()
-            txtTempInput.Text = Format(SampleTemp, "#0.0")
+            txtTempInput.Text = Format(Scans.SampleTemp, "#0.0")
             txtTempInput.Focus()
             Exit Sub
         Else
             txtTempInput.Text = Format(sngProposed, "#0.0")
             ' SampleTemp is taken from the formatted text, so it is stored to one decimal before
             ' the change test. It is set even when the change is too small to be logged.
-            SampleTemp = CSng(txtTempInput.Text)
+            Scans.SampleTemp = CSng(txtTempInput.Text)
             If (Abs(VbarOrig - sngProposed) / VbarOrig) > 0.00001 Then
                 ResetUnits()
                 AddtoLog("The sample temperature was changed to " & txtTempInput.Text & " C.")

@@ -190,7 +190,7 @@ Partial Friend Class frmMain
 		End If
 
 		'Cell number extension replaces version number in new scheme.
-		sTemp = CDec(Val(Right(gstrTheFileName, 1)))
+		sTemp = CDec(Val(Microsoft.VisualBasic.Right(gstrTheFileName, 1)))
 		' Val gives 0 for a non-numeric last character, so the cell is changed only when the digit
 		' lies within the spinner's range.
 		If sTemp >= spnCell.Minimum And sTemp <= spnCell.Maximum Then

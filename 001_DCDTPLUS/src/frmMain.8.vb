@@ -33,9 +33,13 @@ Partial Friend Class frmMain
 		End If
 	End Sub
 	
+	' Creates one row of guess controls: the issue "Pages 5 to 8 ..." fills it.
+	Private Sub LoadGuessRow(ByVal row As Integer, ByVal left As Integer, ByVal firstRow As Integer)
+	End Sub
+	
 	Public Sub ShowMaxMW()
 		Dim value As Single
-		value = MaxMW(Vbar(0))
+		value = MaxMW(DCDT.Vbar(0))
 		' MaxMW is taken as kDa here. Below 1000 it is shown as is; above 1,000,000 it is divided
 		' by 1,000,000 for GDa; otherwise it is divided by 1000 for MDa. Example: 2,500,000 shows
 		' as 2.5 GDa.
@@ -626,7 +630,7 @@ Partial Friend Class frmMain
 			Case 5
 				Fit.GraphY(3, False, False, 0, 0, 0, 0, -1, -1, 0, graVarious)
 			Case 6
-				If IsS20w Then
+				If DCDT.IsS20w Then
 					tString = "s(20,w) [Svedbergs]"
 				Else
 					tString = "s* [Svedbergs]"

@@ -46,6 +46,30 @@ Partial Friend Class frmMain
     Private mintFirstScan As Integer
     Private mintLastScan As Integer
     Private mblnScansLogged As Boolean
+    Private mblnJustLoadedSession As Boolean
+    Private mblnCalcedUsedScans As Boolean
+    Private mblnGuessPage As Boolean
+    Private mblnFitMon As Boolean
+    Private mintParmCount As Integer
+    Private mintParmMonCount As Integer
+    Private lastSubset As Integer
+    Private lastIndex As Integer
+
+    ' Annotation indices of the markers on graSetMeniscus.
+    Private Enum MarkerNum
+        NoMarker = 0
+        CellBase = 1
+        RadiusMeniscusWidth = 2
+        Meniscus = 3
+        MatchLeft = 4
+        MatchRight = 5
+    End Enum
+
+    ' Wizard pages that cmdBack treats specially.
+    Private Enum eStep
+        step10_SetupFit = 8
+        step12_GraphVariousDepths = 10
+    End Enum
 
 #End Region
 

@@ -30,7 +30,7 @@ Partial Friend Class frmMain
         gclvCurrentClavParms = ClaverieParms
 		WGNLLS1.InitialDir = CurDir ' initialize file I/O to the current directory for file list-box
 		' Left(CurDir, 1) takes the drive letter, for example "C" from "C:\data".
-		WGNLLS1.InitialDrive = Left(CurDir, 1) ' likewise initialize drive to avoid CD-ROM drive:
+		WGNLLS1.InitialDrive = Microsoft.VisualBasic.Left(CurDir, 1) ' likewise initialize drive to avoid CD-ROM drive:
 		WGNLLS1.MaxSets = 1 ' in order to run the LM Module, MaxSets must be set to one.
 		MaxPtsPerScan = 2049 ' DCDT+ needs this value for InitVariables
 		With Fit

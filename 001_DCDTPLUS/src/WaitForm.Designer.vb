@@ -1,4 +1,4 @@
-Partial Friend Class CalcWait
+Partial Friend Class WaitForm
     Inherits System.Windows.Forms.Form
 #Region "Windows Form Designer generated code "
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -6,6 +6,7 @@ Partial Friend Class CalcWait
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(components)
         Me.Label1 = New System.Windows.Forms.Label
         Me.ProgressBar1 = New System.Windows.Forms.ProgressBar
+        Me.Label2 = New System.Windows.Forms.Label
         Me.SuspendLayout()
         '
         'Label1
@@ -30,11 +31,20 @@ Partial Friend Class CalcWait
         Me.ProgressBar1.Step = 1
         Me.ProgressBar1.TabIndex = 1
         '
-        'CalcWait
+        'Label2
+        '
+        Me.Label2.Location = New System.Drawing.Point(5, 52)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(282, 30)
+        Me.Label2.TabIndex = 2
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        '
+        'WaitForm
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(7, 15)
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.ClientSize = New System.Drawing.Size(290, 50)
+        Me.ClientSize = New System.Drawing.Size(290, 84)
+        Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.ProgressBar1)
         Me.Controls.Add(Me.Label1)
         Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -44,7 +54,7 @@ Partial Friend Class CalcWait
         Me.Location = New System.Drawing.Point(356, 350)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "CalcWait"
+        Me.Name = "WaitForm"
         Me.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Please wait..."
@@ -70,4 +80,5 @@ Partial Friend Class CalcWait
 #End Region
     Public WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents Label2 As System.Windows.Forms.Label
 End Class

@@ -1,25 +1,31 @@
-Partial Friend Class CalcWait
+Partial Friend Class WaitForm
 #Region "Upgrade Support "
-    Private Shared m_vb6FormDefInstance As CalcWait
+    Private Shared m_vb6FormDefInstance As WaitForm
     Private Shared m_InitializingDefInstance As Boolean
     ''' <summary>
     ''' Creates a new form when none exists or the previous one was disposed, so a closed dialog is
     ''' replaced on the next access.
     ''' </summary>
-    Public Shared Property DefInstance() As CalcWait
+    Public Shared Property DefInstance() As WaitForm
         Get
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
-                m_vb6FormDefInstance = New CalcWait()
+                m_vb6FormDefInstance = New WaitForm()
                 m_InitializingDefInstance = False
             End If
             DefInstance = m_vb6FormDefInstance
         End Get
-        Set(ByVal Value As CalcWait)
+        Set(ByVal Value As WaitForm)
             m_vb6FormDefInstance = Value
         End Set
     End Property
 #End Region
+
+    ' Set by the caller before ShowDialog; the computation that runs when shown is the issue
+    ' "Pages 9 and 10 ...".
+    Public CallingForm As frmMain
+    Public DoSigmaCalc As Boolean
+    Public MonteNoiseToAdd As Single
 
     Public Sub New()
         MyBase.New()
