@@ -15,7 +15,7 @@ Partial Friend Class frmMain
         If bj Then Exit Sub
         bj = True
         Dim s As String
-        s = "Current fitting model is 1 species, fitting the "
+        s = "Current fitting model is " & Format(Fit.NumSpecies, "") & " species, fitting the "
         If Fit.FitDCDT Then
             s = s & "dc/dt"
         Else

@@ -524,6 +524,52 @@ Partial Friend Class frmMain
 
     End Sub
 
+    Private Sub cmdNext_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdNext.Click
+
+        ' The mirror of cmdBack: the work that leaving this page calls for, then the next page.
+        Dim NextStep As Integer = CurrentStep + 1
+        Select Case CurrentStep
+            Case 0
+                Call SetMeniscus()
+            Case 1
+                If mblnAutoJitterPending Then Call DoPendingAutoJitter()
+            Case 5
+                Call LogFitModel()
+            Case 6
+                If Not Fit.DataLoaded Then Call CreateDataSet()
+                If optInitSpecies(0).Checked Then Call CalcInitialGuesses(graSetRange)
+                ' Beginners skip the initial conditions page, as cmdBack does.
+                If IsNovice Then
+                    Call DoFitSetup()
+                    If Not SetFitControl() Then Exit Sub
+                    NextStep += 1
+                End If
+            Case 7
+                If Not (SomeParametersAreFitted() And SetFitControl()) Then Exit Sub
+            Case 8
+                If Not Fit.FitCompleted And Fit.IsSimulation Then NextStep += 1
+        End Select
+        Call SetButtons(NextStep)
+
+    End Sub
+
+    Private Sub cmdLoad_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLoad.Click
+
+        Call LoadFileGroup(True)
+        If Fit.WasAborted Then
+            Fit.WasAborted = False
+        Else
+            ' A new set of scans starts the analysis over.
+            Call RestoreNewDataState(False)
+            Call InvalidateDCDT()
+            cmdAddMoreScans.Enabled = Scans.ScansLoaded
+            cmdReplaceScans.Enabled = Scans.ScansLoaded
+            cmdRemoveScans.Enabled = Scans.ScansLoaded
+            Call CheckSequenceStatus()
+        End If
+
+    End Sub
+
     Private Sub cmdCancelFit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancelFit.Click
 
         ' The marquee is stopped before the DoingFit check, so the bar is reset even when no fit
