@@ -1,123 +1,163 @@
+' Settings of the charting control stand-in (see Pesgo.vb): the members the program names. Values are
+' set only where the program also passes the bare number (CType(5, ShowAxis) where elsewhere it writes
+' ShowAxis.LabelOnly; Cursor.Mode = False for NoCursor; the point-size arithmetic in BootStrapGraphDialog).
+' [Default] names the value 0 of enums the program only fills with numbers.
 Namespace Gigasoft.ProEssentials.Enums
     Public Enum AllowDataLabels
-        None = 0
+        None
     End Enum
     Public Enum AllowZooming
-        HorzAndVert = 0
+        None
+        HorzAndVert
     End Enum
     Public Enum CursorMode
-        DataCross = 0
-        DataSquare = 1
-        NoCursor = 2
+        NoCursor
+        DataCross
+        DataSquare
+    End Enum
+    Public Enum CursorPromptLocation
+        [Default]
     End Enum
     Public Enum CursorPromptStyle
-        None = 0
-        XYValues = 1
+        None
+        XYValues
+    End Enum
+    Public Enum CustomMenu
+        Hide = 1
+    End Enum
+    Public Enum CustomMenuLocation
+        [Default]
     End Enum
     Public Enum CustomMenuState
-        Checked = 0
+        Unchecked
+        Checked
     End Enum
     Public Enum DataShadows
-        None = 0
+        None
     End Enum
     Public Enum DefOrientation
-        Landscape = 0
+        Landscape
+    End Enum
+    Public Enum FontSize
+        Large
     End Enum
     Public Enum GridLineControl
-        None = 0
-        YAxis = 1
+        None
+        YAxis
     End Enum
     Public Enum GridStyle
-        Dot = 0
+        Dot
+    End Enum
+    Public Enum HotSpotSize
+        [Default]
+    End Enum
+    Public Enum HotSpotType
+        YAxisLineAnnotation = 9
+        XAxisLineAnnotation = 10
     End Enum
     Public Enum LegendLocation
-        Bottom = 0
-        Left = 1
-        Right = 2
+        Bottom
+        Left
+        Right
     End Enum
     Public Enum LegendStyle
-        TwoLine = 0
+        TwoLine
     End Enum
     Public Enum LineAnnotationType
-        Axis = 0
-        Dot = 1
-        ExtraThickSolid = 2
-        ExtraThinSolid = 3
-        ThinSolid = 4
+        ThinSolid
+        ExtraThinSolid
+        Dot = 2
+        ExtraThickSolid
+        Axis
     End Enum
     Public Enum LineType
-        ExtraThickSolid = 0
-        MediumSolid = 1
-        ThinSolid = 2
+        ThinSolid
+        MediumSolid
+        ExtraThickSolid
     End Enum
     Public Enum ManualScaleControl
-        MinMax = 0
-        None = 1
+        None
+        MinMax
     End Enum
     Public Enum MenuControl
-        Show = 0
+        Show = 1
     End Enum
     Public Enum MultiAxisStyle
-        GroupAllAxes = 0
+        GroupAllAxes = 1
     End Enum
     Public Enum PointSize
-        Large = 0
-        Medium = 1
-        Micro = 2
-        Small = 3
+        Small
+        Medium
+        Large
+        Micro
     End Enum
     Public Enum PointType
-        Dot = 0
-        DotSolid = 1
-        Plus = 2
-        Square = 3
+        Dot
+        DotSolid
+        Plus
+        Square
     End Enum
     Public Enum PolyMode
-        Scatter = 0
+        Scatter
     End Enum
     Public Enum QuickStyle
-        MediumInset = 0
+        MediumInset
     End Enum
     Public Enum SGraphPlottingMethod
-        Bar = 0
-        ConnectedPoints = 1
-        Histogram = 2
-        Line = 3
-        Point = 4
-        PointSingleColor = 5
-        PointsPlusLine = 6
+        Line
+        Bar
+        Point
+        PointsPlusLine
+        ConnectedPoints
+        Histogram
+        PointSingleColor
     End Enum
     Public Enum SGraphPlottingMethodII
-        [Double] = 0
-        Point = 1
+        Point
+        [Double]
     End Enum
     Public Enum SGraphPlottingMethods
-        Area = 0
-        Line = 1
-        Point = 2
+        Line
+        Point
+        Area
+    End Enum
+    Public Enum SGraphTALocation
+        InsideTop
     End Enum
     Public Enum ScaleControl
-        Log = 0
-        Normal = 1
+        Normal
+        Log
     End Enum
     Public Enum ShowAxis
-        All = 0
-        Empty = 1
-        LabelOnly = 2
+        All
+        Empty
         None = 3
+        LabelOnly = 5
     End Enum
     Public Enum ShowTickMarks
-        TicksInside = 0
+        TicksInside
+    End Enum
+    Public Enum SimpleLegendStyle
+        [Default]
     End Enum
     Public Enum TABorder
-        DropShadow = 0
-        SingleLine = 1
+        SingleLine
+        DropShadow
+    End Enum
+    Public Enum TAJustification
+        Center
     End Enum
     Public Enum ThreeDGraphPlottingMethod
-        Three = 0
+        Three
+    End Enum
+    Public Enum ThreeDGraphPlottingMethods
+        [Default]
     End Enum
     Public Enum ViewingStyle
-        Color = 0
-        Monochrome = 1
+        Color
+        Monochrome
+    End Enum
+    Public Enum ZoomStyle
+        [Default]
     End Enum
 End Namespace
