@@ -94,7 +94,16 @@ Partial Module DCDTModule
         End With
     End Sub
     Public Sub Simulate2()
-        Exit Sub
+        'Replaces the data being fitted with the model's values
+        Dim j As Integer
+
+        Simulate1()
+        With gfitCurrentFit
+            For j = 0 To .NPts - 1
+                .Y(j, 0) = .YFit(j, 0)
+            Next
+            .CalcResiduals(True)
+        End With
     End Sub
 
 #Region "DCDT Related"

@@ -205,6 +205,27 @@ Partial Friend Class frmMain
 		If mblnSettingButtons Then Exit Sub
 
 		If chkConstraintsInUse.Checked Then
+			SetConstraints()
+		Else
+			Fit.DoConstraints = 0
+			Fit.NumSConstraints = 0
+			Fit.NumMConstraints = 0
+			Fit.ModelEstablished = False
+			Fit.InvalidateFitResults()
+			IsDirty = True
+			CheckSequenceStatus()
+			AddtoLog("All fitting constraints were removed.")
+		End If
+	End Sub
+
+	Private Sub cmdSetConstraints_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSetConstraints.Click
+		SetConstraints()
+	End Sub
+
+	''' <summary>
+	''' Opens the constraints dialog and reads back what it leaves in force; the box follows.
+	''' </summary>
+	Private Sub SetConstraints()
 			Using frmCon As New ConstraintForm
 				frmCon.ShowDialog()
 				' A DoConstraints of 0 after the dialog means none were set. Unchecking the box
@@ -213,6 +234,9 @@ Partial Friend Class frmMain
 				If Fit.DoConstraints = 0 Then
 					chkConstraintsInUse.Checked = False
 				Else
+					mblnSettingButtons = True
+					chkConstraintsInUse.Checked = True
+					mblnSettingButtons = False
 					Fit.ModelEstablished = False
 					Fit.InvalidateFitResults()
 					IsDirty = True
@@ -234,16 +258,6 @@ Partial Friend Class frmMain
 					rtbLog.SelectionIndent = 0
 				End If
 			End Using
-		Else
-			Fit.DoConstraints = 0
-			Fit.NumSConstraints = 0
-			Fit.NumMConstraints = 0
-			Fit.ModelEstablished = False
-			Fit.InvalidateFitResults()
-			IsDirty = True
-			CheckSequenceStatus()
-			AddtoLog("All fitting constraints were removed.")
-		End If
 	End Sub
 
 	Public Sub DisplayAllScans()

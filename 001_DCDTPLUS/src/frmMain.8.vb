@@ -33,8 +33,115 @@ Partial Friend Class frmMain
 		End If
 	End Sub
 	
-	' Creates one row of guess controls: the issue "Pages 5 to 8 ..." fills it.
+	' Creates one row of guess controls (or moves the row that exists) to place row - firstRow of
+	' the column at left, and joins its handlers.
 	Private Sub LoadGuessRow(ByVal row As Integer, ByVal left As Integer, ByVal firstRow As Integer)
+		Dim Top As Integer = 45 + 28 * (row - firstRow)
+		If lblParameterName Is Nothing Then
+			ReDim lblParameterName(row)
+			ReDim txtParmGuess(row)
+			ReDim chkFitParm(row)
+		ElseIf row > UBound(lblParameterName) Then
+			ReDim Preserve lblParameterName(row)
+			ReDim Preserve txtParmGuess(row)
+			ReDim Preserve chkFitParm(row)
+		End If
+		If lblParameterName(row) Is Nothing Then
+			lblParameterName(row) = New System.Windows.Forms.Label
+			lblParameterName(row).TextAlign = ContentAlignment.TopRight
+			Panel7.Controls.Add(lblParameterName(row))
+			txtParmGuess(row) = New MyControls.FloatBox
+			txtParmGuess(row).TextAlign = HorizontalAlignment.Center
+			Panel7.Controls.Add(txtParmGuess(row))
+			AddHandler txtParmGuess(row).Leave, AddressOf txtParmGuess_Leave
+			chkFitParm(row) = New System.Windows.Forms.CheckBox
+			' The check box handler reads its row from Tag.
+			chkFitParm(row).Tag = Format(row)
+			Panel7.Controls.Add(chkFitParm(row))
+			AddHandler chkFitParm(row).CheckStateChanged, AddressOf chkFitParm_CheckStateChanged
+		End If
+		lblParameterName(row).SetBounds(4 + left, Top + 2, 134, 21)
+		txtParmGuess(row).SetBounds(142 + left, Top, 80, 21)
+		chkFitParm(row).SetBounds(252 + left, Top, 70, 21)
+		txtParmGuess(row).TabIndex = 2 * row
+		chkFitParm(row).TabIndex = 2 * row + 1
+	End Sub
+
+	''' <summary>
+	''' Shows the other page of guess rows: rows 0 to 2 * MaxGuessRows - 1 are page 1, as
+	''' ShowGuesses lays them out.
+	''' </summary>
+	Private Sub cmdPage2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdPage2.Click
+		Dim j As Integer
+		Dim MaxGuessRows As Short = Panel3.Height / 28 - 6
+		mblnGuessPage2 = Not mblnGuessPage2
+		For j = 0 To ShownParms - 1
+			lblParameterName(j).Visible = (j >= 2 * MaxGuessRows) = mblnGuessPage2
+			txtParmGuess(j).Visible = lblParameterName(j).Visible
+			chkFitParm(j).Visible = lblParameterName(j).Visible
+		Next j
+		If mblnGuessPage2 Then cmdPage2.Text = "Page &1" Else cmdPage2.Text = "Page &2"
+	End Sub
+
+	''' <summary>
+	''' Shows the other page of the fit monitor: rows 0 to 2 * MaxMonRows - 2 are page 1, as
+	''' ShowFitMon lays them out; the last row, the sum of squares, stays on both.
+	''' </summary>
+	Private Sub cmdFitMonPage2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdFitMonPage2.Click
+		Dim j As Integer
+		Dim MaxMonRows As Short = Me.tabFitMon.DisplayRectangle.Height / 28 - 3
+		Dim ShowPage2 As Boolean = lblParmName(0).Visible
+		For j = 0 To Fit.NParms - 1
+			lblParmName(j).Visible = (j >= 2 * MaxMonRows - 1) = ShowPage2
+			txtCurValue(j).Visible = lblParmName(j).Visible
+			txtPrevValue(j).Visible = lblParmName(j).Visible
+		Next j
+		If ShowPage2 Then cmdFitMonPage2.Text = "Page &1" Else cmdFitMonPage2.Text = "Page &2"
+	End Sub
+
+	Private Sub cmdSetBounds_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSetBounds.Click
+		Fit.WasAborted = False
+		Call Fit.GetBounds()
+	End Sub
+
+	''' <summary>
+	''' One iteration of the fit that cmdFit runs to the end; the one that converges finishes it.
+	''' </summary>
+	Private Sub cmdNextIter_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdNextIter.Click
+		If Fit.Iterations = 0 Then
+			Call AddtoLog("Fit started, one iteration at a time...")
+			Fit.InitFitVariables()
+		End If
+		Fit.ShowIterations = -1
+		Fit.WasAborted = False
+		Fit.FitCompleted = False
+		Fit.ConfidenceIntervalsComputed = False
+		Call Iterate(Me)
+		If Fit.WasAborted Then
+			Fit.WasAborted = False
+			Call AddtoLog("Fit not successfully completed.")
+		ElseIf Fit.Converged Then
+			Call FinishFit(Me)
+			Call AddReporttoLog(False)
+		End If
+		IsDirty = True
+		Call CheckSequenceStatus()
+	End Sub
+
+	''' <summary>
+	''' The fitting function at the current values (Simulate asks whether it replaces the data);
+	''' Next then goes on to the graphs.
+	''' </summary>
+	Private Sub cmdSimulate_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSimulate.Click
+		Fit.WasAborted = False
+		Call Fit.Simulate()
+		Fit.IsSimulation = True
+		Fit.FunctionComputed = True
+		Call AddtoLog("Simulated the fitting function from the current parameter values.")
+		Call ShowFitMon()
+		Call GraphSpecies(False, False, True, graFitOverlay)
+		IsDirty = True
+		Call CheckSequenceStatus()
 	End Sub
 	
 	Public Sub ShowMaxMW()
