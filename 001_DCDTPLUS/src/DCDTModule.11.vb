@@ -503,7 +503,7 @@ Partial Module DCDTModule
                 End If
                 Space1 = Space1 & Format(IntToExt(.Parms(3 * (z - 1) + 1), 3 * (z - 1) + 1), .ParmFormats(3 * (z - 1) + 1)) & " S and "
                 Space1 = Space1 & Format(IntToExt(.Parms(3 * (z - 1)), 3 * (z - 1)), .ParmFormats(3 * (z - 1))) & " " & .ParmUnits(3 * (z - 1)) & " for species " & Format(z, "")
-                If .NParms > 1 Then Space1 = Space1 & ", "
+                If z < .NumSpecies Then Space1 = Space1 & ", "
             Next z
             Space1 = Space1 & "."
             gfrmCurrentfrmMain.AddtoLog(Space1)

@@ -430,7 +430,8 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub txtParmGuess_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim index As Integer = CInt(CType(sender, MyControls.FloatBox).Tag)
+        ' The row comes from the control array; the box's Tag holds its parameter.
+        Dim index As Integer = Array.IndexOf(txtParmGuess, sender)
         Dim formatString As String, sngProposed As Double, ParmIndex As Integer
         If mblnSettingButtons Then Exit Sub
         ParmIndex = CShort(Val(txtParmGuess(index).Tag))
@@ -441,19 +442,19 @@ Partial Friend Class frmMain
             ' The value is later stored through CSng, so anything beyond about ±3.4E+38 could not
             ' be held. ±1E+38 is the accepted range.
             If sngProposed > 1.0E+38 Or sngProposed < -1.0E+38 Then
-                MsgBox("The value you input for " & Fit.ParmLabels(index) & " is outside the range for single precision values.  Try again.", MsgBoxStyle.Exclamation, WGNLLS1.TheProgram & " - Parameter Out of Bounds")
+                MsgBox("The value you input for " & Fit.ParmLabels(ParmIndex) & " is outside the range for single precision values.  Try again.", MsgBoxStyle.Exclamation, WGNLLS1.TheProgram & " - Parameter Out of Bounds")
                 ' Returns focus to the box so the user must correct the entry.
                 GoTo LeaveBox
             End If
             'out of bounds checking
             If sngProposed < Fit.ParmBounds(ParmIndex, 0) Then
                 If MsgBox("The value of " & Fit.ParmLabels(ParmIndex) & " is below the current lower bound of " & Format(Fit.ParmBounds(ParmIndex, 0), Fit.ParmFormats(ParmIndex)) & ".  Do you want to use the new value anyway?", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, WGNLLS1.TheProgram & " - Parameter Out of Bounds") = MsgBoxResult.No Then
-                    txtParmGuess(ParmIndex).Text = Format(Fit.ParmBounds(ParmIndex, 0), formatString)
+                    txtParmGuess(index).Text = Format(Fit.ParmBounds(ParmIndex, 0), formatString)
                 End If
             End If
             If sngProposed > Fit.ParmBounds(ParmIndex, 1) Then
                 If MsgBox("The value of " & Fit.ParmLabels(ParmIndex) & " is above the current upper bound of " & Format(Fit.ParmBounds(ParmIndex, 1), Fit.ParmFormats(ParmIndex)) & ".  Do you want to use the new value anyway?", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, WGNLLS1.TheProgram & " - Parameter Out of Bounds") = MsgBoxResult.No Then
-                    txtParmGuess(ParmIndex).Text = Format(Fit.ParmBounds(ParmIndex, 1), formatString)
+                    txtParmGuess(index).Text = Format(Fit.ParmBounds(ParmIndex, 1), formatString)
                     GoTo LeaveBox
                 End If
             End If

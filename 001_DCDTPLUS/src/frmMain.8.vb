@@ -72,13 +72,14 @@ Partial Friend Class frmMain
 	''' ShowGuesses lays them out.
 	''' </summary>
 	Private Sub cmdPage2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdPage2.Click
-		Dim j As Integer
+		Dim j As Integer, OnPage As Boolean
 		Dim MaxGuessRows As Short = Panel3.Height / 28 - 6
 		mblnGuessPage2 = Not mblnGuessPage2
 		For j = 0 To ShownParms - 1
-			lblParameterName(j).Visible = (j >= 2 * MaxGuessRows) = mblnGuessPage2
-			txtParmGuess(j).Visible = lblParameterName(j).Visible
-			chkFitParm(j).Visible = lblParameterName(j).Visible
+			OnPage = (j >= 2 * MaxGuessRows) = mblnGuessPage2
+			lblParameterName(j).Visible = OnPage
+			txtParmGuess(j).Visible = OnPage
+			chkFitParm(j).Visible = OnPage
 		Next j
 		If mblnGuessPage2 Then cmdPage2.Text = "Page &1" Else cmdPage2.Text = "Page &2"
 	End Sub
@@ -88,13 +89,14 @@ Partial Friend Class frmMain
 	''' ShowFitMon lays them out; the last row, the sum of squares, stays on both.
 	''' </summary>
 	Private Sub cmdFitMonPage2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdFitMonPage2.Click
-		Dim j As Integer
+		Dim j As Integer, OnPage As Boolean
 		Dim MaxMonRows As Short = Me.tabFitMon.DisplayRectangle.Height / 28 - 3
 		Dim ShowPage2 As Boolean = lblParmName(0).Visible
 		For j = 0 To Fit.NParms - 1
-			lblParmName(j).Visible = (j >= 2 * MaxMonRows - 1) = ShowPage2
-			txtCurValue(j).Visible = lblParmName(j).Visible
-			txtPrevValue(j).Visible = lblParmName(j).Visible
+			OnPage = (j >= 2 * MaxMonRows - 1) = ShowPage2
+			lblParmName(j).Visible = OnPage
+			txtCurValue(j).Visible = OnPage
+			txtPrevValue(j).Visible = OnPage
 		Next j
 		If ShowPage2 Then cmdFitMonPage2.Text = "Page &1" Else cmdFitMonPage2.Text = "Page &2"
 	End Sub
@@ -206,9 +208,9 @@ Partial Friend Class frmMain
 				RemoveHandler chkFitParm(j).CheckStateChanged, AddressOf chkFitParm_CheckStateChanged
 				chkFitParm(j).Dispose()
 			Next 
-			ReDim lblParameterName(mintParmCount - 1)
-			ReDim txtParmGuess(mintParmCount - 1)
-			ReDim chkFitParm(mintParmCount - 1)
+			ReDim Preserve lblParameterName(ShownParms - 1)
+			ReDim Preserve txtParmGuess(ShownParms - 1)
+			ReDim Preserve chkFitParm(ShownParms - 1)
 			mintParmCount = ShownParms
 		End If
 		
@@ -373,7 +375,7 @@ Partial Friend Class frmMain
 						txtParmGuess(j).BackColor = System.Drawing.SystemColors.Window
 				End Select
 			Next 
-			' Rows past LastIndex sit on the second page; only their labels, check states and tab
+			' Rows past LastIndex sit on the second page; their labels, values, check states and tab
 			' order are set here.
 			If RowNumber Then
 				For j = LastIndex + 1 To ShownParms - 1
@@ -386,6 +388,9 @@ Partial Friend Class frmMain
 						lblParameterName(j).Text = lblParameterName(j).Text & "  (" & .ParmUnits(ShownParmsMap(j)) & ")"
 					End If
 					txtParmGuess(j).Tag = Format(ShownParmsMap(j))
+					txtParmGuess(j).FormatString = StripForm(.ParmFormats(ShownParmsMap(j)))
+					txtParmGuess(j).FormatWithString = True
+					txtParmGuess(j).Value = IntToExt(Fit.Parms(ShownParmsMap(j)), ShownParmsMap(j))
 					Select Case Fit.ParmsFitted(ShownParmsMap(j))
 						Case -3
 							chkFitParm(j).CheckState = System.Windows.Forms.CheckState.Indeterminate
@@ -419,7 +424,9 @@ Partial Friend Class frmMain
 				cmdPage2.Visible = True
 				cmdPage2.Enabled = True
 			End If
-			mblnGuessPage2 = False
+			' Page 1 is shown first.
+			mblnGuessPage2 = True
+			cmdPage2_Click(cmdPage2, EventArgs.Empty)
 		End With
 		
 		i.Dispose()
