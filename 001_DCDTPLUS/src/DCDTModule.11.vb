@@ -228,7 +228,6 @@ Partial Module DCDTModule
     Public Sub DoFitSetup()
         Dim i1, i21 As Integer
         Dim BestFitMax As Single
-        Dim FirstRadius As Single
         Dim index As Integer
         Dim MessageStr As String
         Dim RetVal As MsgBoxResult
@@ -254,8 +253,6 @@ Partial Module DCDTModule
                         For i21 = 0 To .NPts - 1
                             If .Y(i21, 0) > BestFitMax Then BestFitMax = .Y(i21, 0)
                         Next i21
-                        index = CInt((BestFitMax - .Y(0, 0)) / (.Y(1, 0) - .Y(0, 0)))
-                        FirstRadius = .X(index, 1)
                         ' This estimates the loading concentration from the dc/dt peak height,
                         ' using the current s (Parms(1), in units of 1e-13) and D (Parms(2), in
                         ' units of 1e-7). The exp(2·s·ω²t) factor undoes radial dilution.
@@ -263,7 +260,7 @@ Partial Module DCDTModule
                     Else
                         SarDummy = (.Y(0, 0) + .Y(.NPts - 1, 0)) / 2
                         For index = 1 To .NPts - 2
-                            SarDummy = SarDummy + .Y(index, 1)
+                            SarDummy = SarDummy + .Y(index, 0)
                         Next index
                         ' Trapezoid rule with step SResolution. The baseline offset, spread over
                         ' NPts - 1 intervals, is subtracted to give the area under g(s).

@@ -252,7 +252,7 @@ Partial Friend Class frmMain
 
                     Fit.Parms(3 * (gintMarkerDragged - 3) + 1) = newX / DCDT.SRatio
                     graSetRange.PeAnnotation.Line.XAxis(gintMarkerDragged - 1) = newX
-                    AddtoLog("Initial guess for sedimentation coefficient of species " & Format(gintMarkerDragged) & " set to " & Format(LogBase10.Rounded(newX, 4)) & " S.")
+                    AddtoLog("Initial guess for sedimentation coefficient of species " & Format(gintMarkerDragged - 2) & " set to " & Format(LogBase10.Rounded(newX, 4)) & " S.")
                     optInitSpecies(0).Checked = True
                     lblUserPrompt.Text = "peak " & Format(gintMarkerDragged - 2) & " position = " & Format(newX, "0.00") & " S"
                     ' Only results are invalidated here; the data range has not changed.

@@ -209,6 +209,15 @@ Public Class Pages5to8Tests
                  Assert.InRange(frm.Fit.FitSMin, 1.9, 2.1)
                  Assert.Equal(frm.Fit.FitSMin, CSng(frm.txtFitLeft.Text), 3)
                  Assert.Contains("Lower limit of fitting range was set to " & frm.txtFitLeft.Text, frm.rtbLog.Text)
+                 ' The peak marker of species 1 (line 2) moves the guess of s(1).
+                 gra.PeFunction.ConvPixelToGraph(0, x, 0, CDbl(gra.PeAnnotation.Line.XAxis(2)), 0.0, False, False, True)
+                 toS = 4.3
+                 gra.PeFunction.ConvPixelToGraph(0, toX, 0, toS, 0.0, False, False, True)
+                 Mouse(gra, "Down", x, y)
+                 Mouse(gra, "Move", toX, y)
+                 Mouse(gra, "Up", toX, y)
+                 Assert.Equal(4.3, Parm(frm, 1), 1)
+                 Assert.Contains("Initial guess for sedimentation coefficient of species 1 set to", frm.rtbLog.Text)
                  Enter(frm, frm.txtFitRight, "8")
                  Assert.Equal(8.0, frm.Fit.FitSMax, 1)
                  frm.cmdNext.PerformClick()
@@ -247,6 +256,23 @@ Public Class Pages5to8Tests
                  Next
                  Assert.Equal(4.4, Parm(frm, 1), 3)
                  Assert.True(frm.Fit.ParameterUnbounded)
+             End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub KeptGuessesOnNewDataAskForNewConcentrations(ByVal dcdt As Boolean)
+        OnUi(Sub()
+                 Dim frm As frmMain = ToPage5("*.RA1", "6.050")
+                 frm.optFitDCDT.Checked = dcdt
+                 frm.cmdNext.PerformClick()
+                 frm.optInitSpecies(1).Checked = True
+                 AnswerNextDialog(Sub(d) Click(d, "Yes"))
+                 frm.cmdNext.PerformClick()
+                 Assert.Equal(7, frm.CurrentStep)
+                 Assert.Contains("Made new initial guesses for loading concentration of", frm.rtbLog.Text)
+                 If Not dcdt Then Assert.InRange(Parm(frm, 0), 0.75, 0.85)
              End Sub)
     End Sub
 
