@@ -136,7 +136,7 @@ Module WGNLLS1
                             End If
                         End If
                     Else
-                        frm.txtCurValue(n).BackColor = ColorTranslator.FromOle(&H8000000E)
+                        frm.txtCurValue(n).BackColor = SystemColors.HighlightText
                         frm.ToolTip1.SetToolTip(frm.txtCurValue(n), "Present value of this parameter")
                         On Error GoTo 0
                     End If

@@ -608,7 +608,7 @@ Partial Friend Class frmMain
                 Next
             End If
         End If
-        txtCurValue(Fit.NParms).BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000E)
+        txtCurValue(Fit.NParms).BackColor = System.Drawing.SystemColors.HighlightText
         If Not Fit.FitCompleted Then
             lblIterNum.Text = "0"
             lblAlpha.Text = "1.0000"
@@ -621,7 +621,7 @@ Partial Friend Class frmMain
             lblParmName(i).Text = Fit.ParmLabels(j)
             txtCurValue(i).Text = Format(IntToExt(Fit.Parms(j), j), Fit.ParmFormats(j))
             txtPrevValue(i).Text = ""
-            txtCurValue(i).BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000E)
+            txtCurValue(i).BackColor = System.Drawing.SystemColors.HighlightText
         Next i
 
         ' With a second page, the sum-of-squares row goes at the foot of the right column.
