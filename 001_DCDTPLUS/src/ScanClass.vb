@@ -149,7 +149,7 @@ Public Class ScanClass
         Dim j As Integer
         Dim m As Integer
         If i < HighestIndex - 1 Then
-            For k = i To HighestIndex - 1
+            For k = i + 1 To HighestIndex - 1
                 m = k - 1
                 For j = 0 To MaxPtsPerScan - 1
                     RawX(j, m) = RawX(j, k)
@@ -159,6 +159,7 @@ Public Class ScanClass
                 RPM(m) = RPM(k)
                 ElapsedTime(m) = ElapsedTime(k)
                 Wavelength(m) = Wavelength(k)
+                Temperature(m) = Temperature(k)
                 ForceIntegral(m) = ForceIntegral(k)
                 Comment(m) = Comment(k)
                 NumAverages(m) = NumAverages(k)

@@ -553,7 +553,7 @@ Partial Friend Class frmMain
 
     End Sub
 
-    Private Sub cmdLoad_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLoad.Click
+    Private Sub cmdLoad_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLoad.Click, cmdReplaceScans.Click
 
         Call LoadFileGroup(True)
         If Fit.WasAborted Then
@@ -567,6 +567,81 @@ Partial Friend Class frmMain
             cmdRemoveScans.Enabled = Scans.ScansLoaded
             Call CheckSequenceStatus()
         End If
+
+    End Sub
+
+    Private Sub cmdRemoveScans_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdRemoveScans.Click
+
+        Dim i As Integer
+        Dim intcount As Integer
+        Dim intDeleted As Integer = lstFileList.SelectedIndices.Count
+        Dim temp As String = ""
+
+        If intDeleted = 0 Then Exit Sub
+        ' From the last selected scan down, so the rows still to go keep their indices.
+        For i = intDeleted - 1 To 0 Step -1
+            If temp <> "" Then temp = ", " & temp
+            temp = Scans.ScanList(lstFileList.SelectedIndices(i)) & temp
+            Scans.DeleteScan(lstFileList.SelectedIndices(i))
+        Next i
+        ' As after a load, at least 4 included scans count as loaded.
+        For i = 0 To Scans.HighestIndex - 1
+            If Scans.ScansIncluded(i) Then intcount += 1
+        Next i
+        Scans.ScansLoaded = intcount > 3
+        Call LoadFileLists()
+        Call InvalidateDCDT()
+        AddtoLog("Deleted " & Format(intDeleted) & " scans: " & temp)
+        cmdAddMoreScans.Enabled = Scans.ScansLoaded
+        cmdReplaceScans.Enabled = Scans.ScansLoaded
+        cmdRemoveScans.Enabled = Scans.ScansLoaded
+        Call CheckSequenceStatus()
+
+    End Sub
+
+    Private Sub cmdClaverie_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdClaverie.Click
+
+        Dim frmClav As New ClavForm
+        ' ClavForm's Cancel, before or during the run, sets WasAborted.
+        Fit.WasAborted = False
+        frmClav.ShowDialog()
+        If Fit.WasAborted Then
+            Fit.WasAborted = False
+        Else
+            Call UseClaverieData()
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' The scans ClavForm made (TransferClavData) become this analysis's data, with the
+    ''' simulation's meniscus set.
+    ''' </summary>
+    Friend Sub UseClaverieData()
+
+        ' A summed simulation adds its loading concentration to the total the graphs scale to.
+        If ClaverieSummed Then
+            TotalClaverieConcentration += gclvCurrentClavParms.LoadC
+        Else
+            TotalClaverieConcentration = gclvCurrentClavParms.LoadC
+        End If
+        ClaverieParms = gclvCurrentClavParms
+        Scans.IsClaverie = True
+        Call RestoreNewDataState(False)
+        Scans.MeniscusSet = True
+        Call InvalidateDCDT()
+        txtComment.Text = Scans.Comment(0)
+        AddtoLog("Generated " & Format(Scans.HighestIndex) & " scans by Claverie simulation: " & Scans.Comment(0))
+        ' A full refresh of page 0 shows the new scans, their data type and the buttons.
+        mblnJustLoadedSession = False
+        Call SetButtons(0)
+
+    End Sub
+
+    Private Sub cmdUserLevel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdUserLevel.Click
+
+        IsNovice = Not IsNovice
+        Call SetButtons(CurrentStep)
 
     End Sub
 
