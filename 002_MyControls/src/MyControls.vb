@@ -142,6 +142,8 @@ Public Class FloatBox
     Private Sub FloatBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         Dim intVal As Short = Asc(e.KeyChar)
         NUMINPUT2.Floatin(intVal, Me)
+        ' Floatin may change the key (an exponent marker is stored in upper case).
+        e.KeyChar = Chr(intVal)
         Select Case intVal
             ' These Keys values equal the character codes of Tab, Enter and Escape, so they can be
             ' compared with the Asc result.

@@ -13,7 +13,7 @@ Friend Class TypedBox
         For Each c As Char In keys
             Dim e As New KeyPressEventArgs(c)
             OnKeyPress(e)
-            If Not e.Handled Then SelectedText = c
+            If Not e.Handled Then SelectedText = e.KeyChar
         Next
     End Sub
     Sub EnterBox()
@@ -93,7 +93,7 @@ Public Class NumberInputFilterTests
         box.Type("E-+3E.")
         Assert.Equal("1.0E-3", box.Text)
         box.Text = ""
-        box.Type(".25E6")
+        box.Type(".25e6")
         Assert.Equal("0.25E6", box.Text)
         box.SelectionStart = 1
         box.Type("E")
