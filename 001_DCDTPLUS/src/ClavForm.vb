@@ -260,6 +260,8 @@ Partial Class ClavForm
             End If
             OkButton.Enabled = True
         End If
+        ' A disabled form ignores Close under Mono.
+        Me.Enabled = True
         Me.Close()
     End Sub
 

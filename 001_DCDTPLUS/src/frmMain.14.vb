@@ -625,7 +625,7 @@ Partial Friend Class frmMain
 		If mnuFileListContextStrip.SourceControl Is lstFileList And lstFileList.SelectedIndex = -1 Or mnuFileListContextStrip.SourceControl Is lstFilesUsed And lstFilesUsed.SelectedIndex = -1 Then
 			mnuShowHeader.Enabled = False
 			mnuEditScan.Enabled = False
-		ElseIf mnuFileListContextStrip.SourceControl Is lstFilesUsed And lstFilesUsed.GetItemText(lstFilesUsed.SelectedItem) = "-" Then
+		ElseIf mnuFileListContextStrip.SourceControl Is lstFilesUsed AndAlso lstFilesUsed.GetItemText(lstFilesUsed.SelectedItem) = "-" Then
 			mnuShowHeader.Enabled = False
 			mnuEditScan.Enabled = False
 		Else

@@ -567,7 +567,9 @@ Partial Friend Class frmMain
                     temp = ""
                     rtbLog.SelectionIndent = gintReportIndent
                     s1 = 0
-                    For intcount = s2 + 1 To Scans.HighestIndex - 1
+                    For intcount = 0 To Scans.HighestIndex - 1
+                        ' SortScans may have placed the new scans anywhere, so they are found by name.
+                        If Array.IndexOf(FileList, Scans.ScanList(intcount)) < 0 Then Continue For
                         If s1 > 0 Then temp = temp & ", "
                         temp = temp & Scans.ScanList(intcount)
                         s1 = s1 + 1
