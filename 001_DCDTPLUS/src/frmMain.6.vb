@@ -137,7 +137,8 @@ Partial Friend Class frmMain
 	End Sub
 	
     Private Sub InitFileOpen()
-        dlgFileOpen.Filter = "all scan files (*.r??;*.ip?;*.fi?)|*.r??;*.ip?;*.fi?" & "|absorbance/intensity scans (*.r??)|*.r??|" & "interference scans (*.ip?)|*.ip?|fluorescence scans (*.fi?)|*.fi?" & "|abs cell 1 (*.r?1)|*.r?1|abs cell 2 (*.r?2)|*.r?2|abs cell 3 (*.r?3)|*.r?3|" & "abs cell 4 (*.r?4)|*.r?4|abs cell 5 (*.r?5)|*.r?5|abs cell 6 (*.r?6)|*.r?6|" & "abs cell 7 (*.r?7)|*.r?7|abs cell 8 (*.r?8)|*.r?8|" & "int cell 1 (*.ip1)|*.ip1|int cell 2 (*.ip2)|*.ip2|" & "int cell 3 (*.ip3)|*.ip3|int cell 4 (*.ip4)|*.ip4|int cell 5 (*.ip5)|*.ip5|" & "int cell 6 (*.ip6)|*.ip6|int cell 7 (*.ip7)|*.ip7|" & "int cell 8 (*.ip8)|*.ip8|fluor cell 1 (*.fi1)|*.fi1|" & "fluor cell 2 (*.fi2)|*.fi2|" & "fluor cell 3 (*.fi3)|*.fi3|fluor cell 4 (*.fi4)|*.fi4|fluor cell 5 (*.fi5)|" & "*.fi5|fluor cell 6 (*.fi6)|*.fi6|fluor cell 7 (*.fi7)|" & "*.fi7|fluor cell 8 (*.fi8)|*.fi8"
+        ' Each pattern also in capitals: Mono's file dialog matches names case-sensitively.
+        dlgFileOpen.Filter = "all scan files (*.r??;*.ip?;*.fi?)|*.r??;*.R??;*.ip?;*.IP?;*.fi?;*.FI?|absorbance/intensity scans (*.r??)|*.r??;*.R??|interference scans (*.ip?)|*.ip?;*.IP?|fluorescence scans (*.fi?)|*.fi?;*.FI?|abs cell 1 (*.r?1)|*.r?1;*.R?1|abs cell 2 (*.r?2)|*.r?2;*.R?2|abs cell 3 (*.r?3)|*.r?3;*.R?3|abs cell 4 (*.r?4)|*.r?4;*.R?4|abs cell 5 (*.r?5)|*.r?5;*.R?5|abs cell 6 (*.r?6)|*.r?6;*.R?6|abs cell 7 (*.r?7)|*.r?7;*.R?7|abs cell 8 (*.r?8)|*.r?8;*.R?8|int cell 1 (*.ip1)|*.ip1;*.IP1|int cell 2 (*.ip2)|*.ip2;*.IP2|int cell 3 (*.ip3)|*.ip3;*.IP3|int cell 4 (*.ip4)|*.ip4;*.IP4|int cell 5 (*.ip5)|*.ip5;*.IP5|int cell 6 (*.ip6)|*.ip6;*.IP6|int cell 7 (*.ip7)|*.ip7;*.IP7|int cell 8 (*.ip8)|*.ip8;*.IP8|fluor cell 1 (*.fi1)|*.fi1;*.FI1|fluor cell 2 (*.fi2)|*.fi2;*.FI2|fluor cell 3 (*.fi3)|*.fi3;*.FI3|fluor cell 4 (*.fi4)|*.fi4;*.FI4|fluor cell 5 (*.fi5)|*.fi5;*.FI5|fluor cell 6 (*.fi6)|*.fi6;*.FI6|fluor cell 7 (*.fi7)|*.fi7;*.FI7|fluor cell 8 (*.fi8)|*.fi8;*.FI8"
         If RememberScanLocation Then
             ' The trailing backslash is removed so the dialog opens in that folder.
             If VB.Right(Fit.DataFromDirectory, 1) = "\" Then
@@ -567,7 +568,9 @@ Partial Friend Class frmMain
                     temp = ""
                     rtbLog.SelectionIndent = gintReportIndent
                     s1 = 0
-                    For intcount = s2 + 1 To Scans.HighestIndex - 1
+                    For intcount = 0 To Scans.HighestIndex - 1
+                        ' SortScans may have placed the new scans anywhere, so they are found by name.
+                        If Array.IndexOf(FileList, Scans.ScanList(intcount)) < 0 Then Continue For
                         If s1 > 0 Then temp = temp & ", "
                         temp = temp & Scans.ScanList(intcount)
                         s1 = s1 + 1
