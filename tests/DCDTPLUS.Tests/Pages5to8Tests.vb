@@ -8,7 +8,7 @@ Public Class Pages5to8Tests
 
     ''' <summary>
     ''' A new analysis with a cell's scans loaded and the meniscus typed in, on page 5 at the
-    ''' advanced level (the level the "More" button gives).
+    ''' advanced level ("More").
     ''' </summary>
     Private Shared Function ToPage5(ByVal pattern As String, ByVal meniscus As String) As frmMain
         Dim frm As frmMain = NewAnalysis()
@@ -19,8 +19,7 @@ Public Class Pages5to8Tests
         For i As Integer = 1 To 4
             frm.cmdNext.PerformClick()
         Next
-        frm.IsNovice = False
-        frm.SetButtons(frm.CurrentStep)
+        If frm.IsNovice Then frm.cmdUserLevel.PerformClick()
         Assert.Equal(5, frm.CurrentStep)
         Return frm
     End Function
