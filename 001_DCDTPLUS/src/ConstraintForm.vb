@@ -114,7 +114,7 @@ Partial Friend Class ConstraintForm
 			MLinkToFrame(i).Enabled = i < gfitCurrentFit.NumSpecies And gfitCurrentFit.DoMW
 			For k = 1 To 4
 				OptLinkTo(5 * i + k).Enabled = LinkTarget(5 * i + k) < gfitCurrentFit.NumSpecies
-				MoptLinkTo(5 * i + k).Enabled = OptLinkTo(5 * i + k).Enabled
+				MoptLinkTo(5 * i + k).Enabled = LinkTarget(5 * i + k) < gfitCurrentFit.NumSpecies
 			Next k
 		Next i
 
