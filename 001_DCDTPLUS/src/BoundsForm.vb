@@ -78,7 +78,7 @@ Partial Friend Class BoundsForm
         ' stay there; only WasAborted records the cancel.
         gfrmCurrentfrmMain.AddtoLog("Any changes to parameter bounds listed just above were canceled; reverting to previous values")
         gfitCurrentFit.WasAborted = True
-        Me.Hide()
+        Me.Close()
 
     End Sub
 
@@ -298,7 +298,7 @@ Partial Friend Class BoundsForm
     End Sub
 
     Private Sub OkButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OkButton.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 	
 	Private Sub Page2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Page2.Click

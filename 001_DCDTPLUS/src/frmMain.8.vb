@@ -62,7 +62,7 @@ Partial Friend Class frmMain
 		End If
 		lblParameterName(row).SetBounds(4 + left, Top + 2, 134, 21)
 		txtParmGuess(row).SetBounds(142 + left, Top, 80, 21)
-		chkFitParm(row).SetBounds(252 + left, Top, 70, 21)
+		chkFitParm(row).SetBounds(246 + left, Top, 82, 21)
 		txtParmGuess(row).TabIndex = 2 * row
 		chkFitParm(row).TabIndex = 2 * row + 1
 	End Sub

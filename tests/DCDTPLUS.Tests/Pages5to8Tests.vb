@@ -141,6 +141,7 @@ Public Class Pages5to8Tests
                                       c.OkButton.PerformClick()
                                   End Sub)
                  frm.cmdSetConstraints.PerformClick()
+                 Assert.True(gfrmMainForm.Enabled)
                  Assert.True(frm.chkConstraintsInUse.Checked)
                  Assert.Equal(1, CInt(frm.Fit.DoConstraints))
                  Assert.Equal(2, CInt(frm.Fit.SConstraints(0).Linked))
@@ -247,6 +248,7 @@ Public Class Pages5to8Tests
                                   End Sub)
                  frm.cmdSetBounds.PerformClick()
                  Assert.Equal(4.4F, frm.Fit.ParmBounds(1, 1))
+                 Assert.True(gfrmMainForm.Enabled)
                  frm.cmdNext.PerformClick()
                  ' The best s, 4.5, lies past the bound: the fit stops s at it.
                  For k As Integer = 1 To 8
