@@ -383,10 +383,10 @@ Partial Friend Class frmMain
                     chkUseTrueMean.CheckState = System.Windows.Forms.CheckState.Unchecked
                 End If
 
-                ' Auto delta-s, or a resolution still at 0, takes the recommended value before
-                ' dc/dt is computed. The calculation runs only if it is still pending.
-                If (chkAutoDeltaS.Checked Or gdcCurrentDCDT.SResolution = 0) Then gdcCurrentDCDT.SResolution = DCDTModule.DeltaSRecommended()
+                ' The calculation runs only if it is still pending. Auto delta-s, or a resolution
+                ' still at 0, then takes the value recommended from the dc/dt s* range.
                 If Not DCDT.DCDTComputed Then DCDT.CalcDCDT()
+                If (chkAutoDeltaS.Checked Or gdcCurrentDCDT.SResolution = 0) Then gdcCurrentDCDT.SResolution = DCDTModule.DeltaSRecommended()
                 SetWindowText()
                 ActivatePanel(tb)
                 ' Fix the graph
