@@ -262,7 +262,7 @@ Friend Class SedAverage
         WeightAverage = SumOfConcSed / SumOfConcentration
         dcTemp2 = SumOfConcSedSquared / SumOfConcSed
         dcTemp3 = SumOfConcSedCubed / SumOfConcSedSquared
-        NumberAverage = SumOfConcentration / VarianceTotal
+        NumberAverage = SumOfConcentration / SumOfConcOverSed
         TotalArea = TotalConcentration * gdcCurrentDCDT.SResolution
 
         If nStartPoint > 1 Then

@@ -306,19 +306,7 @@ Partial Friend Class frmMain
             graGofS.PeUserInterface.Allow.ZoomInterfaceOnly = False
             lblUserPrompt.Text = ""
 
-            Using frmSedAverage As New SedAverage
-                With frmSedAverage
-                    .Visible = True
-                    .txtStart.Text = Format(LogBase10.Rounded(DCDT.IntegrateSMin * DCDT.SRatio, 5), "")
-                    .txtEnd.Text = Format(LogBase10.Rounded(DCDT.IntegrateSMax * DCDT.SRatio, 5), "")
-                    .chkFullRange.Checked = False
-                    .CalcAverages()
-                    ' The form is hidden again before ShowDialog, because Windows Forms will not
-                    ' show an already visible form as a modal dialog.
-                    .Visible = False
-                    .ShowDialog()
-                End With
-            End Using
+            Call ShowSedAverages()
             ' Zoom mode stays off here, so the range selection does not leave the graph zoomed.
             Exit Sub
         Else
@@ -330,6 +318,70 @@ Partial Friend Class frmMain
     End Sub
     Private Sub graGofS_PeZoomOut(ByVal sender As Object, ByVal e As System.EventArgs) Handles graGofS.PeZoomOut
         Call RestoreAfterZoom(graGofS)
+    End Sub
+
+    ''' <summary>
+    ''' The integrals over g(s*) from DCDT.IntegrateSMin to DCDT.IntegrateSMax, in the SedAverage
+    ''' dialog.
+    ''' </summary>
+    Private Sub ShowSedAverages()
+        Using frmSedAverage As New SedAverage
+            ' The range is filled in and the integrals computed once the dialog's own Load has
+            ' built its boxes. (A form shown and hidden again to run its Load stays disabled as a
+            ' dialog under Mono.)
+            AddHandler frmSedAverage.Load, Sub()
+                                               With frmSedAverage
+                                                   .txtStart.Text = Format(LogBase10.Rounded(DCDT.IntegrateSMin * DCDT.SRatio, 5), "")
+                                                   .txtEnd.Text = Format(LogBase10.Rounded(DCDT.IntegrateSMax * DCDT.SRatio, 5), "")
+                                                   .chkFullRange.Checked = False
+                                                   .CalcAverages()
+                                               End With
+                                           End Sub
+            frmSedAverage.ShowDialog()
+        End Using
+    End Sub
+
+    Private Sub cmdShowAverages_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdShowAverages.Click
+        Call ShowSedAverages()
+    End Sub
+
+    Private Sub cmdIntegrate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdIntegrate.Click
+        ' Unset limits start where the integrals dialog puts them.
+        If DCDT.IntegrateSMin = 0 Then DCDT.IntegrateSMin = DCDT.GofS(1, 0)
+        If DCDT.IntegrateSMax = 0 Then DCDT.IntegrateSMax = DCDT.GofS(UBound(DCDT.GofS, 1), 0)
+        ' Markers 1 and 2 are the limits graGofS_MouseUp takes; a box dragged over the graph is
+        ' taken by graGofS_PeZoomIn instead of zooming.
+        graGofS.PeAnnotation.Line.XAxis(0) = DCDT.IntegrateSMin * DCDT.SRatio
+        graGofS.PeAnnotation.Line.XAxisColor(0) = System.Drawing.ColorTranslator.FromOle(QBColor(13))
+        graGofS.PeAnnotation.Line.XAxisType(0) = Gigasoft.ProEssentials.Enums.LineAnnotationType.ThinSolid
+        graGofS.PeAnnotation.Line.XAxis(1) = DCDT.IntegrateSMax * DCDT.SRatio
+        graGofS.PeAnnotation.Line.XAxisColor(1) = System.Drawing.ColorTranslator.FromOle(QBColor(13))
+        graGofS.PeAnnotation.Line.XAxisType(1) = Gigasoft.ProEssentials.Enums.LineAnnotationType.ThinSolid
+        graGofS.PeAnnotation.Line.XAxisShow = True
+        graGofS.PeUserInterface.HotSpot.XAxisLineAnnotation = True
+        graGofS.PeUserInterface.Allow.ZoomInterfaceOnly = True
+        graGofS.Refresh()
+        lblUserPrompt.Text = "Drag a box over the region to integrate, or move the magenta markers to its limits"
+        mblnGraphInteractionIsPending = True
+        graGofS.Focus()
+    End Sub
+
+    Private Sub cmdUndoGsZero_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdUndoGsZero.Click
+        Call DCDT.RemoveZeroShift()
+        Call DCDT.ReCalcGofS()
+        ' ReCalcGofS drops the normalization, so the box is cleared without its handler.
+        mblnSettingButtons = True
+        chkNormalize.Checked = False
+        mblnSettingButtons = False
+        If (chkShowBigG.CheckState = System.Windows.Forms.CheckState.Checked) Then
+            Call GraphBigG(chkShowGHat.CheckState, graGofS)
+        Else
+            Call GraphGofS(CShort(chkShowGHat.CheckState), CShort(chkGsErrorBar.CheckState), graGofS)
+        End If
+        cmdUndoGsZero.Enabled = False
+        Call AddtoLog("The re-zeroing of the g(s*) curve was undone.")
+        Call UpdateTreeStatus()
+        Call Fit.InvalidateFitData()
     End Sub
     Private Sub graSetMeniscus_PeGraphHotSpot(ByVal sender As Object, ByVal e As Gigasoft.ProEssentials.EventArg.GraphHotSpotEventArgs) Handles graSetMeniscus.PeGraphHotSpot
         'this event will handle a doubleclick on the graph using the mouse cursor
@@ -544,6 +596,15 @@ Partial Friend Class frmMain
         ' holds focus.
         gintMarkerDragged = 0
         mblnGraphInteractionIsPending = False
+    End Sub
+    Private Sub cmdUndoAvgZero_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdUndoAvgZero.Click
+        Call DCDT.RemoveZeroShift()
+        Call GraphDCDTAverage(CShort(chkAvgErrorBar.CheckState), graDCDTAvg)
+        cmdUndoAvgZero.Enabled = False
+        Call AddtoLog("The re-zeroing of the average dc/dt curve was undone.")
+        Call UpdateTreeStatus()
+        Call InvalidateGofS()
+        Call CheckSequenceStatus()
     End Sub
     Private Sub graDCDTAvg_Validating1(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles graDCDTAvg.Validating
         Dim Cancel As Boolean = e.Cancel

@@ -70,13 +70,13 @@ Namespace Gigasoft.ProEssentials
 
         Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
             PeUserInterface.Cursor.LastMouseMove = e.Location
-            MyBase.OnMouseUp(e)
             Dim moved As Boolean = Math.Abs(e.X - mDownAt.X) > 4 OrElse Math.Abs(e.Y - mDownAt.Y) > 4
-            If moved Then
-                If mZoomBox Then ZoomIn(mDownAt, e.Location)
-            ElseIf e.Button = MouseButtons.Right Then
+            ' The zoom box is taken before the mouse-up reaches the program's handlers.
+            If moved AndAlso mZoomBox Then ZoomIn(mDownAt, e.Location)
+            MyBase.OnMouseUp(e)
+            If Not moved AndAlso e.Button = MouseButtons.Right Then
                 ShowMenu(e.Location)
-            ElseIf e.Button = MouseButtons.Left Then
+            ElseIf Not moved AndAlso e.Button = MouseButtons.Left Then
                 Clicked(e.Location)
             End If
             mZoomBox = False
