@@ -145,7 +145,7 @@ Public Class DCDTclass
             For i = 0 To CShort(NPairs \ DcdtSections) - 1
                 gscnCurrentScans.SetMap(k) = holdSet(i + 2 * j * (NPairs \ DcdtSections))
                 ReferenceMap(k) = holdSet(k + (j + 1) * (NPairs \ DcdtSections))
-                PairLabels(k) &= " - " & PairLabels(i + NPairs \ DcdtSections)
+                PairLabels(k) = PairLabels(i + 2 * j * (NPairs \ DcdtSections)) & " - " & PairLabels(k + (j + 1) * (NPairs \ DcdtSections))
                 k += 1
             Next
         Next
@@ -157,7 +157,7 @@ Public Class DCDTclass
             For i = 2 * (DcdtSections - 1) * (NPairs \ DcdtSections) To j - 1 + 2 * (DcdtSections - 1) * (NPairs \ DcdtSections)
                 gscnCurrentScans.SetMap(k) = holdSet(i)
                 ReferenceMap(k) = holdSet(i + j)
-                PairLabels(k) &= " - " & PairLabels(k + j)
+                PairLabels(k) = PairLabels(i) & " - " & PairLabels(i + j)
                 k += 1
             Next
         End If

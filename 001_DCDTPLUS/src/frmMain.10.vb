@@ -265,10 +265,9 @@ Partial Friend Class frmMain
 
                     sngOldPosition = Scans.Meniscus
 
-                    'Meniscus Wizard stuff
-                    If (Not gscnCurrentScans.Interference) And Not gscnCurrentScans.Fluorescence Then
-
-                        If MsgBox("Do you want me to set the meniscus at the " _
+                    'Meniscus Wizard stuff; a declined wizard logs the dropped position as set by hand
+                    If (Not gscnCurrentScans.Interference) And Not gscnCurrentScans.Fluorescence AndAlso _
+                        MsgBox("Do you want me to set the meniscus at the " _
                                   & "radius of the top of the spike, averaged over " _
                                   & "all the scans?", MsgBoxStyle.YesNo Or MsgBoxStyle.Information, "Meniscus Wizard") = MsgBoxResult.Yes Then
 
@@ -279,8 +278,7 @@ Partial Friend Class frmMain
                             AverageMeniscus()
                             dblXAxisAsked = Scans.Meniscus
                             graSetMeniscus.PeAnnotation.Line.XAxis(gintMarkerDragged - 1) = dblXAxisAsked
-                            AddToLog("Meniscus position set as " & txtMeniscus.Text & " cm, as suggested by the Meniscus Wizard.")
-                        End If
+                            AddToLog("Meniscus position set as " & Format(dblXAxisAsked, "0.0000") & " cm, as suggested by the Meniscus Wizard.")
                     Else
                         If Scans.MeniscusSet = True Then
                             AddToLog("Meniscus position changed to " & Format(dblXAxisAsked, "0.0000") & " cm.")

@@ -290,13 +290,13 @@ Partial Friend Class frmMain
             End If
             logMessage = "Scans used for calculating dc/dt were "
             ' The first log entry says "set" and later ones say "changed". The logged range ends
-            ' at ScanList(position + scans used).
+            ' at ScanList(position + scans used - 1).
             If mblnScansLogged Then
                 logMessage = logMessage & "changed "
-                AddtoLog(logMessage & "by the Auto Adjust wizard to " & Format(scrScansUsed.Value, "") & " total scans, from " & Scans.ScanList(scrScanPosition.Value) & " to " & Scans.ScanList(scrScanPosition.Value + scrScansUsed.Value))
+                AddtoLog(logMessage & "by the Auto Adjust wizard to " & Format(scrScansUsed.Value, "") & " total scans, from " & Scans.ScanList(scrScanPosition.Value) & " to " & Scans.ScanList(scrScanPosition.Value + scrScansUsed.Value - 1))
             Else
                 logMessage = logMessage & "set "
-                AddtoLog(logMessage & "by the Auto Adjust wizard to " & Format(scrScansUsed.Value, "") & " total scans, from " & Scans.ScanList(scrScanPosition.Value) & " to " & Scans.ScanList(scrScanPosition.Value + scrScansUsed.Value))
+                AddtoLog(logMessage & "by the Auto Adjust wizard to " & Format(scrScansUsed.Value, "") & " total scans, from " & Scans.ScanList(scrScanPosition.Value) & " to " & Scans.ScanList(scrScanPosition.Value + scrScansUsed.Value - 1))
                 mblnScansLogged = True
             End If
             m.AutoAdjust = True
@@ -543,8 +543,8 @@ LeaveBox:
                         "for converting to s(20,w) units in the following dialog box.", MsgBoxStyle.Information, WGNLLS1.TheProgram)
                     ' Clearing and re-checking the first s(20,w) box forces its handler to run
                     ' again. This prompts for the conversion data using the new value.
-                    chkConvertS20w(0).Checked = False
-                    chkConvertS20w(0).Checked = True
+                    chkConvertS20w(0).CheckState = CheckState.Unchecked
+                    chkConvertS20w(0).CheckState = CheckState.Checked
                 End If
             End If
         End If
@@ -573,8 +573,8 @@ LeaveBox:
                 If DCDT.IsS20w Then
                     MsgBox("Since you have altered the recorded sample temperature, please re-confirm the data used " & _
                         "for converting to s(20,w) units in the following dialog box.", MsgBoxStyle.Information, WGNLLS1.TheProgram)
-                    chkConvertS20w(0).Checked = False
-                    chkConvertS20w(0).Checked = True
+                    chkConvertS20w(0).CheckState = CheckState.Unchecked
+                    chkConvertS20w(0).CheckState = CheckState.Checked
                 End If
             End If
         End If

@@ -686,7 +686,7 @@ Partial Friend Class frmMain
             IsDirty = True
 
             'Redraw the vertical bar in the Average DCDT graph to show the new GofSMin/Max value
-            graDCDTAvg.PeAnnotation.Line.XAxis(Index) = Value / DCDT.SRatio
+            graDCDTAvg.PeAnnotation.Line.XAxis(Index) = Value * DCDT.SRatio
             graDCDTAvg.Refresh()
         Else
             If Index = 0 Then DCDT.GsSMin = OldValue Else DCDT.GsSMax = OldValue
