@@ -741,7 +741,7 @@ L0:
             End If
         Next i
 
-        If GsSMax < XMAX Then GsSMax = XMAX
+        If GsSMax > XMAX Then GsSMax = XMAX
 
         If gfitCurrentFit.ShowIterations Then System.Windows.Forms.Cursor.Current = Cursors.Default
 

@@ -541,10 +541,10 @@ LeaveBox:
                 If DCDT.IsS20w Then
                     MsgBox("Since you have altered the solvent density, please re-confirm the data used " & _
                         "for converting to s(20,w) units in the following dialog box.", MsgBoxStyle.Information, WGNLLS1.TheProgram)
-                    ' Clearing and re-checking the first s(20,w) box forces its handler to run
-                    ' again. This prompts for the conversion data using the new value.
-                    chkConvertS20w(0).CheckState = CheckState.Unchecked
-                    chkConvertS20w(0).CheckState = CheckState.Checked
+                    ' The s(20,w) handler runs twice, whichever box was used: back to raw units,
+                    ' then the conversion again, which prompts for its data using the new value.
+                    chkConvertS20w_CheckStateChanged(chkConvertS20w(0), New EventArgs())
+                    chkConvertS20w_CheckStateChanged(chkConvertS20w(0), New EventArgs())
                 End If
             End If
         End If
@@ -573,8 +573,8 @@ LeaveBox:
                 If DCDT.IsS20w Then
                     MsgBox("Since you have altered the recorded sample temperature, please re-confirm the data used " & _
                         "for converting to s(20,w) units in the following dialog box.", MsgBoxStyle.Information, WGNLLS1.TheProgram)
-                    chkConvertS20w(0).CheckState = CheckState.Unchecked
-                    chkConvertS20w(0).CheckState = CheckState.Checked
+                    chkConvertS20w_CheckStateChanged(chkConvertS20w(0), New EventArgs())
+                    chkConvertS20w_CheckStateChanged(chkConvertS20w(0), New EventArgs())
                 End If
             End If
         End If

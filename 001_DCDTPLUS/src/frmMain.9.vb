@@ -234,7 +234,7 @@ Partial Friend Class frmMain
                     graGofS.PeAnnotation.Line.XAxisShow = False
                     pbIntegrateLimit.Visible = False
                     Call DCDT.ReZeroGofS(DCDT.GofS(lngScanIndex, 0))
-                    Call AddtoLog("The g(s* curve was manually re-zeroed at a sedimentation coefficient of " & Format(X0 * DCDT.SRatio, "") & ".")
+                    Call AddtoLog("The g(s*) curve was manually re-zeroed at a sedimentation coefficient of " & Format(X0, "") & ".")
                     ' The flag is raised around this programmatic uncheck so that handlers which
                     ' check it skip the change. spnSpecies_ValueChanged is one of them: it exits
                     ' while the flag is set.
