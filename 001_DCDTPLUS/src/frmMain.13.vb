@@ -29,7 +29,7 @@ Partial Friend Class frmMain
             ' into this index.
             strUndoCmd = "The data point at X = " & Format(graSetMeniscus.PeData.X(e.SubsetIndex, e.PointIndex), "") _
                 & ", Y = " & Format(graSetMeniscus.PeData.Y(e.SubsetIndex, e.PointIndex), "") _
-                & " from scan " & Scans.ScanList(Scans.SetMap(e.SubsetIndex)) & " was deleted from memory"
+                & " from scan " & graSetMeniscus.PeString.SubsetLabels(e.SubsetIndex) & " was deleted from memory"
 
             If MsgBox("Do you want to delete the selected data point (it will not be used within this analysis window)?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, WGNLLS1.TheProgram) = MsgBoxResult.Yes Then
                 If MsgBox("Do you also want to remove the selected data point from its scan file " _
@@ -164,6 +164,7 @@ Partial Friend Class frmMain
         If Not chkJitterAuto.Checked Then
             Scans.DoMatch = 0
             AddtoLog("Automatic jitter correction turned off.")
+            InvalidateDCDT()
         Else
             mblnSettingButtons = True
             chkJitterManual.Checked = False

@@ -193,7 +193,9 @@ Public Class Pages1to4Tests
                  frm.IsNovice = False
                  frm.SetButtons(frm.CurrentStep)
                  Click(frm.chkJitterAuto)
+                 ' Without it the fringe-shift check finds the step: +1 for scans 15 to 24; dc/dt is to be redone.
                  Assert.Equal(Enumerable.Repeat(0S, 14).Concat(Enumerable.Repeat(1S, 10)), frm.Scans.FringeShift.Take(24))
+                 Assert.False(frm.DCDT.DCDTComputed)
                  Click(frm.chkJitterManual)
                  Dim width As Single = frm.Scans.MatchRight - frm.Scans.MatchLeft
                  DragLine(frm.graSetMeniscus, frm.Scans.MatchLeft, 5.9)
