@@ -29,7 +29,7 @@ Partial Friend Class frmMain
             ' into this index.
             strUndoCmd = "The data point at X = " & Format(graSetMeniscus.PeData.X(e.SubsetIndex, e.PointIndex), "") _
                 & ", Y = " & Format(graSetMeniscus.PeData.Y(e.SubsetIndex, e.PointIndex), "") _
-                & " from scan " & Scans.ScanList(Scans.SetMap(e.SubsetIndex)) & " was deleted from memory"
+                & " from scan " & graSetMeniscus.PeString.SubsetLabels(e.SubsetIndex) & " was deleted from memory"
 
             If MsgBox("Do you want to delete the selected data point (it will not be used within this analysis window)?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, WGNLLS1.TheProgram) = MsgBoxResult.Yes Then
                 If MsgBox("Do you also want to remove the selected data point from its scan file " _
@@ -164,6 +164,7 @@ Partial Friend Class frmMain
         If Not chkJitterAuto.Checked Then
             Scans.DoMatch = 0
             AddtoLog("Automatic jitter correction turned off.")
+            InvalidateDCDT()
         Else
             mblnSettingButtons = True
             chkJitterManual.Checked = False
@@ -290,13 +291,13 @@ Partial Friend Class frmMain
             End If
             logMessage = "Scans used for calculating dc/dt were "
             ' The first log entry says "set" and later ones say "changed". The logged range ends
-            ' at ScanList(position + scans used).
+            ' at ScanList(position + scans used - 1).
             If mblnScansLogged Then
                 logMessage = logMessage & "changed "
-                AddtoLog(logMessage & "by the Auto Adjust wizard to " & Format(scrScansUsed.Value, "") & " total scans, from " & Scans.ScanList(scrScanPosition.Value) & " to " & Scans.ScanList(scrScanPosition.Value + scrScansUsed.Value))
+                AddtoLog(logMessage & "by the Auto Adjust wizard to " & Format(scrScansUsed.Value, "") & " total scans, from " & Scans.ScanList(scrScanPosition.Value) & " to " & Scans.ScanList(scrScanPosition.Value + scrScansUsed.Value - 1))
             Else
                 logMessage = logMessage & "set "
-                AddtoLog(logMessage & "by the Auto Adjust wizard to " & Format(scrScansUsed.Value, "") & " total scans, from " & Scans.ScanList(scrScanPosition.Value) & " to " & Scans.ScanList(scrScanPosition.Value + scrScansUsed.Value))
+                AddtoLog(logMessage & "by the Auto Adjust wizard to " & Format(scrScansUsed.Value, "") & " total scans, from " & Scans.ScanList(scrScanPosition.Value) & " to " & Scans.ScanList(scrScanPosition.Value + scrScansUsed.Value - 1))
                 mblnScansLogged = True
             End If
             m.AutoAdjust = True
@@ -541,10 +542,10 @@ LeaveBox:
                 If DCDT.IsS20w Then
                     MsgBox("Since you have altered the solvent density, please re-confirm the data used " & _
                         "for converting to s(20,w) units in the following dialog box.", MsgBoxStyle.Information, WGNLLS1.TheProgram)
-                    ' Clearing and re-checking the first s(20,w) box forces its handler to run
-                    ' again. This prompts for the conversion data using the new value.
-                    chkConvertS20w(0).Checked = False
-                    chkConvertS20w(0).Checked = True
+                    ' The s(20,w) handler runs twice, whichever box was used: back to raw units,
+                    ' then the conversion again, which prompts for its data using the new value.
+                    chkConvertS20w_CheckStateChanged(chkConvertS20w(0), New EventArgs())
+                    chkConvertS20w_CheckStateChanged(chkConvertS20w(0), New EventArgs())
                 End If
             End If
         End If
@@ -573,8 +574,8 @@ LeaveBox:
                 If DCDT.IsS20w Then
                     MsgBox("Since you have altered the recorded sample temperature, please re-confirm the data used " & _
                         "for converting to s(20,w) units in the following dialog box.", MsgBoxStyle.Information, WGNLLS1.TheProgram)
-                    chkConvertS20w(0).Checked = False
-                    chkConvertS20w(0).Checked = True
+                    chkConvertS20w_CheckStateChanged(chkConvertS20w(0), New EventArgs())
+                    chkConvertS20w_CheckStateChanged(chkConvertS20w(0), New EventArgs())
                 End If
             End If
         End If
