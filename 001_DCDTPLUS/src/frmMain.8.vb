@@ -33,8 +33,117 @@ Partial Friend Class frmMain
 		End If
 	End Sub
 	
-	' Creates one row of guess controls: the issue "Pages 5 to 8 ..." fills it.
+	' Creates one row of guess controls (or moves the row that exists) to place row - firstRow of
+	' the column at left, and joins its handlers.
 	Private Sub LoadGuessRow(ByVal row As Integer, ByVal left As Integer, ByVal firstRow As Integer)
+		Dim Top As Integer = 45 + 28 * (row - firstRow)
+		If lblParameterName Is Nothing Then
+			ReDim lblParameterName(row)
+			ReDim txtParmGuess(row)
+			ReDim chkFitParm(row)
+		ElseIf row > UBound(lblParameterName) Then
+			ReDim Preserve lblParameterName(row)
+			ReDim Preserve txtParmGuess(row)
+			ReDim Preserve chkFitParm(row)
+		End If
+		If lblParameterName(row) Is Nothing Then
+			lblParameterName(row) = New System.Windows.Forms.Label
+			lblParameterName(row).TextAlign = ContentAlignment.TopRight
+			Panel7.Controls.Add(lblParameterName(row))
+			txtParmGuess(row) = New MyControls.FloatBox
+			txtParmGuess(row).TextAlign = HorizontalAlignment.Center
+			Panel7.Controls.Add(txtParmGuess(row))
+			AddHandler txtParmGuess(row).Leave, AddressOf txtParmGuess_Leave
+			chkFitParm(row) = New System.Windows.Forms.CheckBox
+			' The check box handler reads its row from Tag.
+			chkFitParm(row).Tag = Format(row)
+			Panel7.Controls.Add(chkFitParm(row))
+			AddHandler chkFitParm(row).CheckStateChanged, AddressOf chkFitParm_CheckStateChanged
+		End If
+		lblParameterName(row).SetBounds(4 + left, Top + 2, 134, 21)
+		txtParmGuess(row).SetBounds(142 + left, Top, 80, 21)
+		chkFitParm(row).SetBounds(252 + left, Top, 70, 21)
+		txtParmGuess(row).TabIndex = 2 * row
+		chkFitParm(row).TabIndex = 2 * row + 1
+	End Sub
+
+	''' <summary>
+	''' Shows the other page of guess rows: rows 0 to 2 * MaxGuessRows - 1 are page 1, as
+	''' ShowGuesses lays them out.
+	''' </summary>
+	Private Sub cmdPage2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdPage2.Click
+		Dim j As Integer, OnPage As Boolean
+		Dim MaxGuessRows As Short = Panel3.Height / 28 - 6
+		mblnGuessPage2 = Not mblnGuessPage2
+		For j = 0 To ShownParms - 1
+			OnPage = (j >= 2 * MaxGuessRows) = mblnGuessPage2
+			lblParameterName(j).Visible = OnPage
+			txtParmGuess(j).Visible = OnPage
+			chkFitParm(j).Visible = OnPage
+		Next j
+		If mblnGuessPage2 Then cmdPage2.Text = "Page &1" Else cmdPage2.Text = "Page &2"
+	End Sub
+
+	''' <summary>
+	''' Shows the other page of the fit monitor: rows 0 to 2 * MaxMonRows - 2 are page 1, as
+	''' ShowFitMon lays them out; the last row, the sum of squares, stays on both.
+	''' </summary>
+	Private Sub cmdFitMonPage2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdFitMonPage2.Click
+		Dim j As Integer, OnPage As Boolean
+		Dim MaxMonRows As Short = Me.tabFitMon.DisplayRectangle.Height / 28 - 3
+		Dim ShowPage2 As Boolean = lblParmName(0).Visible
+		For j = 0 To Fit.NParms - 1
+			OnPage = (j >= 2 * MaxMonRows - 1) = ShowPage2
+			lblParmName(j).Visible = OnPage
+			txtCurValue(j).Visible = OnPage
+			txtPrevValue(j).Visible = OnPage
+		Next j
+		If ShowPage2 Then cmdFitMonPage2.Text = "Page &1" Else cmdFitMonPage2.Text = "Page &2"
+	End Sub
+
+	Private Sub cmdSetBounds_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSetBounds.Click
+		Fit.WasAborted = False
+		Call Fit.GetBounds()
+	End Sub
+
+	''' <summary>
+	''' One iteration of the fit that cmdFit runs to the end; the one that converges finishes it.
+	''' </summary>
+	Private Sub cmdNextIter_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdNextIter.Click
+		If Fit.Iterations = 0 Then
+			Call AddtoLog("Fit started, one iteration at a time...")
+			Fit.InitFitVariables()
+		End If
+		Fit.ShowIterations = -1
+		Fit.WasAborted = False
+		Fit.FitCompleted = False
+		Fit.ConfidenceIntervalsComputed = False
+		Call Iterate(Me)
+		If Fit.WasAborted Then
+			Fit.WasAborted = False
+			Call AddtoLog("Fit not successfully completed.")
+		ElseIf Fit.Converged Then
+			Call FinishFit(Me)
+			Call AddReporttoLog(False)
+		End If
+		IsDirty = True
+		Call CheckSequenceStatus()
+	End Sub
+
+	''' <summary>
+	''' The fitting function at the current values (Simulate asks whether it replaces the data);
+	''' Next then goes on to the graphs.
+	''' </summary>
+	Private Sub cmdSimulate_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSimulate.Click
+		Fit.WasAborted = False
+		Call Fit.Simulate()
+		Fit.IsSimulation = True
+		Fit.FunctionComputed = True
+		Call AddtoLog("Simulated the fitting function from the current parameter values.")
+		Call ShowFitMon()
+		Call GraphSpecies(False, False, True, graFitOverlay)
+		IsDirty = True
+		Call CheckSequenceStatus()
 	End Sub
 	
 	Public Sub ShowMaxMW()
@@ -99,9 +208,9 @@ Partial Friend Class frmMain
 				RemoveHandler chkFitParm(j).CheckStateChanged, AddressOf chkFitParm_CheckStateChanged
 				chkFitParm(j).Dispose()
 			Next 
-			ReDim lblParameterName(mintParmCount - 1)
-			ReDim txtParmGuess(mintParmCount - 1)
-			ReDim chkFitParm(mintParmCount - 1)
+			ReDim Preserve lblParameterName(ShownParms - 1)
+			ReDim Preserve txtParmGuess(ShownParms - 1)
+			ReDim Preserve chkFitParm(ShownParms - 1)
 			mintParmCount = ShownParms
 		End If
 		
@@ -266,7 +375,7 @@ Partial Friend Class frmMain
 						txtParmGuess(j).BackColor = System.Drawing.SystemColors.Window
 				End Select
 			Next 
-			' Rows past LastIndex sit on the second page; only their labels, check states and tab
+			' Rows past LastIndex sit on the second page; their labels, values, check states and tab
 			' order are set here.
 			If RowNumber Then
 				For j = LastIndex + 1 To ShownParms - 1
@@ -279,6 +388,9 @@ Partial Friend Class frmMain
 						lblParameterName(j).Text = lblParameterName(j).Text & "  (" & .ParmUnits(ShownParmsMap(j)) & ")"
 					End If
 					txtParmGuess(j).Tag = Format(ShownParmsMap(j))
+					txtParmGuess(j).FormatString = StripForm(.ParmFormats(ShownParmsMap(j)))
+					txtParmGuess(j).FormatWithString = True
+					txtParmGuess(j).Value = IntToExt(Fit.Parms(ShownParmsMap(j)), ShownParmsMap(j))
 					Select Case Fit.ParmsFitted(ShownParmsMap(j))
 						Case -3
 							chkFitParm(j).CheckState = System.Windows.Forms.CheckState.Indeterminate
@@ -312,7 +424,9 @@ Partial Friend Class frmMain
 				cmdPage2.Visible = True
 				cmdPage2.Enabled = True
 			End If
-			mblnGuessPage2 = False
+			' Page 1 is shown first.
+			mblnGuessPage2 = True
+			cmdPage2_Click(cmdPage2, EventArgs.Empty)
 		End With
 		
 		i.Dispose()
@@ -494,7 +608,7 @@ Partial Friend Class frmMain
                 Next
             End If
         End If
-        txtCurValue(Fit.NParms).BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000E)
+        txtCurValue(Fit.NParms).BackColor = System.Drawing.SystemColors.HighlightText
         If Not Fit.FitCompleted Then
             lblIterNum.Text = "0"
             lblAlpha.Text = "1.0000"
@@ -507,7 +621,7 @@ Partial Friend Class frmMain
             lblParmName(i).Text = Fit.ParmLabels(j)
             txtCurValue(i).Text = Format(IntToExt(Fit.Parms(j), j), Fit.ParmFormats(j))
             txtPrevValue(i).Text = ""
-            txtCurValue(i).BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000E)
+            txtCurValue(i).BackColor = System.Drawing.SystemColors.HighlightText
         Next i
 
         ' With a second page, the sum-of-squares row goes at the foot of the right column.
