@@ -69,7 +69,14 @@ Partial Module DCDTModule
 
     End Sub
     Public Sub ShowConstraints()
-        Exit Sub
+        ' The constraints in force, one line each, as AddConstraintText words them.
+        Dim table(gfitCurrentFit.NumMConstraints + gfitCurrentFit.NumSConstraints - 1, 1) As String
+        Dim T As String = ""
+        AddConstraintText(table, 0)
+        For i As Integer = 0 To UBound(table, 1)
+            If table(i, 0) <> "" Then T &= table(i, 0) & ":  " & table(i, 1) & vbCrLf
+        Next
+        MsgBox(T, MsgBoxStyle.Information, TheProgram & " - Constraints in force")
     End Sub
     Public Sub Simulate1()
         'Simulates G(s) list from model

@@ -95,8 +95,58 @@ Module WGNLLS1
     ''' limit, +1 at the upper limit and 0 inside. ParameterUnbounded is True if any parameter was
     ''' clamped in this call. BoundFlags is indexed by active n, and Parms through ParmsMap(n).
     ''' </summary>
-    ' Fills page 9 from the fit: the issue "Pages 9 and 10 ..." fills it.
+    ' Fills page 9 from the fit: the parameter grids, the fit statistics, the correlation warning
+    ' and the buttons that act on the fit.
     Public Sub ReportFit(ByVal frm As frmMain)
+        Dim numhigh, numhigh2 As Integer
+        With frm.Fit
+            ShowTable(frm.dgParmsFitted, .ParameterTable(True))
+            ShowTable(frm.dgParmsFixed, .ParameterTable(False))
+            frm.lblSSQ.Text = Format(.SSQ * .YScaleFactor * .YScaleFactor, "0.0###E-0")
+            frm.lblRMS.Text = Format(.RMS * .YScaleFactor, "0.0###E-0")
+            frm.lblDegFreedom.Text = Format(.GetNDF(), "")
+            ' The reduced chi squared is shown for weighted fits only.
+            frm.lblReducedChiSq.Text = Format(.SSQ / .GetNDF(), "0.0###E-0")
+            frm.lblReducedChiSq.Visible = (.IsWeighted <> 0)
+            frm._lblResults1_3.Visible = (.IsWeighted <> 0)
+            .CheckCorrelations(numhigh, numhigh2)
+            ' The leading spaces leave room for the caution symbol.
+            frm.lblCorrelationMessage.Text = "     " & .CorrelationWarning(numhigh, numhigh2)
+            frm.lblCorrelationMessage.Visible = (numhigh + numhigh2 > 0)
+            frm.cmdViewCorr.Enabled = True
+            frm.cmdPrintReport.Enabled = True
+            frm.cmdSendReportToClipboard.Enabled = True
+            frm.cmdShowConstraint.Visible = (.DoConstraints <> GofSFit.ConstraintsEnum.IS_NONE)
+            frm.cmdShowConstraint.Enabled = frm.cmdShowConstraint.Visible
+        End With
+    End Sub
+
+    ' Shows table (its first row the column headers) in grid, the columns sharing the grid's width.
+    Private Sub ShowTable(ByVal grid As DataGrid, ByVal table As String(,))
+        Dim dt As New System.Data.DataTable(grid.Name)
+        Dim style As New DataGridTableStyle
+        Dim column As DataGridTextBoxColumn
+        Dim row(UBound(table, 2)) As Object
+        Dim i, j As Integer
+        style.MappingName = dt.TableName
+        style.RowHeadersVisible = False
+        For j = 0 To UBound(table, 2)
+            dt.Columns.Add(table(0, j))
+            column = New DataGridTextBoxColumn
+            column.MappingName = table(0, j)
+            column.HeaderText = table(0, j)
+            column.Width = (grid.ClientSize.Width - 4) \ (UBound(table, 2) + 1)
+            style.GridColumnStyles.Add(column)
+        Next
+        For i = 1 To UBound(table, 1)
+            For j = 0 To UBound(table, 2)
+                row(j) = table(i, j)
+            Next
+            dt.Rows.Add(row)
+        Next
+        grid.TableStyles.Clear()
+        grid.TableStyles.Add(style)
+        grid.DataSource = dt
     End Sub
 
     Public Sub CheckBounds(ByVal frm As frmMain)

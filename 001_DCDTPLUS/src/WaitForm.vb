@@ -21,11 +21,34 @@ Partial Friend Class WaitForm
     End Property
 #End Region
 
-    ' Set by the caller before ShowDialog; the computation that runs when shown is the issue
-    ' "Pages 9 and 10 ...".
+    ' Set by the caller before ShowDialog; once shown, the form runs the confidence computation
+    ' the user chose (CallingForm.Fit.ConfidenceSearchType) and closes.
     Public CallingForm As frmMain
     Public DoSigmaCalc As Boolean
     Public MonteNoiseToAdd As Single
+
+    Private Sub WaitForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+        Me.Refresh()
+        With CallingForm.Fit
+            Select Case .ConfidenceSearchType
+                Case WNLLSQClass.ConfidenceSearchEnum.BootstrapSigma, WNLLSQClass.ConfidenceSearchEnum.BootstrapSearch
+                    ' The improved method integrates g(s*) from point to point, so its data keep
+                    ' their s values and the residuals are resampled instead.
+                    If .ImprovedMethod Then
+                        BootStrapResiduals(.BootstrapRounds, DoSigmaCalc, CallingForm, Me)
+                    Else
+                        BootStrap(.BootstrapRounds, DoSigmaCalc, CallingForm, Me)
+                    End If
+                Case WNLLSQClass.ConfidenceSearchEnum.MonteCarloSigma, WNLLSQClass.ConfidenceSearchEnum.MonteCarloSearch
+                    MonteCarlo(.MonteCarloRounds, DoSigmaCalc, MonteNoiseToAdd, CallingForm, Me)
+                Case WNLLSQClass.ConfidenceSearchEnum.VectorOnly
+                    ComputeConfidenceIntervals(CallingForm, Me)
+                Case Else
+                    ComputeConfidence2(CallingForm, Me)
+            End Select
+        End With
+        Me.Close()
+    End Sub
 
     Public Sub New()
         MyBase.New()

@@ -337,6 +337,18 @@ Partial Friend Class frmMain
         form1.ShowDialog()
         form1.Dispose()
     End Sub
+
+    Private Sub cmdViewCorr_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdViewCorr.Click
+        Fit.ShowCorrelations(Me)
+    End Sub
+
+    Private Sub cmdShowConstraint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdShowConstraint.Click
+        ShowConstraints()
+    End Sub
+
+    Private Sub cmdPrintGraph_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdPrintGraph.Click
+        graVarious.PeFunction.Dialog.Print(True, 0, 0)
+    End Sub
     Private Sub spnSegments_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles spnSegments.ValueChanged
         ' Changes the numbers of sections in the dc/dt distribution
         If IsInitializing Then Exit Sub

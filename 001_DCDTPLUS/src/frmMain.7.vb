@@ -762,11 +762,9 @@ Partial Friend Class frmMain
                 'Redraw any residuals or overlays, so they will be in the same proportion
                 ActivatePanel(tb)
 
-                ' Each grid must have at least two child controls.
-                dgParmsFitted.Controls(0).Enabled = True
-                dgParmsFitted.Controls(1).Enabled = True
-                dgParmsFixed.Controls(0).Enabled = True
-                dgParmsFixed.Controls(1).Enabled = True
+                ' The grids' child controls are their scroll bars (Mono keeps them out of Controls).
+                For Each c As Control In dgParmsFitted.Controls : c.Enabled = True : Next
+                For Each c As Control In dgParmsFixed.Controls : c.Enabled = True : Next
                 cmdNext.Focus()
 
             Case 10
