@@ -64,9 +64,7 @@ Public Class GofSFit
     Public Sub PrintReport(ByVal IsReport As Boolean, ByVal WithHeading As Boolean, ByVal rtb As MyControls.MyRichTextBox)
         Dim numhigh, numhigh2 As Integer
         If IsReport Then
-            rtb.AppendRTFCodes("\b " & TheProgram & " " & TheProgramVersion & " fit report\b0\par")
-            rtb.AppendTextLine(gfrmCurrentfrmMain.Text & ", " & Format(Now, "g"))
-            rtb.AppendTextLine("")
+            rtb.AppendRTFCodes("\b " & TheProgram & " " & TheProgramVersion & " fit report, " & gfrmCurrentfrmMain.Text & ", " & Format(Now, "g") & "\b0\par\par")
         End If
         If WithHeading Then PrintHeading(rtb)
         rtb.AppendRTFCodes("\b Fitted parameters:\b0\par\par")
