@@ -383,10 +383,10 @@ Partial Friend Class frmMain
                     chkUseTrueMean.CheckState = System.Windows.Forms.CheckState.Unchecked
                 End If
 
-                ' Auto delta-s, or a resolution still at 0, takes the recommended value before
-                ' dc/dt is computed. The calculation runs only if it is still pending.
-                If (chkAutoDeltaS.Checked Or gdcCurrentDCDT.SResolution = 0) Then gdcCurrentDCDT.SResolution = DCDTModule.DeltaSRecommended()
+                ' The calculation runs only if it is still pending. Auto delta-s, or a resolution
+                ' still at 0, then takes the value recommended from the dc/dt curves.
                 If Not DCDT.DCDTComputed Then DCDT.CalcDCDT()
+                If (chkAutoDeltaS.Checked Or gdcCurrentDCDT.SResolution = 0) Then gdcCurrentDCDT.SResolution = DCDTModule.DeltaSRecommended()
                 SetWindowText()
                 ActivatePanel(tb)
                 ' Fix the graph
@@ -762,11 +762,9 @@ Partial Friend Class frmMain
                 'Redraw any residuals or overlays, so they will be in the same proportion
                 ActivatePanel(tb)
 
-                ' Each grid must have at least two child controls.
-                dgParmsFitted.Controls(0).Enabled = True
-                dgParmsFitted.Controls(1).Enabled = True
-                dgParmsFixed.Controls(0).Enabled = True
-                dgParmsFixed.Controls(1).Enabled = True
+                ' The grids' child controls are their scroll bars (Mono keeps them out of Controls).
+                For Each ctl As Control In dgParmsFitted.Controls : ctl.Enabled = True : Next
+                For Each ctl As Control In dgParmsFixed.Controls : ctl.Enabled = True : Next
                 cmdNext.Focus()
 
             Case 10
