@@ -820,10 +820,8 @@ erhand2:
         Array.Copy(Me.SetMap, sourcearr, Me.SetMap.Length)
         MatInv.ArrayClone(sourcearr, outarr)
         nscan.SetMap = CType(outarr, Short())
-        sourcearr = Array.CreateInstance(GetType(Short), Me.SetMapInverse.Length)
-        Array.Copy(Me.SetMapInverse, sourcearr, Me.SetMapInverse.Length)
-        MatInv.ArrayClone(sourcearr, outarr)
-        nscan.SetMapInverse = CType(outarr, Short())
+        ' Only graphs of shifted scans make SetMapInverse, so it may be Nothing.
+        MatInv.ArrayClone(Me.SetMapInverse, nscan.SetMapInverse)
 
 
         nscan.MaxScans = Me.MaxScans
