@@ -828,10 +828,8 @@ erhand2:
         nscan.MatchMethod = Me.MatchMethod
         nscan.FringeShiftMethod = Me.FringeShiftMethod
 
-        sourcearr = Array.CreateInstance(GetType(Integer), Me.DespikedPoints.Length)
-        Array.Copy(Me.DespikedPoints, sourcearr, Me.DespikedPoints.Length)
-        MatInv.ArrayClone(sourcearr, outarr)
-        nscan.DespikedPoints = CType(outarr, Integer())
+        ' The despiked arrays exist only after despiking, which a restored analysis has not done.
+        MatInv.ArrayClone(Me.DespikedPoints, nscan.DespikedPoints)
         sourcearr = Array.CreateInstance(GetType(Integer), Me.ElapsedTime.Length)
         Array.Copy(Me.ElapsedTime, sourcearr, Me.ElapsedTime.Length)
         MatInv.ArrayClone(sourcearr, outarr)
@@ -854,14 +852,8 @@ erhand2:
         Array.Copy(Me.RawY, sourcearr, Me.RawY.GetLength(0) * Me.RawY.GetLength(1))
         MatInv.ArrayClone(sourcearr, outarr)
         nscan.RawY = CType(outarr, Single(,))
-        sourcearr = Array.CreateInstance(GetType(Single), Me.DespikedX.GetLength(0), Me.DespikedX.GetLength(1))
-        Array.Copy(Me.DespikedX, sourcearr, Me.DespikedX.GetLength(0) * Me.DespikedX.GetLength(1))
-        MatInv.ArrayClone(sourcearr, outarr)
-        nscan.DespikedX = CType(outarr, Single(,))
-        sourcearr = Array.CreateInstance(GetType(Single), Me.DespikedY.GetLength(0), Me.DespikedY.GetLength(1))
-        Array.Copy(Me.DespikedY, sourcearr, Me.DespikedY.GetLength(0) * Me.DespikedY.GetLength(1))
-        MatInv.ArrayClone(sourcearr, outarr)
-        nscan.DespikedY = CType(outarr, Single(,))
+        MatInv.ArrayClone(Me.DespikedX, nscan.DespikedX)
+        MatInv.ArrayClone(Me.DespikedY, nscan.DespikedY)
 
         nscan.CellBase = Me.CellBase
         nscan.MeniscusWidth = Me.MeniscusWidth

@@ -95,8 +95,8 @@ Friend Class frmAnalMenu
     End Sub
 
     ''' <summary>
-    ''' The items that act on the current analysis. Enabling leaves Save and the data items to
-    ''' CheckMenuStatus.
+    ''' The items that act on the current analysis. Enabling leaves Save, the data items and the
+    ''' overlay to CheckMenuStatus.
     ''' </summary>
     Private Sub EnableAnalysisMenus(ByVal Enable As Boolean)
         Dim Item As ToolStripItem
@@ -104,6 +104,8 @@ Friend Class frmAnalMenu
             Item.Enabled = Enable
         Next
         If Not Enable Then
+            mnuShowOverlay.Enabled = False
+            mnuViewOverlay.Enabled = False
             mnuDoFitSave.Enabled = False
             mnuDoFitSaveAs.Enabled = False
             SaveToolStripButton.Enabled = False
@@ -380,6 +382,8 @@ Friend Class frmAnalMenu
         If gfrmOverlay Is Nothing Then
             gfrmOverlay = New Comp_graph
             gfrmOverlay.MdiParent = Me
+            ' Enables its Graph all button, which it clicks when it is shown.
+            gfrmCurrentfrmMain.CheckOverlayStatus()
             gfrmOverlay.Show()
         Else
             gfrmOverlay.Activate()

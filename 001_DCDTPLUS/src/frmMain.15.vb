@@ -329,7 +329,8 @@ Partial Friend Class frmMain
     End Sub
     Private Sub mnuFileSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuFileSave.Click
         'code the same as clicking the save button on the frmFitWindow fit mode window
-        gfrmMainForm.mnuDoFitSave.PerformClick()
+        ' Save is offered only for an analysis saved before; a new one is saved through Save As.
+        If gfrmMainForm.mnuDoFitSave.Enabled Then gfrmMainForm.mnuDoFitSave.PerformClick() Else gfrmMainForm.mnuDoFitSaveAs.PerformClick()
     End Sub
 
     Private Sub cmdGraphBootstrap_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdGraphBootstrap.Click
