@@ -52,13 +52,27 @@ Friend Module MainWindowHelpers
         Next
         gfrmMainForm.mnuFileCloseAll.PerformClick()
     End Sub
+
+    ''' <summary>
+    ''' Runs body on the UI thread and then closes every analysis window unsaved, so that no
+    ''' later close asks about unsaved work, also after a failed assertion.
+    ''' </summary>
+    Friend Sub OnUiThenCloseAll(ByVal body As Action)
+        OnUi(Sub()
+                 Try
+                     body()
+                 Finally
+                     CloseAllQuietly()
+                 End Try
+             End Sub)
+    End Sub
 End Module
 
 Public Class MainWindowTests
 
     <Fact>
     Public Sub FileNewGivesAnAnalysisWhoseTreeNodeAndWindowEntryAgree()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  ProgramFixture.NewAnalysis()
                  Dim count As Integer = gfrmMainForm.frmFormMainArray.Length
                  gfrmMainForm.mnuFileNew.PerformClick()
@@ -79,7 +93,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub ClosingAnAnalysisRemovesItsNodeAndWindowEntry()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  ProgramFixture.NewAnalysis()
                  gfrmMainForm.mnuFileNew.PerformClick()
                  Dim frm As frmMain = gfrmMainForm.frmFormMainArray(0)
@@ -99,7 +113,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub AClickOnAStepOfTheTreeOpensThatPage()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  Dim frm As frmMain = FittedRun1()
                  gfrmMainForm.trvAnalTree.SelectedNode = frm.TreeRoot.Nodes(0).Nodes(1)
                  Assert.Equal(1, frm.CurrentStep)
@@ -109,14 +123,12 @@ Public Class MainWindowTests
                  gfrmMainForm.trvAnalTree.SelectedNode = frm.TreeRoot.Nodes(1).Nodes(4)
                  Assert.Equal(5, frm.CurrentStep)
                  Assert.Same(frm.TreeRoot.Nodes(1).Nodes(0), gfrmMainForm.trvAnalTree.SelectedNode)
-                 frm.IsDirty = False
-                 frm.Close()
              End Sub)
     End Sub
 
     <Fact>
     Public Sub SaveWritesAnAnalysisSavedBeforeAndShowsItsFile()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  Dim frm As frmMain = FittedRun1()
                  Assert.False(gfrmMainForm.mnuDoFitSave.Enabled)
                  Assert.True(gfrmMainForm.mnuDoFitSaveAs.Enabled)
@@ -139,13 +151,12 @@ Public Class MainWindowTests
                  gfrmMainForm.SaveToolStripButton.PerformClick()
                  Assert.True(IO.File.Exists(file))
                  Assert.False(frm.IsDirty)
-                 frm.Close()
              End Sub)
     End Sub
 
     <Fact>
     Public Sub SaveAsAsksForTheFile()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  Dim frm As frmMain = FittedRun1()
                  Dim file As String = TempFile("saveas.SVED")
                  AnswerNextDialog(Sub(d) ChooseSaveFile(d, file))
@@ -154,26 +165,24 @@ Public Class MainWindowTests
                  Assert.True(frm.Fit.WasSaved)
                  Assert.False(frm.IsDirty)
                  Assert.Equal(file, frm.TreeRoot.Text)
-                 frm.Close()
              End Sub)
     End Sub
 
     <Fact>
     Public Sub SaveThisAnalysisAsksForTheFileOfANewAnalysis()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  Dim frm As frmMain = FittedRun1()
                  Dim file As String = TempFile("savethis.SVED")
                  AnswerNextDialog(Sub(d) ChooseSaveFile(d, file))
                  frm.mnuFileSave.PerformClick()
                  Assert.True(IO.File.Exists(file))
                  Assert.False(frm.IsDirty)
-                 frm.Close()
              End Sub)
     End Sub
 
     <Fact>
     Public Sub OpenBringsBackPageScansAndFit()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  Dim frm As frmMain = FittedRun1()
                  Dim file As String = TempFile("open.SVED")
                  frm.Fit.SaveFit1(file)
@@ -188,13 +197,12 @@ Public Class MainWindowTests
                  Assert.Equal(file, opened.TreeRoot.Text)
                  Assert.False(opened.IsDirty)
                  Assert.False(gfrmMainForm.mnuDoFitSave.Enabled)
-                 opened.Close()
              End Sub)
     End Sub
 
     <Fact>
     Public Sub ASavedAnalysisRestoresToTheSameValues()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  Dim frm As frmMain = FittedRun1()
                  Dim file As String = TempFile("roundtrip.SVED")
                  frm.Fit.SaveFit1(file)
@@ -214,15 +222,12 @@ Public Class MainWindowTests
                  Assert.Equal(frm.DCDT.GofS, restored.DCDT.GofS)
                  Assert.Equal(frm.DCDT.DCDTAverage, restored.DCDT.DCDTAverage)
                  Assert.Equal(file, restored.Fit.SavedFileName)
-                 frm.IsDirty = False
-                 frm.Close()
-                 restored.Close()
              End Sub)
     End Sub
 
     <Fact>
     Public Sub ARecentFileOpensAndAMissingOneIsDropped()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  Dim frm As frmMain = FittedRun1()
                  Dim file As String = TempFile("recent.SVED")
                  frm.Fit.SaveFit1(file)
@@ -249,7 +254,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub CloneOpensACopyThatIsNotSaved()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  Dim frm As frmMain = FittedRun1()
                  frm.Fit.SaveFit1(TempFile("clone.SVED"))
                  gfrmMainForm.mnuClone.PerformClick()
@@ -263,15 +268,12 @@ Public Class MainWindowTests
                  Assert.Equal(frm.CurrentStep, clone.CurrentStep)
                  Assert.True(clone.IsDirty)
                  Assert.False(clone.Fit.WasSaved)
-                 clone.IsDirty = False
-                 clone.Close()
-                 frm.Close()
              End Sub)
     End Sub
 
     <Fact>
     Public Sub ARestoredAnalysisClones()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  Dim frm As frmMain = FittedRun1()
                  Dim file As String = TempFile("restoredclone.SVED")
                  frm.Fit.SaveFit1(file)
@@ -282,9 +284,6 @@ Public Class MainWindowTests
                  Dim clone As frmMain = gfrmMainForm.frmFormMainArray(0)
                  Assert.NotSame(opened, clone)
                  Assert.Equal(opened.Fit.Parms, clone.Fit.Parms)
-                 clone.IsDirty = False
-                 clone.Close()
-                 opened.Close()
              End Sub)
     End Sub
 
@@ -303,7 +302,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub CloseAllWithUnsavedWorkAsksOnceForAll()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  ' No to all: closed, nothing saved.
                  Dim frms() As frmMain = TwoUnsavedAnalyses()
                  Dim asked As String = Nothing
@@ -331,7 +330,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub CloseAllAskingAboutEachAsksForEach()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  Dim frms() As frmMain = TwoUnsavedAnalyses()
                  Dim questions As Integer
                  ' Ask about each, then No for the first, Cancel for the second.
@@ -350,13 +349,12 @@ Public Class MainWindowTests
                  Assert.Equal(2, questions)
                  Assert.Single(gfrmMainForm.frmFormMainArray)
                  Assert.Same(frms(0), gfrmMainForm.frmFormMainArray(0))
-                 CloseAllQuietly()
              End Sub)
     End Sub
 
     <Fact>
     Public Sub CopyDataPutsTheTableOnTheClipboard()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  Dim frm As frmMain = FittedRun1()
                  Clipboard.Clear()
                  gfrmMainForm.mnuCopyGofs.PerformClick()
@@ -365,14 +363,12 @@ Public Class MainWindowTests
                  Assert.Equal(3, lines(0).Split(vbTab).Length)
                  gfrmMainForm.mnuCopyFitFunction.PerformClick()
                  Assert.Equal(frm.Fit.X.GetLength(0), Clipboard.GetText().Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Length)
-                 frm.IsDirty = False
-                 frm.Close()
              End Sub)
     End Sub
 
     <Fact>
     Public Sub WriteDataWritesGofSOnTheExpectedGrid()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  Dim frm As frmMain = FittedRun1()
                  Dim file As String = TempFile("g_of_s.DAT")
                  AnswerNextDialog(Sub(d) ChooseSaveFile(d, file))
@@ -390,14 +386,12 @@ Public Class MainWindowTests
                      ' Within the noise: the expected table's error column.
                      Assert.InRange(Math.Abs(written(i)(1) - expected(i)(1)), 0, expected(i)(2))
                  Next
-                 frm.IsDirty = False
-                 frm.Close()
              End Sub)
     End Sub
 
     <Fact>
     Public Sub TheOverlayShowsEveryAnalysisWithGofS()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  CloseAllQuietly()
                  Dim frm As frmMain = FittedRun1()
                  gfrmMainForm.mnuClone.PerformClick()
@@ -411,13 +405,12 @@ Public Class MainWindowTests
                  gfrmMainForm.mnuViewOverlay.PerformClick()
                  Assert.Null(gfrmOverlay)
                  Assert.False(gfrmMainForm.mnuViewOverlay.Checked)
-                 CloseAllQuietly()
              End Sub)
     End Sub
 
     <Fact>
     Public Sub TheMassCalculatorStartsFromTheFittedSpecies()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  Dim frm As frmMain = FittedRun1()
                  Dim mass As String = Nothing
                  AnswerNextDialog(Sub(d)
@@ -426,14 +419,12 @@ Public Class MainWindowTests
                                   End Sub)
                  gfrmMainForm.mnuMWCalc.PerformClick()
                  Assert.InRange(Val(mass), 67.0, 70.0)
-                 frm.IsDirty = False
-                 frm.Close()
              End Sub)
     End Sub
 
     <Fact>
     Public Sub SaveFitDefaultsStoresTheFitSettings()
-        OnUi(Sub()
+        OnUiThenCloseAll(Sub()
                  Dim frm As frmMain = ProgramFixture.NewAnalysis()
                  Dim iterations As String = Trim(Str(frm.Fit.MaxIterations))
                  AnswerNextDialog(Sub(d)
