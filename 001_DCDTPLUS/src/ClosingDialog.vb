@@ -24,10 +24,10 @@ Public Class ClosingDialog
     End Sub
 
     ''' <summary>
-    ''' Runs on every activation and replaces the designer text, so DirtyCount must be set before
-    ''' the dialog is shown.
+    ''' Runs when the dialog loads (Mono may not activate it) and on every activation, and replaces
+    ''' the designer text, so DirtyCount must be set before the dialog is shown.
     ''' </summary>
-    Private Sub ClosingDialog_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub ClosingDialog_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load, Me.Activated
         Me.Label1.Text = "Do you want to save the " & Format(Me.DirtyCount) & " modified analyses before closing them?"
     End Sub
 End Class

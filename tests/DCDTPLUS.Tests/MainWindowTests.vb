@@ -307,11 +307,11 @@ Public Class MainWindowTests
                  Dim frms() As frmMain = TwoUnsavedAnalyses()
                  Dim asked As String = Nothing
                  AnswerNextDialog(Sub(d)
-                                      asked = d.Text
+                                      asked = CType(d, ClosingDialog).Label1.Text
                                       ClickButton(d, "No to All")
                                   End Sub)
                  gfrmMainForm.mnuFileCloseAll.PerformClick()
-                 Assert.Equal("Un-saved analyses will be lost!", asked)
+                 Assert.Equal("Do you want to save the 2 modified analyses before closing them?", asked)
                  Assert.Empty(gfrmMainForm.frmFormMainArray)
                  Assert.True(frms(0).IsDirty And frms(1).IsDirty)
                  ' Cancel: all stay open.
