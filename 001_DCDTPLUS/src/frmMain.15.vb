@@ -329,13 +329,26 @@ Partial Friend Class frmMain
     End Sub
     Private Sub mnuFileSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuFileSave.Click
         'code the same as clicking the save button on the frmFitWindow fit mode window
-        gfrmMainForm.mnuDoFitSave.PerformClick()
+        ' Save is offered only for an analysis saved before; a new one is saved through Save As.
+        If gfrmMainForm.mnuDoFitSave.Enabled Then gfrmMainForm.mnuDoFitSave.PerformClick() Else gfrmMainForm.mnuDoFitSaveAs.PerformClick()
     End Sub
 
     Private Sub cmdGraphBootstrap_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdGraphBootstrap.Click
         Dim form1 As New BootStrapGraphDialog
         form1.ShowDialog()
         form1.Dispose()
+    End Sub
+
+    Private Sub cmdViewCorr_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdViewCorr.Click
+        Fit.ShowCorrelations(Me)
+    End Sub
+
+    Private Sub cmdShowConstraint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdShowConstraint.Click
+        ShowConstraints()
+    End Sub
+
+    Private Sub cmdPrintGraph_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdPrintGraph.Click
+        graVarious.PeFunction.Dialog.Print(True, 0, 0)
     End Sub
     Private Sub spnSegments_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles spnSegments.ValueChanged
         ' Changes the numbers of sections in the dc/dt distribution

@@ -383,8 +383,8 @@ Partial Friend Class frmMain
                     chkUseTrueMean.CheckState = System.Windows.Forms.CheckState.Unchecked
                 End If
 
-                ' dc/dt is computed if still pending; auto delta-s, or a resolution still at 0,
-                ' then takes the recommended value, which is read from the dc/dt.
+                ' The calculation runs only if it is still pending. Auto delta-s, or a resolution
+                ' still at 0, then takes the value recommended from the dc/dt s* range.
                 If Not DCDT.DCDTComputed Then DCDT.CalcDCDT()
                 If (chkAutoDeltaS.Checked Or gdcCurrentDCDT.SResolution = 0) Then gdcCurrentDCDT.SResolution = DCDTModule.DeltaSRecommended()
                 SetWindowText()
@@ -762,11 +762,9 @@ Partial Friend Class frmMain
                 'Redraw any residuals or overlays, so they will be in the same proportion
                 ActivatePanel(tb)
 
-                ' Each grid must have at least two child controls.
-                dgParmsFitted.Controls(0).Enabled = True
-                dgParmsFitted.Controls(1).Enabled = True
-                dgParmsFixed.Controls(0).Enabled = True
-                dgParmsFixed.Controls(1).Enabled = True
+                ' The grids' child controls are their scroll bars (Mono keeps them out of Controls).
+                For Each c As Control In dgParmsFitted.Controls : c.Enabled = True : Next
+                For Each c As Control In dgParmsFixed.Controls : c.Enabled = True : Next
                 cmdNext.Focus()
 
             Case 10
