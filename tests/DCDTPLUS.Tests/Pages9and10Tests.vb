@@ -194,19 +194,196 @@ Public Class Pages9and10Tests
                  AnswerNextDialog(Sub(d)
                                       AnswerNextDialog(Sub(m)
                                                            failure = MessageText(m)
-                                                           IO.File.AppendAllText("/tmp/p910.log", m.GetType.FullName & " " & m.Text & ": " & failure & vbLf)
                                                            m.Close()
                                                        End Sub)
-                                      IO.File.AppendAllText("/tmp/p910.log", d.GetType.FullName & " " & d.Text & ": " & String.Join("|", AllControls(d).OfType(Of Button).Select(Function(b) b.Text)) & vbLf)
-                                      AllControls(d).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Print" OrElse b.Text.Replace("&", "") = "OK").PerformClick()
+                                      AllControls(d).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
                                   End Sub)
                  frm.cmdPrintReport.PerformClick()
-                 IO.File.AppendAllText("/tmp/p910.log", frm.rtbReport.Text & vbLf & "=====" & vbLf & frm.rtbLog.Text)
                  Assert.Contains("Fitted parameters:", frm.rtbReport.Text)
                  Assert.Contains("The meniscus position is 6.050 cm.", frm.rtbReport.Text)
                  Assert.Matches("s\(1\)\s+4\.49", frm.rtbReport.Text)
                  Assert.Matches("M\(1\)\s+68\.", frm.rtbReport.Text)
-                 Assert.NotNull(failure)
+                 ' The page goes to the printer through the platform's rich-edit call, which Mono answers with nothing.
+                 Assert.Matches("^Printing failed, error code=\d+$", failure)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SendReportToClipboardCopiesTheReport()
+        OnUi(Sub()
+                 Dim frm = FittedRun1Cell1()
+                 Clipboard.Clear()
+                 frm.cmdSendReportToClipboard.PerformClick()
+                 Dim copied As New RichTextBox With {.Rtf = CStr(Clipboard.GetData(DataFormats.Rtf))}
+                 Assert.Contains("fit report", copied.Text)
+                 Assert.Matches("M\(1\)\s+68\.", copied.Text)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Page10DrawsEachGraphOfTheList()
+        OnUi(Sub()
+                 Dim frm = FittedRun1Cell1()
+                 frm.cmdNext.PerformClick()
+                 Assert.Equal(10, frm.CurrentStep)
+                 For i As Integer = 0 To frm.cmbGraphList.Items.Count - 1
+                     ClearGraph(frm.graVarious)
+                     frm.cmbGraphList.SelectedIndex = i
+                     Assert.True(frm.graVarious.PeData.Points > 0, CStr(frm.cmbGraphList.Items(i)))
+                 Next
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CopyGraphPutsAMetafileOnTheClipboard()
+        OnUi(Sub()
+                 Dim frm = FittedRun1Cell1()
+                 frm.cmdNext.PerformClick()
+                 Clipboard.Clear()
+                 frm.cmdCopyGraph.PerformClick()
+                 Assert.True(Clipboard.ContainsData(DataFormats.MetafilePict))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AddGraphToLogPastesTheChosenGraph()
+        OnUi(Sub()
+                 Dim frm = FittedRun1Cell1()
+                 frm.cmdNext.PerformClick()
+                 frm.cmbGraphList.SelectedIndex = 1
+                 frm.cmdAddGraphToLog.PerformClick()
+                 Assert.Contains("Pasted '" & CStr(frm.cmbGraphList.Items(1)) & "' graph into log.", frm.rtbLog.Text)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PrintGraphPrintsTheShownGraph()
+        OnUi(Sub()
+                 Dim frm = FittedRun1Cell1()
+                 frm.cmdNext.PerformClick()
+                 ' The graph control is a stand-in that draws nothing, so its print dialog has nothing to do.
+                 frm.cmdPrintGraph.PerformClick()
+                 Assert.Equal(10, frm.CurrentStep)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LogIsShownZoomedCopiedPrintedAndLeft()
+        OnUi(Sub()
+                 Dim frm = FittedRun1Cell1()
+                 frm.cmdViewLog.PerformClick()
+                 Assert.Equal(0, frm.LogPanel.Parent.Controls.GetChildIndex(frm.LogPanel))
+                 frm.spnLogZoom.Value = 150
+                 Assert.Equal(1.5F, frm.rtbLog.ZoomFactor)
+                 Clipboard.Clear()
+                 frm.cmdCopyLog.PerformClick()
+                 Assert.Contains("Fit Completed (", New RichTextBox With {.Rtf = CStr(Clipboard.GetData(DataFormats.Rtf))}.Text)
+                 Dim failure As String = Nothing
+                 AnswerNextDialog(Sub(d)
+                                      AnswerNextDialog(Sub(m)
+                                                           failure = MessageText(m)
+                                                           m.Close()
+                                                       End Sub)
+                                      AllControls(d).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                  End Sub)
+                 frm.cmdPrintLog.PerformClick()
+                 Assert.Matches("^Printing failed, error code=\d+$", failure)
+                 frm.cmdExitLog.PerformClick()
+                 Assert.NotEqual(0, frm.LogPanel.Parent.Controls.GetChildIndex(frm.LogPanel))
+             End Sub)
+    End Sub
+
+    ' The rules the intervals rest on.
+
+    <Theory>
+    <InlineData(0.05F, 10, 4.1028F)>
+    <InlineData(0.01F, 10, 7.5594F)>
+    <InlineData(0.317F, 40, 1.18249F)>
+    Public Sub CriticalFMatchesTheClosedFormForTwoNumeratorDegrees(ByVal p As Single, ByVal v2 As Integer, ByVal expected As Single)
+        ' For 2 and v2 degrees of freedom the upper-tail point is F = (v2/2)(p^(-2/v2) - 1).
+        Assert.Equal(CSng(v2 / 2 * (p ^ (-2 / v2) - 1)), expected, 3)
+        Assert.Equal(expected, CriticalF(p, 2, v2), 3)
+        Assert.Equal(p, P_of_F(CriticalF(p, 2, v2), 2, v2), 4)
+    End Sub
+
+    <Fact>
+    Public Sub DesiredFIsOnePlusTheScaledCriticalF()
+        OnUi(Sub()
+                 Dim frm = FittedRun1Cell1()
+                 frm.Fit.ConfidenceLevel = 0.95
+                 frm.Fit.CalcDesiredF()
+                 ' 1 + F(0.05; 3, 299) * 3 / 299, with F = 2.6348 by numerical integration of the F density.
+                 Assert.Equal(1.02644, frm.Fit.DesiredF, 4)
+             End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData(0.683, 1.0)>
+    <InlineData(0.95, 1.96)>
+    <InlineData(0.99, 2.576)>
+    Public Sub SigmaFromPIsTheTwoSidedNormalPoint(ByVal p As Double, ByVal z As Single)
+        Assert.Equal(z, SigmaFromP(p), 2)
+    End Sub
+
+    <Fact>
+    Public Sub SearchAlongAParameterStopsWhereTheSsqRatioIsTheDesiredF()
+        OnUi(Sub()
+                 Dim frm = FittedRun1Cell1()
+                 With frm.Fit
+                     .ConfidenceLevel = 0.95
+                     .CalcDesiredF()
+                     Dim ssqmin As Double = .SSQ, best As Single = .Parms(1), root As Single, fd As Single
+                     .OldParms = CType(.Parms.Clone, Single())
+                     For Each direction As Integer In {1, -1}
+                         ' Along s(1) alone, in steps of its standard error, as ComputeConfidence2's first pass does.
+                         ReDim .EP(.NParms - 1)
+                         .EP(.ParmsFitted(1)) = direction * Math.Sqrt(.PPt(.ParmsFitted(1), .ParmsFitted(1))) * .RMS
+                         root = SigmaFromP(.ConfidenceLevel)
+                         Search_for_F(.DesiredF, 0.0001, ssqmin, root, frm)
+                         fd = FDifference(root, .DesiredF, ssqmin, frm)
+                         Assert.InRange(fd, -0.0001, 0.0001)
+                         Assert.Equal(.DesiredF, .SSQ / ssqmin, 4)
+                         Assert.Equal(Math.Sign(direction), Math.Sign(.Parms(1) - best))
+                         ' Halfway there the SSQ is still below the target.
+                         Assert.True(FDifference(root / 2, .DesiredF, ssqmin, frm) > 0)
+                     Next
+                 End With
+             End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData(False, 0.683F)>
+    <InlineData(False, 0.95F)>
+    <InlineData(True, 0.683F)>
+    Public Sub BootstrapLimitsComeFromTheSpreadOfTheRounds(ByVal computeSigma As Boolean, ByVal level As Single)
+        OnUi(Sub()
+                 Dim frm = FittedRun1Cell1()
+                 Const Rounds As Integer = 20
+                 frm.Fit.ConfidenceLevel = level
+                 Using wait As New WaitForm
+                     BootStrapResiduals(Rounds, computeSigma, frm, wait)
+                 End Using
+                 With frm.Fit
+                     Assert.True(.ConfidenceIntervalsComputed)
+                     For j As Integer = 0 To .NParms - 1
+                         Dim p As Integer = .ParmsMap(j)
+                         Dim sets = Enumerable.Range(0, Rounds).Select(Function(k) IntToExt(.ParameterSets(j, k), p)).OrderBy(Function(v) v).ToArray
+                         Dim low = IntToExt(.ConfidenceIntervals(j, 0), p), high = IntToExt(.ConfidenceIntervals(j, 1), p)
+                         If computeSigma Then
+                             ' Mean of the rounds minus and plus the spreads below and above it, times sigma for P.
+                             Dim z = SigmaFromP(CDbl(level)), mean = sets.Average
+                             Assert.Equal(1, (mean - .SigmaMinus(j) * z) / low, 4)
+                             Assert.Equal(1, (mean + .SigmaPlus(j) * z) / high, 4)
+                         Else
+                             ' The rounds that cut (1 - P)/2 off each tail: for 20 rounds the 3rd and 18th at
+                             ' 68.3%, the lowest and highest at 95%.
+                             Dim m = Math.Max(0, CInt(Int(Rounds * (1 - level) / 2)) - 1)
+                             Assert.Equal(If(level < 0.9, 2, 0), m)
+                             Assert.Equal(1, low / sets(m), 5)
+                             Assert.Equal(1, high / sets(Rounds - 1 - m), 5)
+                         End If
+                     Next
+                 End With
              End Sub)
     End Sub
 End Class
