@@ -149,7 +149,7 @@ Public Class ScanClass
         Dim j As Integer
         Dim m As Integer
         If i < HighestIndex - 1 Then
-            For k = i To HighestIndex - 1
+            For k = i + 1 To HighestIndex - 1
                 m = k - 1
                 For j = 0 To MaxPtsPerScan - 1
                     RawX(j, m) = RawX(j, k)
@@ -159,6 +159,7 @@ Public Class ScanClass
                 RPM(m) = RPM(k)
                 ElapsedTime(m) = ElapsedTime(k)
                 Wavelength(m) = Wavelength(k)
+                Temperature(m) = Temperature(k)
                 ForceIntegral(m) = ForceIntegral(k)
                 Comment(m) = Comment(k)
                 NumAverages(m) = NumAverages(k)
@@ -828,10 +829,8 @@ erhand2:
         nscan.MatchMethod = Me.MatchMethod
         nscan.FringeShiftMethod = Me.FringeShiftMethod
 
-        sourcearr = Array.CreateInstance(GetType(Integer), Me.DespikedPoints.Length)
-        Array.Copy(Me.DespikedPoints, sourcearr, Me.DespikedPoints.Length)
-        MatInv.ArrayClone(sourcearr, outarr)
-        nscan.DespikedPoints = CType(outarr, Integer())
+        ' The despiked arrays exist only after despiking, which a restored analysis has not done.
+        MatInv.ArrayClone(Me.DespikedPoints, nscan.DespikedPoints)
         sourcearr = Array.CreateInstance(GetType(Integer), Me.ElapsedTime.Length)
         Array.Copy(Me.ElapsedTime, sourcearr, Me.ElapsedTime.Length)
         MatInv.ArrayClone(sourcearr, outarr)
@@ -854,14 +853,8 @@ erhand2:
         Array.Copy(Me.RawY, sourcearr, Me.RawY.GetLength(0) * Me.RawY.GetLength(1))
         MatInv.ArrayClone(sourcearr, outarr)
         nscan.RawY = CType(outarr, Single(,))
-        sourcearr = Array.CreateInstance(GetType(Single), Me.DespikedX.GetLength(0), Me.DespikedX.GetLength(1))
-        Array.Copy(Me.DespikedX, sourcearr, Me.DespikedX.GetLength(0) * Me.DespikedX.GetLength(1))
-        MatInv.ArrayClone(sourcearr, outarr)
-        nscan.DespikedX = CType(outarr, Single(,))
-        sourcearr = Array.CreateInstance(GetType(Single), Me.DespikedY.GetLength(0), Me.DespikedY.GetLength(1))
-        Array.Copy(Me.DespikedY, sourcearr, Me.DespikedY.GetLength(0) * Me.DespikedY.GetLength(1))
-        MatInv.ArrayClone(sourcearr, outarr)
-        nscan.DespikedY = CType(outarr, Single(,))
+        MatInv.ArrayClone(Me.DespikedX, nscan.DespikedX)
+        MatInv.ArrayClone(Me.DespikedY, nscan.DespikedY)
 
         nscan.CellBase = Me.CellBase
         nscan.MeniscusWidth = Me.MeniscusWidth

@@ -29,7 +29,7 @@ Partial Friend Class frmMain
             ' into this index.
             strUndoCmd = "The data point at X = " & Format(graSetMeniscus.PeData.X(e.SubsetIndex, e.PointIndex), "") _
                 & ", Y = " & Format(graSetMeniscus.PeData.Y(e.SubsetIndex, e.PointIndex), "") _
-                & " from scan " & Scans.ScanList(Scans.SetMap(e.SubsetIndex)) & " was deleted from memory"
+                & " from scan " & graSetMeniscus.PeString.SubsetLabels(e.SubsetIndex) & " was deleted from memory"
 
             If MsgBox("Do you want to delete the selected data point (it will not be used within this analysis window)?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, WGNLLS1.TheProgram) = MsgBoxResult.Yes Then
                 If MsgBox("Do you also want to remove the selected data point from its scan file " _
@@ -164,6 +164,7 @@ Partial Friend Class frmMain
         If Not chkJitterAuto.Checked Then
             Scans.DoMatch = 0
             AddtoLog("Automatic jitter correction turned off.")
+            InvalidateDCDT()
         Else
             mblnSettingButtons = True
             chkJitterManual.Checked = False
@@ -290,13 +291,13 @@ Partial Friend Class frmMain
             End If
             logMessage = "Scans used for calculating dc/dt were "
             ' The first log entry says "set" and later ones say "changed". The logged range ends
-            ' at ScanList(position + scans used).
+            ' at ScanList(position + scans used - 1).
             If mblnScansLogged Then
                 logMessage = logMessage & "changed "
-                AddtoLog(logMessage & "by the Auto Adjust wizard to " & Format(scrScansUsed.Value, "") & " total scans, from " & Scans.ScanList(scrScanPosition.Value) & " to " & Scans.ScanList(scrScanPosition.Value + scrScansUsed.Value))
+                AddtoLog(logMessage & "by the Auto Adjust wizard to " & Format(scrScansUsed.Value, "") & " total scans, from " & Scans.ScanList(scrScanPosition.Value) & " to " & Scans.ScanList(scrScanPosition.Value + scrScansUsed.Value - 1))
             Else
                 logMessage = logMessage & "set "
-                AddtoLog(logMessage & "by the Auto Adjust wizard to " & Format(scrScansUsed.Value, "") & " total scans, from " & Scans.ScanList(scrScanPosition.Value) & " to " & Scans.ScanList(scrScanPosition.Value + scrScansUsed.Value))
+                AddtoLog(logMessage & "by the Auto Adjust wizard to " & Format(scrScansUsed.Value, "") & " total scans, from " & Scans.ScanList(scrScanPosition.Value) & " to " & Scans.ScanList(scrScanPosition.Value + scrScansUsed.Value - 1))
                 mblnScansLogged = True
             End If
             m.AutoAdjust = True
@@ -430,7 +431,8 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub txtParmGuess_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim index As Integer = CInt(CType(sender, MyControls.FloatBox).Tag)
+        ' The row comes from the control array; the box's Tag holds its parameter.
+        Dim index As Integer = Array.IndexOf(txtParmGuess, sender)
         Dim formatString As String, sngProposed As Double, ParmIndex As Integer
         If mblnSettingButtons Then Exit Sub
         ParmIndex = CShort(Val(txtParmGuess(index).Tag))
@@ -441,19 +443,19 @@ Partial Friend Class frmMain
             ' The value is later stored through CSng, so anything beyond about ±3.4E+38 could not
             ' be held. ±1E+38 is the accepted range.
             If sngProposed > 1.0E+38 Or sngProposed < -1.0E+38 Then
-                MsgBox("The value you input for " & Fit.ParmLabels(index) & " is outside the range for single precision values.  Try again.", MsgBoxStyle.Exclamation, WGNLLS1.TheProgram & " - Parameter Out of Bounds")
+                MsgBox("The value you input for " & Fit.ParmLabels(ParmIndex) & " is outside the range for single precision values.  Try again.", MsgBoxStyle.Exclamation, WGNLLS1.TheProgram & " - Parameter Out of Bounds")
                 ' Returns focus to the box so the user must correct the entry.
                 GoTo LeaveBox
             End If
             'out of bounds checking
             If sngProposed < Fit.ParmBounds(ParmIndex, 0) Then
                 If MsgBox("The value of " & Fit.ParmLabels(ParmIndex) & " is below the current lower bound of " & Format(Fit.ParmBounds(ParmIndex, 0), Fit.ParmFormats(ParmIndex)) & ".  Do you want to use the new value anyway?", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, WGNLLS1.TheProgram & " - Parameter Out of Bounds") = MsgBoxResult.No Then
-                    txtParmGuess(ParmIndex).Text = Format(Fit.ParmBounds(ParmIndex, 0), formatString)
+                    txtParmGuess(index).Text = Format(Fit.ParmBounds(ParmIndex, 0), formatString)
                 End If
             End If
             If sngProposed > Fit.ParmBounds(ParmIndex, 1) Then
                 If MsgBox("The value of " & Fit.ParmLabels(ParmIndex) & " is above the current upper bound of " & Format(Fit.ParmBounds(ParmIndex, 1), Fit.ParmFormats(ParmIndex)) & ".  Do you want to use the new value anyway?", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, WGNLLS1.TheProgram & " - Parameter Out of Bounds") = MsgBoxResult.No Then
-                    txtParmGuess(ParmIndex).Text = Format(Fit.ParmBounds(ParmIndex, 1), formatString)
+                    txtParmGuess(index).Text = Format(Fit.ParmBounds(ParmIndex, 1), formatString)
                     GoTo LeaveBox
                 End If
             End If
@@ -541,10 +543,10 @@ LeaveBox:
                 If DCDT.IsS20w Then
                     MsgBox("Since you have altered the solvent density, please re-confirm the data used " & _
                         "for converting to s(20,w) units in the following dialog box.", MsgBoxStyle.Information, WGNLLS1.TheProgram)
-                    ' Clearing and re-checking the first s(20,w) box forces its handler to run
-                    ' again. This prompts for the conversion data using the new value.
-                    chkConvertS20w(0).Checked = False
-                    chkConvertS20w(0).Checked = True
+                    ' The s(20,w) handler runs twice, whichever box was used: back to raw units,
+                    ' then the conversion again, which prompts for its data using the new value.
+                    chkConvertS20w_CheckStateChanged(chkConvertS20w(0), New EventArgs())
+                    chkConvertS20w_CheckStateChanged(chkConvertS20w(0), New EventArgs())
                 End If
             End If
         End If
@@ -573,8 +575,8 @@ LeaveBox:
                 If DCDT.IsS20w Then
                     MsgBox("Since you have altered the recorded sample temperature, please re-confirm the data used " & _
                         "for converting to s(20,w) units in the following dialog box.", MsgBoxStyle.Information, WGNLLS1.TheProgram)
-                    chkConvertS20w(0).Checked = False
-                    chkConvertS20w(0).Checked = True
+                    chkConvertS20w_CheckStateChanged(chkConvertS20w(0), New EventArgs())
+                    chkConvertS20w_CheckStateChanged(chkConvertS20w(0), New EventArgs())
                 End If
             End If
         End If
