@@ -15,9 +15,6 @@ Public Class Pages9and10Tests
         frm.cmdNext.PerformClick()
         frm.txtMeniscus.Text = "6.050"
         GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.txtMeniscus, {EventArgs.Empty})
-        ' Page 2 asks for the recommended point spacing before its dc/dt exists (the issue "Pages 1
-        ' to 4"), so dc/dt is computed here first.
-        frm.DCDT.CalcDCDT()
         Dim yes = Clicking("Yes")
         Do While frm.CurrentStep < 8
             frm.cmdNext.PerformClick()
