@@ -22,7 +22,8 @@ Partial Friend Class WaitForm
 #End Region
 
     ' Set by the caller before ShowDialog; once shown, the form runs the confidence computation
-    ' the user chose (CallingForm.Fit.ConfidenceSearchType) and closes.
+    ' the user chose (CallingForm.Fit.ConfidenceSearchType) and closes. The F-statistic searches
+    ' restore the parameters but leave the fitted curve at their last probe, so it is recomputed.
     Public CallingForm As frmMain
     Public DoSigmaCalc As Boolean
     Public MonteNoiseToAdd As Single
@@ -43,8 +44,10 @@ Partial Friend Class WaitForm
                     MonteCarlo(.MonteCarloRounds, DoSigmaCalc, MonteNoiseToAdd, CallingForm, Me)
                 Case WNLLSQClass.ConfidenceSearchEnum.VectorOnly
                     ComputeConfidenceIntervals(CallingForm, Me)
+                    .CalcSSQ()
                 Case Else
                     ComputeConfidence2(CallingForm, Me)
+                    .CalcSSQ()
             End Select
         End With
         Me.Close()

@@ -130,6 +130,7 @@ Public Class Pages9and10Tests
     Public Sub ConfidenceIntervalsByEachMethodContainTheFit(ByVal method As String, ByVal type As WNLLSQClass.ConfidenceSearchEnum)
         OnUi(Sub()
                  Dim frm = FittedRun1Cell1()
+                 Dim curve = CType(frm.Fit.YFit.Clone, Single(,))
                  Dim no = Clicking("No")
                  ComputeConfidence(frm, Sub(ci)
                                             Select Case method
@@ -160,6 +161,8 @@ Public Class Pages9and10Tests
                  Assert.InRange(CSng(fitted(3)(3)), 68.62, 70.0)
                  Assert.Equal(Not method.StartsWith("ellipse"), frm.cmdGraphBootstrap.Enabled)
                  Assert.Contains("95% confidence intervals were computed", frm.rtbLog.Text)
+                 ' The fitted curve is the best fit's again, not that of a probe or a round.
+                 Assert.Equal(curve, frm.Fit.YFit)
              End Sub)
     End Sub
 
