@@ -9,7 +9,7 @@ Public Class Pages9and10Tests
     ''' A new analysis of run1_abs cell 1 fitted as a user does it: load, meniscus typed, Next to
     ''' page 8 (new concentration guesses: Yes), Do fit, which moves on to page 9.
     ''' </summary>
-    Private Function FittedRun1Cell1() As frmMain
+    Private Function FittedRun1Cell1(Optional ByVal classic As Boolean = False) As frmMain
         Dim frm As frmMain = NewAnalysis()
         LoadScans(frm, SampleData("run1_abs", "*.RA1"))
         frm.cmdNext.PerformClick()
@@ -17,6 +17,7 @@ Public Class Pages9and10Tests
         GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.txtMeniscus, {EventArgs.Empty})
         Dim yes = Clicking("Yes")
         Do While frm.CurrentStep < 8
+            If frm.CurrentStep = 5 And classic Then frm.optClassic.Checked = True
             frm.cmdNext.PerformClick()
         Loop
         frm.cmdFit.PerformClick()
@@ -127,9 +128,11 @@ Public Class Pages9and10Tests
     <InlineData("bootstrap sigma", WNLLSQClass.ConfidenceSearchEnum.BootstrapSigma)>
     <InlineData("bootstrap frequencies", WNLLSQClass.ConfidenceSearchEnum.BootstrapSearch)>
     <InlineData("Monte Carlo sigma", WNLLSQClass.ConfidenceSearchEnum.MonteCarloSigma)>
+    <InlineData("classic, bootstrap sigma", WNLLSQClass.ConfidenceSearchEnum.BootstrapSigma)>
     Public Sub ConfidenceIntervalsByEachMethodContainTheFit(ByVal method As String, ByVal type As WNLLSQClass.ConfidenceSearchEnum)
         OnUi(Sub()
-                 Dim frm = FittedRun1Cell1()
+                 ' The classic method's data are resampled, the improved method's residuals.
+                 Dim frm = FittedRun1Cell1(method.StartsWith("classic"))
                  Dim curve = CType(frm.Fit.YFit.Clone, Single(,))
                  Dim no = Clicking("No")
                  ComputeConfidence(frm, Sub(ci)
@@ -139,7 +142,7 @@ Public Class Pages9and10Tests
                                                     ci.optSearchEllipse.Checked = True
                                                 Case "ellipse and axes"
                                                     gfitCurrentFit.ConfidenceSearchType = WNLLSQClass.ConfidenceSearchEnum.VectorAndAxes
-                                                Case "bootstrap sigma", "bootstrap frequencies"
+                                                Case "bootstrap sigma", "bootstrap frequencies", "classic, bootstrap sigma"
                                                     ci.optBootstrap.Checked = True
                                                     ci.spnBootstrapRounds.Value = 20
                                                 Case Else
@@ -157,8 +160,11 @@ Public Class Pages9and10Tests
                  For Each r In fitted.Skip(1)
                      Assert.InRange(CSng(r(1)), CSng(r(2)), CSng(r(3)))
                  Next
-                 Assert.InRange(CSng(fitted(3)(2)), 67.0, 68.62)
-                 Assert.InRange(CSng(fitted(3)(3)), 68.62, 70.0)
+                 ' M about 68.6 kDa (the classic method's own fit is 64.0), its limits below and above it.
+                 Dim m As Single = CSng(fitted(3)(1))
+                 Assert.InRange(m, If(method.StartsWith("classic"), 63.5F, 68.4F), If(method.StartsWith("classic"), 64.5F, 68.8F))
+                 Assert.InRange(CSng(fitted(3)(2)), m - 1, m - 0.01F)
+                 Assert.InRange(CSng(fitted(3)(3)), m + 0.01F, m + 1)
                  Assert.Equal(Not method.StartsWith("ellipse"), frm.cmdGraphBootstrap.Enabled)
                  Assert.Contains("95% confidence intervals were computed", frm.rtbLog.Text)
                  ' The fitted curve is the best fit's again, not that of a probe or a round.
