@@ -40,10 +40,6 @@ Friend Module MainWindowHelpers
     End Sub
 
     ''' <summary>Clicks the button with this caption (without its &amp;) on a dialog or message box.</summary>
-    Friend Sub ClickButton(ByVal dialog As Form, ByVal caption As String)
-        AllControls(dialog).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = caption).PerformClick()
-    End Sub
-
     ''' <summary>Closes every analysis window without questions, so a test starts from none.</summary>
     Friend Sub CloseAllQuietly()
         If gfrmMainForm Is Nothing Then ProgramFixture.NewAnalysis()

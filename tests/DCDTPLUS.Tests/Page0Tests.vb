@@ -15,11 +15,6 @@ Public Class Page0Tests
                                        End Sub)
     End Sub
 
-    ''' <summary>Clicks the message box button with this caption.</summary>
-    Private Shared Sub Click(ByVal f As Form, ByVal caption As String)
-        AllControls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = caption).PerformClick()
-    End Sub
-
     ''' <summary>Picks files with a button of page 0 (Load, Replace, Add) in its open dialog.</summary>
     Private Shared Sub Pick(ByVal button As Button, ByVal files As IEnumerable(Of String))
         AnswerNextDialog(Sub(d) ChooseFiles(d, files))
@@ -120,8 +115,8 @@ Public Class Page0Tests
                  gclvCurrentClavParms.NumSets = 6
                  gclvCurrentClavParms.S = 4.5
                  AnswerNextDialog(Sub(clav)
-                                      AnswerNextDialog(Sub(box) Click(box, "No"))
-                                      Click(clav, "Ok")
+                                      AnswerNextDialog(Sub(box) ClickButton(box, "No"))
+                                      ClickButton(clav, "Ok")
                                   End Sub)
                  frm.cmdClaverie.PerformClick()
                  Assert.True(frm.Scans.IsClaverie)
@@ -152,7 +147,7 @@ Public Class Page0Tests
                  Dim shown As String = Nothing
                  AnswerNextDialog(Sub(info)
                                       shown = CType(info, InfoBox).Label1.Text
-                                      Click(info, "Done")
+                                      ClickButton(info, "Done")
                                   End Sub)
                  frm.mnuShowHeader.PerformClick()
                  Assert.Contains("RPM= 50000", shown)
@@ -179,7 +174,7 @@ Public Class Page0Tests
                      Dim frm As frmMain = NewAnalysis()
                      LoadScans(frm, IO.Directory.GetFiles(dir, "*.RA1").OrderBy(Function(f) f))
                      frm.lstFilesUsed.SelectedIndex = 2
-                     AnswerNextDialog(Sub(box) Click(box, "OK"))
+                     AnswerNextDialog(Sub(box) ClickButton(box, "OK"))
                      frm.mnuEditScan.PerformClick()
                      Assert.Equal(9.5F, frm.Scans.RawY(0, 2))
                      Assert.True(frm.IsDirty)
@@ -213,7 +208,7 @@ Public Class Page0Tests
                  AnswerNextDialog(Sub(d)
                                       AnswerEach(Sub(box)
                                                      boxes += 1
-                                                     Click(box, If(AllControls(box).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "No"), "No", "OK"))
+                                                     ClickButton(box, If(AllControls(box).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "No"), "No", "OK"))
                                                  End Sub)
                                       ChooseFiles(d, SampleData("faulty", "*.RA3"))
                                   End Sub)
@@ -271,7 +266,7 @@ Public Class Page0Tests
         Assert.Equal(30, s.SetPoints(0))
         Dim code As Integer
         OnUi(Sub()
-                 AnswerNextDialog(Sub(box) Click(box, "No"))
+                 AnswerNextDialog(Sub(box) ClickButton(box, "No"))
                  code = Read(s, "00009.RA3", 1)
              End Sub)
         Assert.Equal(2, code)
@@ -283,7 +278,7 @@ Public Class Page0Tests
         For Each name As String In {"00007.RA3", "00010.RA3", "00011.RA3", "00012.RA3"}
             Dim code As Integer
             OnUi(Sub()
-                     AnswerNextDialog(Sub(box) Click(box, "OK"))
+                     AnswerNextDialog(Sub(box) ClickButton(box, "OK"))
                      code = Read(s, name, 0)
                  End Sub)
             Assert.Equal(1, code)

@@ -47,10 +47,6 @@ Public Class Pages5to8Tests
         Return IntToExt(frm.Fit.Parms(n), n)
     End Function
 
-    Private Shared Sub Click(ByVal dialog As Form, ByVal caption As String)
-        AllControls(dialog).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = caption).PerformClick()
-    End Sub
-
     Private Shared Sub Mouse(ByVal gra As Control, ByVal what As String, ByVal x As Integer, ByVal y As Integer)
         GetType(Control).GetMethod("OnMouse" & what, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(gra, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
     End Sub
@@ -269,7 +265,7 @@ Public Class Pages5to8Tests
                  frm.optFitDCDT.Checked = dcdt
                  frm.cmdNext.PerformClick()
                  frm.optInitSpecies(1).Checked = True
-                 AnswerNextDialog(Sub(d) Click(d, "Yes"))
+                 AnswerNextDialog(Sub(d) ClickButton(d, "Yes"))
                  frm.cmdNext.PerformClick()
                  Assert.Equal(7, frm.CurrentStep)
                  Assert.Contains("Made new initial guesses for loading concentration of", frm.rtbLog.Text)
@@ -309,7 +305,7 @@ Public Class Pages5to8Tests
                      frm.cmdNext.PerformClick()
                  Loop
                  Dim data As Single = frm.Fit.Y(40, 0)
-                 AnswerNextDialog(Sub(d) Click(d, overwrite))
+                 AnswerNextDialog(Sub(d) ClickButton(d, overwrite))
                  frm.cmdSimulate.PerformClick()
                  Assert.True(frm.Fit.IsSimulation And frm.Fit.FunctionComputed)
                  Assert.True(frm.cmdNext.Enabled)

@@ -91,6 +91,11 @@ Friend Module ProgramFixture
         Return found
     End Function
 
+    ''' <summary>Clicks the button with this caption on a dialog or message box.</summary>
+    Friend Sub ClickButton(ByVal dialog As Form, ByVal caption As String)
+        AllControls(dialog).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = caption).PerformClick()
+    End Sub
+
     ''' <summary>Types full paths into an open-file dialog's file-name box and clicks Open.</summary>
     Friend Sub ChooseFiles(ByVal dialog As Form, ByVal files As IEnumerable(Of String))
         Dim names As String = String.Join(" ", files.Select(Function(f) """" & f & """"))
