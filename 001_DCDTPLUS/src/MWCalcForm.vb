@@ -260,7 +260,7 @@ Friend Class MWCalcForm
     End Sub
 	
     Private Sub DInput_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles DInput.Leave
-        DInput.Text = Format(DInput.Text, "#0.00")
+        DInput.Text = Format(CvSng((DInput.Text)), "#0.00")
         Unhighlight(DInput)
     End Sub
 	
@@ -374,7 +374,7 @@ Friend Class MWCalcForm
     End Sub
 	
     Private Sub sInput_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles sInput.Leave
-        sInput.Text = Format(sInput.Text, "##0.000")
+        sInput.Text = Format(CvSng((sInput.Text)), "##0.000")
         Unhighlight(sInput)
     End Sub
 	

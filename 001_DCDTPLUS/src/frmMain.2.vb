@@ -246,7 +246,7 @@ Partial Friend Class frmMain
         Me.dgParmsFitted.Name = "dgParmsFitted"
         Me.dgParmsFitted.ReadOnly = True
         Me.HelpProvider1.SetShowHelp(Me.dgParmsFitted, True)
-        Me.dgParmsFitted.Size = New System.Drawing.Size(476, 333)
+        Me.dgParmsFitted.Size = New System.Drawing.Size(476, 295)
         Me.dgParmsFitted.TabIndex = 69
         '
         'txtFitRight
@@ -526,7 +526,7 @@ Partial Friend Class frmMain
         Me.cmdShowConstraint.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.cmdShowConstraint.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmdShowConstraint.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.cmdShowConstraint.Location = New System.Drawing.Point(516, 301)
+        Me.cmdShowConstraint.Location = New System.Drawing.Point(350, 313)
         Me.cmdShowConstraint.Name = "cmdShowConstraint"
         Me.cmdShowConstraint.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.cmdShowConstraint.Size = New System.Drawing.Size(138, 32)

@@ -1,8 +1,10 @@
 ' Stand-in for the LarcomAndYoung ReSize component, with only the members the program uses. While
 ' Enabled, it scales the position, size and font of every control on HostContainer by the host's
 ' client size over the size the layout was made for (InitialHostContainerWidth/Height), raising
-' PreResize for each control first. Turning it on again takes the host's present layout as the new
-' start.
+' PreResize for each control first. A font's line height is whole pixels and shrinks less than its
+' size, so a scaled font is made smaller still until its line is no taller than the scaled one: the
+' scaled control still holds the text it held. Turning it on again takes the host's present layout
+' as the new start.
 Namespace LarcomAndYoung.Windows.Forms
     Public Class ReSize
         Inherits System.ComponentModel.Component
@@ -10,8 +12,8 @@ Namespace LarcomAndYoung.Windows.Forms
         Public Event PreResize As PreResizeEventHandler
         Private WithEvents mHost As Control
         Private mEnabled As Boolean
-        ' Each control's bounds and font size at the start layout.
-        Private ReadOnly mStart As New Dictionary(Of Control, Tuple(Of Rectangle, Single))
+        ' Each control's bounds, font size and font line height at the start layout.
+        Private ReadOnly mStart As New Dictionary(Of Control, Tuple(Of Rectangle, Single, Integer))
 
         Public Sub New(ByVal container As System.ComponentModel.IContainer)
             If container IsNot Nothing Then container.Add(Me)
@@ -59,7 +61,7 @@ Namespace LarcomAndYoung.Windows.Forms
         ' Controls added after the start layout are taken as they are when first met.
         Private Sub Record(ByVal parent As Control)
             For Each c As Control In parent.Controls
-                If Not mStart.ContainsKey(c) Then mStart(c) = Tuple.Create(c.Bounds, c.Font.Size)
+                If Not mStart.ContainsKey(c) Then mStart(c) = Tuple.Create(c.Bounds, c.Font.Size, c.Font.Height)
                 Record(c)
             Next
         End Sub
@@ -77,6 +79,9 @@ Namespace LarcomAndYoung.Windows.Forms
                 Dim NewTop As Integer = CInt(r.Top * sy), NewLeft As Integer = CInt(r.Left * sx)
                 Dim NewWidth As Integer = CInt(r.Width * sx), NewHeight As Integer = CInt(r.Height * sy)
                 Dim NewFontSize As Single = CSng(mStart(c).Item2 * Math.Min(sx, sy))
+                Do While NewFontSize > 1 AndAlso LineHeight(c.Font, NewFontSize) > mStart(c).Item3 * Math.Min(sx, sy)
+                    NewFontSize -= 0.25F
+                Loop
                 Dim IgnoreControl As Boolean = False
                 RaiseEvent PreResize(c.Name, c.GetType.Name, NewTop, NewLeft, NewWidth, NewHeight, NewFontSize, IgnoreControl, c)
                 If Not IgnoreControl Then
@@ -86,5 +91,11 @@ Namespace LarcomAndYoung.Windows.Forms
                 End If
             Next
         End Sub
+
+        Private Shared Function LineHeight(ByVal f As Font, ByVal size As Single) As Integer
+            Using scaled As New Font(f.FontFamily, size, f.Style, f.Unit)
+                Return scaled.Height
+            End Using
+        End Function
     End Class
 End Namespace

@@ -420,6 +420,32 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub TheMassCalculatorFormatsTypedValuesAndComputesTheMass()
+        OnUiThenCloseAll(Sub()
+                 ProgramFixture.NewAnalysis()
+                 Dim s, d, mass As String
+                 AnswerNextDialog(Sub(f)
+                                      Dim calc = CType(f, MWCalcForm)
+                                      ' Typed and left, as Tab leaves a box.
+                                      calc.sInput.Focus()
+                                      calc.sInput.Text = "4.5"
+                                      calc.DInput.Focus()
+                                      calc.DInput.Text = "6.0"
+                                      calc.VBarInput.Focus()
+                                      WaitFor(Function() calc.DInput.Text <> "6.0", 2)
+                                      s = calc.sInput.Text
+                                      d = calc.DInput.Text
+                                      mass = calc.MWCalc.Text
+                                      calc.OkButton.PerformClick()
+                                  End Sub)
+                 gfrmMainForm.mnuMWCalc.PerformClick()
+                 Assert.Equal("4.500", s)
+                 Assert.Equal("6.00", d)
+                 Assert.InRange(Val(mass), 68.4, 69.0)
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SaveFitDefaultsStoresTheFitSettings()
         OnUiThenCloseAll(Sub()
                  Dim frm As frmMain = ProgramFixture.NewAnalysis()

@@ -144,12 +144,20 @@ Public Class Page0Tests
                  Assert.True(frm.mnuShowHeader.Enabled)
                  frm.mnuFileListContextStrip.Close()
                  frm.lstFilesUsed.SelectedIndex = 2
-                 Dim shown As String = Nothing
+                 Dim shown As String = Nothing, label As Size, text As SizeF
                  AnswerNextDialog(Sub(info)
-                                      shown = CType(info, InfoBox).Label1.Text
+                                      Dim label1 As Label = CType(info, InfoBox).Label1
+                                      shown = label1.Text
+                                      label = label1.ClientSize
+                                      Using g As Graphics = label1.CreateGraphics
+                                          text = g.MeasureString(shown, label1.Font)
+                                      End Using
                                       ClickButton(info, "Done")
                                   End Sub)
                  frm.mnuShowHeader.PerformClick()
+                 ' The box is scaled to the window size after it was sized to the text: all still shows.
+                 Assert.InRange(text.Width, 1, label.Width)
+                 Assert.InRange(text.Height, 1, label.Height)
                  Assert.Contains("RPM= 50000", shown)
                  Assert.Contains("Time=" & Str(frm.Scans.ElapsedTime(2)) & " s", shown)
                  Assert.Contains("Total data points =" & Str(frm.Scans.SetPoints(2)), shown)

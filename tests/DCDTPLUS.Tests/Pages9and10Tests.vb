@@ -57,6 +57,11 @@ Public Class Pages9and10Tests
         Return found
     End Function
 
+    ''' <summary>The control of page 9 that a click on the button's centre reaches.</summary>
+    Private Function AtCentreOf(ByVal button As Button) As Control
+        Return button.Parent.GetChildAtPoint(New Point(button.Left + button.Width \ 2, button.Top + button.Height \ 2))
+    End Function
+
     ''' <summary>Compute confidence intervals, the dialog set by choose and closed with OK.</summary>
     Private Sub ComputeConfidence(ByVal frm As frmMain, ByVal choose As Action(Of ConfidenceInput))
         AnswerNextDialog(Sub(d)
@@ -117,6 +122,7 @@ Public Class Pages9and10Tests
                                       shown = MessageText(d)
                                       d.Close()
                                   End Sub)
+                 Assert.Same(frm.cmdShowConstraint, AtCentreOf(frm.cmdShowConstraint))
                  frm.cmdShowConstraint.PerformClick()
                  Assert.Equal("s constraint 1:  s(2) = 1.5 x s(1)", shown.Trim)
              End Sub)
@@ -186,6 +192,7 @@ Public Class Pages9and10Tests
                                       points = CType(d, BootStrapGraphDialog).Pesgo1.PeData.Points
                                       CType(d, BootStrapGraphDialog).OK_Button.PerformClick()
                                   End Sub)
+                 Assert.Same(frm.cmdGraphBootstrap, AtCentreOf(frm.cmdGraphBootstrap))
                  frm.cmdGraphBootstrap.PerformClick()
                  Assert.Equal("Graph Bootstrap Results", title)
                  Assert.True(points > 0)
