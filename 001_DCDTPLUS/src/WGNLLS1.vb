@@ -117,7 +117,7 @@ Module WGNLLS1
             frm.cmdPrintReport.Enabled = True
             frm.cmdSendReportToClipboard.Enabled = True
             frm.cmdShowConstraint.Visible = (.DoConstraints <> GofSFit.ConstraintsEnum.IS_NONE)
-            frm.cmdShowConstraint.Enabled = frm.cmdShowConstraint.Visible
+            frm.cmdShowConstraint.Enabled = (.DoConstraints <> GofSFit.ConstraintsEnum.IS_NONE)
         End With
     End Sub
 

@@ -1,10 +1,10 @@
 ' Stand-in for the LarcomAndYoung ReSize component, with only the members the program uses. While
 ' Enabled, it scales the position, size and font of every control on HostContainer by the host's
 ' client size over the size the layout was made for (InitialHostContainerWidth/Height), raising
-' PreResize for each control first. A font's line height is whole pixels and shrinks less than its
-' size, so a scaled font is made smaller still until its line is no taller than the scaled one: the
-' scaled control still holds the text it held. Turning it on again takes the host's present layout
-' as the new start.
+' PreResize for each control first. A line of text is whole pixels high and shrinks less than its
+' font's size: where a label's text no longer fits the scaled label, its font is made smaller still,
+' until the text fits or its line is no taller than the scaled start line. Turning it on again
+' takes the host's present layout as the new start.
 Namespace LarcomAndYoung.Windows.Forms
     Public Class ReSize
         Inherits System.ComponentModel.Component
@@ -12,8 +12,9 @@ Namespace LarcomAndYoung.Windows.Forms
         Public Event PreResize As PreResizeEventHandler
         Private WithEvents mHost As Control
         Private mEnabled As Boolean
-        ' Each control's bounds, font size and font line height at the start layout.
-        Private ReadOnly mStart As New Dictionary(Of Control, Tuple(Of Rectangle, Single, Integer))
+        ' Each control's bounds, font size and line height at the start layout.
+        Private ReadOnly mStart As New Dictionary(Of Control, Tuple(Of Rectangle, Single, Single))
+        Private Shared ReadOnly mMeasure As Graphics = Graphics.FromImage(New Bitmap(1, 1))
 
         Public Sub New(ByVal container As System.ComponentModel.IContainer)
             If container IsNot Nothing Then container.Add(Me)
@@ -61,7 +62,7 @@ Namespace LarcomAndYoung.Windows.Forms
         ' Controls added after the start layout are taken as they are when first met.
         Private Sub Record(ByVal parent As Control)
             For Each c As Control In parent.Controls
-                If Not mStart.ContainsKey(c) Then mStart(c) = Tuple.Create(c.Bounds, c.Font.Size, c.Font.Height)
+                If Not mStart.ContainsKey(c) Then mStart(c) = Tuple.Create(c.Bounds, c.Font.Size, LineHeight(c.Font, c.Font.Size))
                 Record(c)
             Next
         End Sub
@@ -79,7 +80,8 @@ Namespace LarcomAndYoung.Windows.Forms
                 Dim NewTop As Integer = CInt(r.Top * sy), NewLeft As Integer = CInt(r.Left * sx)
                 Dim NewWidth As Integer = CInt(r.Width * sx), NewHeight As Integer = CInt(r.Height * sy)
                 Dim NewFontSize As Single = CSng(mStart(c).Item2 * Math.Min(sx, sy))
-                Do While NewFontSize > 1 AndAlso LineHeight(c.Font, NewFontSize) > mStart(c).Item3 * Math.Min(sx, sy)
+                Dim room As Size = New Size(NewWidth, NewHeight) - (c.Size - c.ClientSize)
+                Do While TypeOf c Is Label AndAlso NewFontSize > 1 AndAlso TextSize(c.Font, NewFontSize, c.Text, room.Width).Height > room.Height AndAlso LineHeight(c.Font, NewFontSize) > mStart(c).Item3 * Math.Min(sx, sy)
                     NewFontSize -= 0.25F
                 Loop
                 Dim IgnoreControl As Boolean = False
@@ -92,10 +94,15 @@ Namespace LarcomAndYoung.Windows.Forms
             Next
         End Sub
 
-        Private Shared Function LineHeight(ByVal f As Font, ByVal size As Single) As Integer
+        ' The size of text in f at this size, laid out in this width as a label lays it out.
+        Private Shared Function TextSize(ByVal f As Font, ByVal size As Single, ByVal text As String, ByVal width As Integer) As SizeF
             Using scaled As New Font(f.FontFamily, size, f.Style, f.Unit)
-                Return scaled.Height
+                Return mMeasure.MeasureString(text, scaled, width)
             End Using
+        End Function
+
+        Private Shared Function LineHeight(ByVal f As Font, ByVal size As Single) As Single
+            Return TextSize(f, size, "X", Integer.MaxValue).Height
         End Function
     End Class
 End Namespace

@@ -84,6 +84,10 @@ Public Class Pages9and10Tests
                  Assert.InRange(CSng(fitted(3)(2)), 0.01, 2)
                  Assert.Equal({"offset", "0.00000", "OD/S", "fixed"}, Rows(frm.dgParmsFixed)(1))
                  Assert.Equal("299", frm.lblDegFreedom.Text)
+                 ' The window is scaled to the window size; the label still holds its line.
+                 Using g As Graphics = frm.lblDegFreedom.CreateGraphics
+                     Assert.InRange(g.MeasureString(frm.lblDegFreedom.Text, frm.lblDegFreedom.Font).Height, 1, frm.lblDegFreedom.ClientSize.Height)
+                 End Using
                  Assert.Equal(frm.Fit.SSQ, CDbl(frm.lblSSQ.Text), 4)
                  Assert.True(frm.cmdViewCorr.Enabled And frm.cmdPrintReport.Enabled And frm.cmdSendReportToClipboard.Enabled)
                  Assert.False(frm.cmdShowConstraint.Visible)
@@ -115,7 +119,9 @@ Public Class Pages9and10Tests
                  frm.Fit.DoConstraints = 1
                  frm.Fit.NumSConstraints = 1
                  frm.Fit.SConstraints = {New GofSFit.SConstraint With {.Linked = 2, .LinkedTo = 1, .Ratio = 1.5}}
-                 ReportFit(frm)
+                 ' Page 9 is reported before it is shown, as after a fit.
+                 frm.cmdBack.PerformClick()
+                 frm.cmdNext.PerformClick()
                  Assert.True(frm.cmdShowConstraint.Visible And frm.cmdShowConstraint.Enabled)
                  Dim shown As String = Nothing
                  AnswerNextDialog(Sub(d)
