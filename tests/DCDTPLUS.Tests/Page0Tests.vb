@@ -155,7 +155,7 @@ Public Class Page0Tests
                                       ClickButton(info, "Done")
                                   End Sub)
                  frm.mnuShowHeader.PerformClick()
-                 ' The box is scaled to the window size after it was sized to the text: all still shows.
+                 ' Scaled to the window-size setting after it was sized to its text, the box still shows all of it.
                  Assert.InRange(text.Width, 1, label.Width)
                  Assert.InRange(text.Height, 1, label.Height)
                  Assert.Contains("RPM= 50000", shown)

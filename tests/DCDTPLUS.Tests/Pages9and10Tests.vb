@@ -84,7 +84,7 @@ Public Class Pages9and10Tests
                  Assert.InRange(CSng(fitted(3)(2)), 0.01, 2)
                  Assert.Equal({"offset", "0.00000", "OD/S", "fixed"}, Rows(frm.dgParmsFixed)(1))
                  Assert.Equal("299", frm.lblDegFreedom.Text)
-                 ' The window is scaled to the window size; the label still holds its line.
+                 ' Scaled with the window to its size setting, the label still holds its line.
                  Using g As Graphics = frm.lblDegFreedom.CreateGraphics
                      Assert.InRange(g.MeasureString(frm.lblDegFreedom.Text, frm.lblDegFreedom.Font).Height, 1, frm.lblDegFreedom.ClientSize.Height)
                  End Using
