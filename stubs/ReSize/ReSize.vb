@@ -12,8 +12,8 @@ Namespace LarcomAndYoung.Windows.Forms
         Public Event PreResize As PreResizeEventHandler
         Private WithEvents mHost As Control
         Private mEnabled As Boolean
-        ' Each control's bounds, font size and line height at the start layout.
-        Private ReadOnly mStart As New Dictionary(Of Control, Tuple(Of Rectangle, Single, Single))
+        ' Each control's bounds and font size at the start layout.
+        Private ReadOnly mStart As New Dictionary(Of Control, Tuple(Of Rectangle, Single))
         Private Shared ReadOnly mMeasure As Graphics = Graphics.FromImage(New Bitmap(1, 1))
 
         Public Sub New(ByVal container As System.ComponentModel.IContainer)
@@ -62,7 +62,7 @@ Namespace LarcomAndYoung.Windows.Forms
         ' Controls added after the start layout are taken as they are when first met.
         Private Sub Record(ByVal parent As Control)
             For Each c As Control In parent.Controls
-                If Not mStart.ContainsKey(c) Then mStart(c) = Tuple.Create(c.Bounds, c.Font.Size, LineHeight(c.Font, c.Font.Size))
+                If Not mStart.ContainsKey(c) Then mStart(c) = Tuple.Create(c.Bounds, c.Font.Size)
                 Record(c)
             Next
         End Sub
@@ -81,7 +81,7 @@ Namespace LarcomAndYoung.Windows.Forms
                 Dim NewWidth As Integer = CInt(r.Width * sx), NewHeight As Integer = CInt(r.Height * sy)
                 Dim NewFontSize As Single = CSng(mStart(c).Item2 * Math.Min(sx, sy))
                 Dim room As Size = New Size(NewWidth, NewHeight) - (c.Size - c.ClientSize)
-                Do While TypeOf c Is Label AndAlso NewFontSize > 1 AndAlso TextSize(c.Font, NewFontSize, c.Text, room.Width).Height > room.Height AndAlso LineHeight(c.Font, NewFontSize) > mStart(c).Item3 * Math.Min(sx, sy)
+                Do While TypeOf c Is Label AndAlso NewFontSize > 1 AndAlso TextSize(c.Font, NewFontSize, c.Text, room.Width).Height > room.Height AndAlso LineHeight(c.Font, NewFontSize) > LineHeight(c.Font, mStart(c).Item2) * Math.Min(sx, sy)
                     NewFontSize -= 0.25F
                 Loop
                 Dim IgnoreControl As Boolean = False
