@@ -58,7 +58,7 @@ Public Class BootStrapGraphDialog
             End If
             ' Defaults parameter 2 to a different item from parameter 1: the first item, unless
             ' parameter 1 already is the first.
-            If .NParms > 1 And cmbParm1.SelectedIndex <> 0 Then
+            If .NParms = 1 Or cmbParm1.SelectedIndex <> 0 Then
                 cmbParm2.SelectedIndex = 0
             Else
                 cmbParm2.SelectedIndex = 1
@@ -356,7 +356,7 @@ Public Class BootStrapGraphDialog
             Next i
 
             'need 2 additional data points per subset to indicate zero frequency outside range of available data
-            Pesgo1.PeData.Points = Reps + 2
+            Pesgo1.PeData.Points = Math.Max(Reps, Bars) + 2
             Pesgo1.PeData.Subsets = 2
             Pesgo1.PePlot.RYAxisComparisonSubsets = 1 'graph subset 1 has axis on right
 
@@ -398,6 +398,10 @@ Public Class BootStrapGraphDialog
                 ' Step height is 1/Reps of the total. With 200 runs the first sorted value is at
                 ' 0.5% and the last at 100%.
                 Pesgo1.PeData.Y(SUBSET2, i + 1) = 100 * ((i + 1) / Reps)
+            Next i
+            For i = Reps + 1 To Pesgo1.PeData.Points - 2
+                Pesgo1.PeData.X(SUBSET2, i) = Saver(Reps - 1)
+                Pesgo1.PeData.Y(SUBSET2, i) = 100
             Next i
 
             'make the bounding coordinates 0% either side of range
@@ -478,10 +482,10 @@ Public Class BootStrapGraphDialog
                 Pesgo1.PeUserInterface.Cursor.Subset = 1
                 ' Starts the cursor midway along the runs. In the histogram the cumulative subset
                 ' is used because it has one point per run, while the bars have one per bin.
-                Pesgo1.PeUserInterface.Cursor.Point = CInt(gfitCurrentFit.BootstrapRounds / 2)
+                Pesgo1.PeUserInterface.Cursor.Point = CInt(Pesgo1.PeData.Points / 2)
             Else
                 Pesgo1.PeUserInterface.Cursor.Subset = 0
-                Pesgo1.PeUserInterface.Cursor.Point = CInt(gfitCurrentFit.BootstrapRounds / 2)
+                Pesgo1.PeUserInterface.Cursor.Point = CInt(Pesgo1.PeData.Points / 2)
             End If
             Pesgo1.Focus()
         Else
