@@ -196,6 +196,9 @@ Partial Friend Class BoundsForm
                 Me.ParameterName(Row).Top = 40 + 25 * (Row - 2 * MaxRows)
                 Me.LowerB(Row).Top = 38 + 25 * (Row - 2 * MaxRows)
                 Me.UpperB(Row).Top = 38 + 25 * (Row - 2 * MaxRows)
+                Me.ParameterName(Row).Visible = False
+                Me.LowerB(Row).Visible = False
+                Me.UpperB(Row).Visible = False
             Next Row
             'UPGRADE_WARNING: Couldn't resolve default property of object gfitCurrentFit.MaxParms. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
             If gfitCurrentFit.MaxParms > 3 * MaxRows Then
@@ -206,6 +209,9 @@ Partial Friend Class BoundsForm
                     Me.ParameterName(Row).Top = 40 + 25 * (Row - 3 * MaxRows)
                     Me.LowerB(Row).Top = 38 + 25 * (Row - 3 * MaxRows)
                     Me.UpperB(Row).Top = 38 + 25 * (Row - 3 * MaxRows)
+                    Me.ParameterName(Row).Visible = False
+                    Me.LowerB(Row).Visible = False
+                    Me.UpperB(Row).Visible = False
                 Next Row
             End If
 		End If
