@@ -217,7 +217,7 @@ Partial Class ClavForm
     Private Sub MeniscusInput_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MeniscusInput.Leave
         ' Inner is lowered first so the range check below, whose lower limit is Inner, accepts the
         ' entered meniscus.
-        If CSng(MeniscusInput.Text) < gclvCurrentClavParms.Inner Then
+        If CSng(MeniscusInput.Text) < gclvCurrentClavParms.Inner And CSng(MeniscusInput.Text) >= 5.5 Then
             MsgBox("Meniscus position cannot be less than inner radius---changing inner radius to match your input", MsgBoxStyle.Information, WGNLLS1.TheProgram)
             InnerInput.Value = MeniscusInput.Value
             gclvCurrentClavParms.Inner = MeniscusInput.Value
@@ -521,7 +521,7 @@ Partial Class ClavForm
         ' Total steps, e.g. 2000 + 9 * 600 = 7400 for 10 scans. Divider 7400 / 50 = 148 gives
         ' about 50 plot and progress updates per run.
         RowCount = nscans + (gclvCurrentClavParms.NumSets - 1) * increment
-        Dim Divider As Integer = RowCount / 50
+        Dim Divider As Integer = System.Math.Max(1, CInt(RowCount / 50))
 
         For i = 1 To gclvCurrentClavParms.NumSets
             Call ClaverieOuterIterStart2(i)
