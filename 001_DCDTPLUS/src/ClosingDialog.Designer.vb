@@ -42,7 +42,7 @@ Partial Class ClosingDialog
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle)
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle)
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle)
-        Me.TableLayoutPanel1.Controls.Add(Me.cmdNoToAll, 0, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.cmdNoToAll, 1, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.cmdYesToAll, 0, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.cmdCancel, 3, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.cmdAskEach, 2, 0)
