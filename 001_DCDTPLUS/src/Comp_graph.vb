@@ -104,7 +104,7 @@ Friend Class Comp_graph
                 SRatios(Counter) = SRatios(BlankCounter)
 
 
-                For Counter2 = 0 To SetPoints(Counter)
+                For Counter2 = 0 To SetPoints(Counter) - 1
                     XVals(Counter2, Counter) = XVals(Counter2, BlankCounter)
                     YVals(Counter2, Counter) = YVals(Counter2, BlankCounter)
                 Next Counter2
@@ -216,7 +216,7 @@ Friend Class Comp_graph
         Dim MaxPoint As Integer
 
         AnalWindows(index) = frm
-        SetPoints(index) = UBound(frm.DCDT.GofS) + 1
+        SetPoints(index) = Math.Min(UBound(frm.DCDT.GofS) + 1, MaxPlotPts)
         If SetPoints(index) > LongestSet Then
             LongestSet = SetPoints(index)
         End If
@@ -280,7 +280,7 @@ Friend Class Comp_graph
 
         ' Minimized state is checked on every redraw, so a restored window is plotted again
         ' without a new transfer.
-        For Counter = 0 To UBound(UsedSets)
+        For Counter = 0 To TotalSets - 1
             If AnalWindows(Counter).WindowState = FormWindowState.Minimized Then
                 UsedSets(Counter) = False
             Else
@@ -291,7 +291,7 @@ Friend Class Comp_graph
         ' Initialize
         AllS20w = True
 
-        For Counter = 0 To UBound(UsedSets)
+        For Counter = 0 To TotalSets - 1
             If UsedSets(Counter) Then
                 ' The first used set fixes the type, and any later difference makes the overlay
                 ' mixed (3).
@@ -522,7 +522,14 @@ Friend Class Comp_graph
             ' The text box edits the set chosen by the 1-based spinner.
             Dim Loc As Integer = spnLegendSelect.Value - 1
             SetLabels(Loc) = txtLegendEdit.Text
-            graOverlay.PeString.SubsetLabels(Loc) = SetLabels(Loc)
+            If UsedSets(Loc) Then
+                ' Skipped sets have no subset, so only the plotted sets before this one are counted.
+                Dim SubsetLoc As Integer = 0
+                For Counter As Integer = 0 To Loc - 1
+                    If UsedSets(Counter) Then SubsetLoc += 1
+                Next Counter
+                graOverlay.PeString.SubsetLabels(SubsetLoc) = SetLabels(Loc)
+            End If
 
             SetLabelEdited(Loc) = True
             graOverlay.PeFunction.ReinitializeResetImage()
