@@ -89,11 +89,11 @@ Partial Module DCDTModule
             ReDim .YFit(.NPts - 1, 0)
             For j = 0 To .NPts - 1
                 .YFit(j, 0) = CSng(fcn(j, 0))
-                ' WasAborted is reset after each message, so a failed point reports and the loop
-                ' continues with the next point.
+                ' The simulation stops at the failed point. WasAborted stays set, so Simulate2
+                ' keeps the data, and Simulate clears it.
                 If .WasAborted Then
-                    .WasAborted = False
                     MsgBox("Error" & ErrorToString(Err.Number) & " during Simulate routine, aborting.", MsgBoxStyle.Exclamation, TheProgram)
+                    Exit Sub
                 End If
             Next
             ' Residuals need the full YFit array, so they come after the loop.
@@ -106,6 +106,7 @@ Partial Module DCDTModule
 
         Simulate1()
         With gfitCurrentFit
+            If .WasAborted Then Exit Sub
             For j = 0 To .NPts - 1
                 .Y(j, 0) = .YFit(j, 0)
             Next
@@ -174,6 +175,7 @@ Partial Module DCDTModule
             Next
 
             ' The amplitude parameter is a natural log, so Exp keeps the amplitude positive.
+            If k = 0 Then Return 0
             Return Exp(gfitCurrentFit.Parms(3 * index)) * sum1 / k
         End If 'improved method
 
@@ -291,6 +293,7 @@ L0:
                 Else ' the first data point's npr is less than or equal gsSmin
                     'just set rterm = to the value of the first data point
                     Sig0 = CSng(Species_dcdt(index, gfitCurrentFit.X(pt, 0)))
+                    S = gfitCurrentFit.X(pt, 0)
                     Rterm1 = Sig0 * Tmean / gfitCurrentFit.X(pt, 0)
                 End If
             Else
