@@ -515,16 +515,16 @@ Partial Module DCDTModule
                 ' For interference, the window left by the last scan of the previous loop is
                 ' reused for every scan.
                 If Not .Interference Then FindMatchIndices(ipt1, ipt2, i)
+                sum = 0
+                YAve = 0
+                index = .SetMap(i)
                 For ipt = ipt1 To ipt2
-                    sum = 0
-                    YAve = 0
-                    index = .SetMap(i)
                     d1 = .DespikedY(ipt, i) - .Offset(index)
                     sum += d1
                     YAve += d1 ^ 2
-                    diff += YAve - (sum ^ 2) / (ipt2 - ipt1 + 1)
-                    NPoints += ipt2 - ipt1 + 1
                 Next ipt
+                diff += YAve - (sum ^ 2) / (ipt2 - ipt1 + 1)
+                NPoints += ipt2 - ipt1 + 1
             Next i
             ' rms is assigned only on this path; an early exit or error leaves the caller's value
             ' unchanged.
@@ -669,7 +669,7 @@ ErrHandle:
                 ileft = 0
                 .MatchLeft = .DespikedX(0, L)
             Else
-                For ipt = 0 To .SetPoints(L) - 1
+                For ipt = 0 To .DespikedPoints(L) - 1
                     If (.DespikedX(ipt, L) >= .MatchLeft) Then
                         ileft = ipt
                         Exit For
@@ -682,7 +682,7 @@ ErrHandle:
                 iright = ileft + 11
                 .MatchRight = .DespikedX(iright, L)
             Else
-                For ipt = ileft + 1 To .SetPoints(L) - 1
+                For ipt = ileft + 1 To .DespikedPoints(L) - 1
                     ' iright is the last point not beyond MatchRight, and at least ileft+1. If no
                     ' point passes MatchRight, iright keeps the value passed in.
                     If (.DespikedX(ipt, L) > .MatchRight) Then
