@@ -155,7 +155,7 @@ Partial Module DCDTModule
                         ElseIf ConstraintTable(Parm2 - 1) Then
                             HoldDER(Parm2 - 1) -= HoldDER(Parm1) * .Parms(Parm2) / .Parms(Parm2 - 1)
                         End If
-                        If .ParmsFitted(Parm2) > -1 Then .DER(.ParmsFitted(Parm2)) -= .MConstraints(f).Ratio * HoldDER(Parm1)
+                        If .ParmsFitted(Parm2) > -1 Then .DER(.ParmsFitted(Parm2)) += .MConstraints(f).Ratio * HoldDER(Parm1)
                     Else
                         ' Power-law case, matching DoConstraint: the linked M depends on both
                         ' species' s and on the linked-to M.
