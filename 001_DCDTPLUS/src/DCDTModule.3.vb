@@ -193,9 +193,9 @@ Partial Module DCDTModule
           ' A position outside the fit range is pulled 3(n+1) grid points inside the end it
           ' crossed, so each species lands on a different point. This needs nsym + 3(n+1) and
           ' nasym - 3(n+1) to stay within 0 to nptsr - 1.
-          If .Parms(i) < R(nsym) Then
+          If .Parms(i) * gdcCurrentDCDT.SRatio < R(nsym) Then
             .Parms(i) = R(nsym + 3 * (n + 1)) / gdcCurrentDCDT.SRatio
-          ElseIf .Parms(i) > R(nasym) Then
+          ElseIf .Parms(i) * gdcCurrentDCDT.SRatio > R(nasym) Then
             .Parms(i) = R(nasym - 3 * (n + 1)) / gdcCurrentDCDT.SRatio
           End If
           imax = CInt((.Parms(3 * n + 1) * gdcCurrentDCDT.SRatio - R(0)) / (R(1) - R(0)))
