@@ -240,6 +240,9 @@ Partial Module DCDTModule
         End If
         If flag2 Then
             k = 3 * points
+            ' Error offsets take the same y scaling as the data block.
+            V = 1
+            If gdcCurrentDCDT.IsS20w Then V = gdcCurrentDCDT.SRatio
             For i = 0 To points - 1
                 Size = 3 * i
                 j = Size + 1
@@ -248,11 +251,11 @@ Partial Module DCDTModule
                 xValues(j) = xValues(Size)
                 xValues(n) = -3.4E+38
                 If flag Then
-                    yValues(Size) = yValues(i + k) - gdcCurrentDCDT.GHatofSErrors(i) / gdcCurrentDCDT.GHatNormFactor
-                    yValues(j) = yValues(i + k) + gdcCurrentDCDT.GHatofSErrors(i) / gdcCurrentDCDT.GHatNormFactor
+                    yValues(Size) = yValues(i + k) - gdcCurrentDCDT.GHatofSErrors(i) / gdcCurrentDCDT.GHatNormFactor / V
+                    yValues(j) = yValues(i + k) + gdcCurrentDCDT.GHatofSErrors(i) / gdcCurrentDCDT.GHatNormFactor / V
                 Else
-                    yValues(Size) = yValues(i + k) - gdcCurrentDCDT.GofSErrors(i) / gdcCurrentDCDT.GsNormFactor
-                    yValues(j) = yValues(i + k) + gdcCurrentDCDT.GofSErrors(i) / gdcCurrentDCDT.GsNormFactor
+                    yValues(Size) = yValues(i + k) - gdcCurrentDCDT.GofSErrors(i) / gdcCurrentDCDT.GsNormFactor / V
+                    yValues(j) = yValues(i + k) + gdcCurrentDCDT.GofSErrors(i) / gdcCurrentDCDT.GsNormFactor / V
                 End If
 
                 yValues(n) = -3.4E+38
@@ -316,7 +319,7 @@ Partial Module DCDTModule
             ' a quarter of their squared term.
             error2 = (gdcCurrentDCDT.GHatofSErrors(0) * gdcCurrentDCDT.GHatofS(0, 0) / 2) ^ 2
             error2 = error2 + (gdcCurrentDCDT.GHatofSErrors(points - 1) * gdcCurrentDCDT.GHatofS(points - 1, 0) / 2) ^ 2
-            erravg = (gdcCurrentDCDT.GHatofSErrors(0) ^ 2 + gdcCurrentDCDT.GHatofSErrors(points - 1) ^ 2) / 2
+            erravg = (gdcCurrentDCDT.GHatofSErrors(0) ^ 2 + gdcCurrentDCDT.GHatofSErrors(points - 1) ^ 2) / 4
             For i = 1 To points - 2
                 error2 += (gdcCurrentDCDT.GHatofSErrors(i) * gdcCurrentDCDT.GHatofS(i, 0)) ^ 2
                 erravg += (gdcCurrentDCDT.GHatofSErrors(i)) ^ 2
@@ -324,7 +327,7 @@ Partial Module DCDTModule
         Else
             error2 = (gdcCurrentDCDT.GofSErrors(0) * gdcCurrentDCDT.GofS(0, 0) / 2) ^ 2
             error2 = error2 + (gdcCurrentDCDT.GofSErrors(points - 1) * gdcCurrentDCDT.GofS(points - 1, 0) / 2) ^ 2
-            erravg = (gdcCurrentDCDT.GofSErrors(0) ^ 2 + gdcCurrentDCDT.GofSErrors(points - 1) ^ 2) / 2
+            erravg = (gdcCurrentDCDT.GofSErrors(0) ^ 2 + gdcCurrentDCDT.GofSErrors(points - 1) ^ 2) / 4
             For i = 1 To points - 2
                 error2 += (gdcCurrentDCDT.GofSErrors(i) * gdcCurrentDCDT.GofS(i, 0)) ^ 2
                 erravg += (gdcCurrentDCDT.GofSErrors(i)) ^ 2
@@ -332,7 +335,7 @@ Partial Module DCDTModule
         End If
         ' Combines the scatter of the s-weighted sum with the scatter of the total, as the error
         ' of the ratio AvgS.
-        ErrAvgS = gdcCurrentDCDT.SRatio * System.Math.Sqrt(Math.Abs(error2 / average1 ^ 2 + (AvgS / average1) ^ 2 * erravg))
+        ErrAvgS = gdcCurrentDCDT.SRatio * System.Math.Sqrt(Math.Abs(error2 / average1 ^ 2 + (average2 / average1 / average1) ^ 2 * erravg))
         ErrAvgC = System.Math.Sqrt(erravg) * gdcCurrentDCDT.SResolution
         Pesgo1.PeString.MainTitle = "weight average s = " & Format$(AvgS, "##0.000") & " +/- " & Format$(ErrAvgS, "0.000")
         ' Total concentration is only shown for unnormalized data, where the area carries the
