@@ -36,8 +36,8 @@ Partial Module DCDTModule
       index = gdcCurrentDCDT.NPairs - (gdcCurrentDCDT.DcdtSections - 1) * CShort(gdcCurrentDCDT.NPairs \ gdcCurrentDCDT.DcdtSections)
       mw0 = (gscnCurrentScans.ForceIntegral(gdcCurrentDCDT.ReferenceMap(gdcCurrentDCDT.NPairs - 1)) + _
           gscnCurrentScans.ForceIntegral(gscnCurrentScans.SetMap(gdcCurrentDCDT.NPairs - index))) / (2 * gdcCurrentDCDT.OmegaSquared)
-      mw0 = (160 * gdcCurrentDCDT.OmegaSquared * mw0) / ((gscnCurrentScans.ForceIntegral(gdcCurrentDCDT.ReferenceMap(gdcCurrentDCDT.NPairs - index)) - _
-        gscnCurrentScans.ForceIntegral(gscnCurrentScans.SetMap(gdcCurrentDCDT.NPairs - 1 - index))) * gscnCurrentScans.RPM(gscnCurrentScans.SetMap(0)) * 0.001)
+      mw0 = (160 * gdcCurrentDCDT.OmegaSquared * mw0) / ((gscnCurrentScans.ForceIntegral(gdcCurrentDCDT.ReferenceMap(gdcCurrentDCDT.NPairs - 1)) - _
+        gscnCurrentScans.ForceIntegral(gscnCurrentScans.SetMap(gdcCurrentDCDT.NPairs - index))) * gscnCurrentScans.RPM(gscnCurrentScans.SetMap(0)) * 0.001)
       ' The lower of the first-section and last-section limits is kept. Both use the rotor speed
       ' of the first scan in SetMap.
       If (mw0 < mw) Then mw = mw0
