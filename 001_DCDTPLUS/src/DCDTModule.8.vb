@@ -303,7 +303,7 @@ Partial Module DCDTModule
         End If
 
         If gdcCurrentDCDT.IsS20w Then
-            If vnum < 1.04 Then
+            If vnum < 1.04F Then
                 MsgBox("This fit was saved using a program version that did not store the solvent viscosity " _
                 & "and vbar at 20 degrees values needed for conversion from raw sedimentation coefficients " _
                 & "to s(20,w) units. (Sorry about that!). Therefore please confirm that information in the " _
@@ -321,7 +321,7 @@ Partial Module DCDTModule
                     ConvertToS20w()
                 End If
 
-            ElseIf vnum = 1.04 Then
+            ElseIf vnum = 1.04F Then
                 Dim temp1 As Single
                 Dim temp2 As Single
                 temp1 = 1 - gdcCurrentDCDT.Vbar(0) * gdcCurrentDCDT.SolventDensity
