@@ -343,6 +343,7 @@ Partial Module DCDTModule
             'retry once with the radius limit just beyond the first data point
             RaoValue = CSng(R(0) + 0.02)
             Highest = -1.00000000150132E+38
+            Lowest = 1.00000000410197E+38
             blnFoundInflection = True
         Loop
 
