@@ -481,6 +481,7 @@ Partial Module DCDTModule
                 Catch errCurrent As Exception
                     MsgBox("Error - '" & Err.Description & "' during text write operation. Aborting...", MsgBoxStyle.Exclamation, TheProgram)
                     gfrmMainForm.Cursor = Cursors.Default       'return cursor to default
+                    FileClose(file)
                     Exit Sub
                 End Try
                 'close the file
