@@ -3,7 +3,8 @@ Module FDISTRIB
     'https://en.wikipedia.org/wiki/Incomplete_beta_function
     Function BetaCF(ByRef a As Single, ByRef b As Single, ByRef x As Single) As Single
         'Continued fraction for the incomplete beta function (Numerical Recipes recurrence)
-        Dim Eps As Single = 0.0000000001
+        Dim Eps As Single = 0.0000003
+        Const MaxIter As Single = 10000.0F
         Dim em, tem, d, ap, bp, app, bpp, aold, m As Single
         Dim am, bm, az, bz, Qab, Qap, Qam As Single
         am = 1.0F
@@ -34,7 +35,7 @@ Module FDISTRIB
             az = app / bpp
             bz = 1.0F
             m = m + 1.0F
-        Loop Until Math.Abs(az - aold) < Eps * Math.Abs(az)
+        Loop Until Math.Abs(az - aold) < Eps * Math.Abs(az) Or m > MaxIter
         BetaCF = az
     End Function
 
