@@ -49,10 +49,10 @@ Public Class GofSFit
         nfit.NumSpecies = Me.NumSpecies
         MatInv.ArrayClone(Me.FitPoints, nfit.FitPoints)
         nfit.kDaUnits = Me.kDaUnits
-        ' These arrays are assigned by reference, so both fits share them afterwards. FitPoints,
-        ' by contrast, goes through MatInv.ArrayClone.
-        nfit.SConstraints = Me.SConstraints
-        nfit.MConstraints = Me.MConstraints
+        ' These arrays are cloned, so each fit keeps its own constraints afterwards. FitPoints
+        ' goes through MatInv.ArrayClone.
+        nfit.SConstraints = If(Me.SConstraints Is Nothing, Nothing, DirectCast(Me.SConstraints.Clone(), SConstraint()))
+        nfit.MConstraints = If(Me.MConstraints Is Nothing, Nothing, DirectCast(Me.MConstraints.Clone(), SConstraint()))
         nfit.FitSMin = Me.FitSMin
         nfit.FitSMax = Me.FitSMax
     End Sub
