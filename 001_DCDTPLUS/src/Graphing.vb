@@ -87,13 +87,23 @@ Module Graphing
                 lblPrompt.Text = "dragging position marker..."
                 ' The outline takes the dragged marker's own colour.
                 pbVMarker.BackColor = Pesgo1.PeAnnotation.Line.XAxisColor(uHotSpot.Data1)
-                ' The plot corners here come from the manual limits even when zoomed.
-                ' MarkerMouseMove switches to the zoom limits.
-                dblX = Pesgo1.PeGrid.Configure.ManualMinX
-                dblY = Pesgo1.PeGrid.Configure.ManualMinY
+                ' The plot corners come from the zoom limits while zoomed, as in
+                ' MarkerMouseMove.
+                If Pesgo1.PeGrid.Zoom.Mode Then
+                    dblX = Pesgo1.PeGrid.Zoom.MinX
+                    dblY = Pesgo1.PeGrid.Zoom.MinY
+                Else
+                    dblX = Pesgo1.PeGrid.Configure.ManualMinX
+                    dblY = Pesgo1.PeGrid.Configure.ManualMinY
+                End If
                 Pesgo1.PeFunction.ConvPixelToGraph(intTemp, intLeftP, intBottomP, dblX, dblY, False, False, True)
-                dblX = Pesgo1.PeGrid.Configure.ManualMaxX
-                dblY = Pesgo1.PeGrid.Configure.ManualMaxY
+                If Pesgo1.PeGrid.Zoom.Mode Then
+                    dblX = Pesgo1.PeGrid.Zoom.MaxX
+                    dblY = Pesgo1.PeGrid.Zoom.MaxY
+                Else
+                    dblX = Pesgo1.PeGrid.Configure.ManualMaxX
+                    dblY = Pesgo1.PeGrid.Configure.ManualMaxY
+                End If
                 Pesgo1.PeFunction.ConvPixelToGraph(intTemp, intRightP, intTopP, dblX, dblY, False, False, True)
                 ' Chart pixels are offset by the chart's Left and Top to place the box in the
                 ' coordinates of the chart's container.
@@ -220,7 +230,7 @@ Module Graphing
         ' Custom menu indexes must match the cases in ProcessCustomMenu: 0 is coordinates, 1 is
         ' rounding, 2 is the "|" separator, and 3 is printing.
         Pesgo1.PeUserInterface.Menu.CustomMenuText(0) = "Display Mouse Coordinates"
-        Pesgo1.PeUserInterface.Menu.CustomMenuState(1, 0) = Gigasoft.ProEssentials.Enums.CustomMenuState.Unchecked
+        Pesgo1.PeUserInterface.Menu.CustomMenuState(0, 0) = Gigasoft.ProEssentials.Enums.CustomMenuState.Unchecked
         Pesgo1.PeUserInterface.Menu.CustomMenuLocation(0) = CType(1, Gigasoft.ProEssentials.Enums.CustomMenuLocation)
         Pesgo1.PeUserInterface.Menu.CustomMenuText(1) = "Round Axis Scales After Zoom"
         Pesgo1.PeUserInterface.Menu.CustomMenuState(1, 0) = Gigasoft.ProEssentials.Enums.CustomMenuState.Checked
@@ -342,7 +352,7 @@ Module Graphing
         Else
             ' The horizontal marker outline follows the raw Y with no clamping.
             lblPrompt.Text = "dragging marker, Y = " & Format(dblY, "")
-            Pesgo1.PeAnnotation.Line.XAxis(gintMarkerDragged - 1) = dblY
+            Pesgo1.PeAnnotation.Line.YAxis(0) = dblY
             If Pesgo1.PeGrid.Zoom.Mode Then
                 dblX = Pesgo1.PeGrid.Zoom.MinX
                 dblY = Pesgo1.PeGrid.Zoom.MinY
@@ -1281,7 +1291,7 @@ Module Graphing
     Public Sub FormatRYTicsZoomed(ByRef pesgo1 As MyControls.MyPesgo)
         Dim lngTemp As Single
         If pesgo1.PeGrid.Configure.RYAxisScaleControl() = Gigasoft.ProEssentials.Enums.ScaleControl.Log Then
-            If pesgo1.PeGrid.Zoom.MinY < -5 Or pesgo1.PeGrid.Zoom.MaxY > 6 Then
+            If pesgo1.PeGrid.Zoom.MinRY < -5 Or pesgo1.PeGrid.Zoom.MaxRY > 6 Then
                 pesgo1.RYAxisScientific = True
                 pesgo1.RYTicDecimals = 1
             Else
