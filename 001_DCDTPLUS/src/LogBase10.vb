@@ -26,7 +26,7 @@ Module LogBase10
         Try
             decade = 10 ^ (Int(LOG10(Math.Abs(x))) - Places + 1)
             ' CShort overflows past 32767 digits, and the Catch then returns x unchanged.
-            Digits = CShort(x / decade)
+            Digits = CShort(Int(x / decade))
             y = Digits * decade
         Catch ex As Exception
             y = x
