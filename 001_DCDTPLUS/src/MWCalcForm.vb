@@ -451,7 +451,10 @@ Friend Class MWCalcForm
     Private Sub VBarInput_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles VBarInput.Leave
         Dim SpIndex As Short
         VBarInput.Text = Format(locVBar, "0.000##")
-        If DCDTModule.gdcCurrentDCDT.IsS20w Then Exit Sub
+        If DCDTModule.gdcCurrentDCDT.IsS20w Then
+            Unhighlight(VBarInput)
+            Exit Sub
+        End If
 
         ' With a species chosen, only its vbar changes. Otherwise all MaxSpecies entries get the
         ' same value.
