@@ -124,7 +124,7 @@ MATINV10:
         Dim ERR As Integer = 0
 
         ' A must be square with the same bounds in both dimensions.
-        If Not (lo = LBound(A, 2) And up = UBound(A, 2)) Then GoTo MATLU10
+        If Not (lo = LBound(A, 2) And up = UBound(A, 2)) Then ERR = -1 : GoTo MATLU10
         Dim scale(up) As Double
         count = 0
         [continue] = -1
@@ -170,7 +170,7 @@ MATINV10:
                 GoTo MATLU10
             End If
 
-            If k > 1 Then
+            If k > lo Then
                 ' The local seps shadows the module constant and holds the previous step's scaled
                 ' pivot. A far smaller pivot sets ERR to 199, but elimination continues.
                 If big < deps * seps Then
