@@ -122,7 +122,7 @@ Module NUMINPUT
             ' DecimalMarker is the character code of "," or "."; the other separator falls to Case
             ' Else and is rejected.
             Case Is = DecimalMarker
-                If InStr(Sent, ".") <> 0 Then ' only one "."
+                If InStr(Sent, Chr(DecimalMarker)) <> 0 Then ' only one decimal marker
                     key = System.Windows.Forms.Keys.None
                 ElseIf (Selected >= E_Loc) And E_Loc > 0 Then
                     ' A decimal marker is refused at or after the exponent letter.
@@ -203,7 +203,7 @@ Module NUMINPUT
                 Else : key = System.Windows.Forms.Keys.None
                 End If
             Case Is = DecimalMarker
-                If InStr(Sent, ".") <> 0 Then ' only one "."
+                If InStr(Sent, Chr(DecimalMarker)) <> 0 Then ' only one decimal marker
                     key = System.Windows.Forms.Keys.None
                 ElseIf (Selected >= E_Loc) And E_Loc > 0 Then
                     key = System.Windows.Forms.Keys.None
@@ -353,35 +353,35 @@ errChk:
                                             If Cntrl5.Controls.Count <> 0 Then 'TRIPLE Frames
                                                 For Each Cntrl6 In Cntrl5.Controls
                                                     With Cntrl6.Font
-                                                        Cntrl.Font = New System.Drawing.Font(.FontFamily, (.Size * 120 / Font_DPI), .Style)
-                                                        .Dispose()
+                                                        Cntrl6.Font = New System.Drawing.Font(.FontFamily, (.Size * 120 / Font_DPI), .Style)
+                                                        If Not .Equals(Cntrl6.Parent.Font) Then .Dispose()
                                                     End With
                                                 Next Cntrl6
                                             Else 'Frame contains a single frame
                                                 With Cntrl5.Font
-                                                    Cntrl.Font = New System.Drawing.Font(.FontFamily, (.Size * 120 / Font_DPI), .Style)
-                                                    .Dispose()
+                                                    Cntrl5.Font = New System.Drawing.Font(.FontFamily, (.Size * 120 / Font_DPI), .Style)
+                                                    If Not .Equals(Cntrl5.Parent.Font) Then .Dispose()
                                                 End With
                                             End If
                                         Next Cntrl5
                                     Else 'Frame contains a single frame
                                         With Cntrl4.Font
-                                            Cntrl.Font = New System.Drawing.Font(.FontFamily, (.Size * 120 / Font_DPI), .Style)
-                                            .Dispose()
+                                            Cntrl4.Font = New System.Drawing.Font(.FontFamily, (.Size * 120 / Font_DPI), .Style)
+                                            If Not .Equals(Cntrl4.Parent.Font) Then .Dispose()
                                         End With
                                     End If
                                 Next Cntrl4
                             Else 'Frame contains a single frame
                                 With Cntrl3.Font
-                                    Cntrl.Font = New System.Drawing.Font(.FontFamily, (.Size * 120 / Font_DPI), .Style)
-                                    .Dispose()
+                                    Cntrl3.Font = New System.Drawing.Font(.FontFamily, (.Size * 120 / Font_DPI), .Style)
+                                    If Not .Equals(Cntrl3.Parent.Font) Then .Dispose()
                                 End With
                             End If
                         Next Cntrl3
                     Else 'Frame contains a single frame
                         With Cntrl2.Font
-                            Cntrl.Font = New System.Drawing.Font(.FontFamily, (.Size * 120 / Font_DPI), .Style)
-                            .Dispose()
+                            Cntrl2.Font = New System.Drawing.Font(.FontFamily, (.Size * 120 / Font_DPI), .Style)
+                            If Not .Equals(Cntrl2.Parent.Font) Then .Dispose()
                         End With
                     End If
                 Next Cntrl2
@@ -389,7 +389,7 @@ errChk:
                 With Cntrl.Font
                     ' Factor 120 / Font_DPI: at 96 DPI a 9 pt font becomes 11.25 pt.
                     Cntrl.Font = New System.Drawing.Font(.FontFamily, (.Size * 120 / Font_DPI), .Style)
-                    .Dispose()
+                    If Not .Equals(Cntrl.Parent.Font) Then .Dispose()
                 End With
             End If
         Next Cntrl
@@ -446,18 +446,23 @@ errChk:
         ' key below is read instead.
         RegistryObject = RegistryObject.OpenSubKey("Display")
         If RegistryObject IsNot Nothing Then
+            Dim DisplayKey As RegistryKey = RegistryObject
             RegistryObject = RegistryObject.OpenSubKey("Settings")
+            DisplayKey.Close()
         End If
         If RegistryObject Is Nothing Then
             RegistryObject = Registry.CurrentConfig
             RegistryObject = RegistryObject.OpenSubKey("Software")
+            Dim SoftwareKey As RegistryKey = RegistryObject
             RegistryObject = RegistryObject.OpenSubKey("Fonts")
+            SoftwareKey.Close()
             ' Both reads default to 96 when the value is absent.
             Font_DPI = RegistryObject.GetValue("LogPixels", 96)
         Else
             Font_DPI = RegistryObject.GetValue("DPILogicalX", 96)
             'this DPILogicalY value can be used on off chance that screen is rotated to 90,270
         End If
+        RegistryObject.Close()
     End Sub
 
 End Module
