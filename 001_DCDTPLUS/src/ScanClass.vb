@@ -435,7 +435,7 @@ ReadLine1:  'these words need to be printed
                             RawY(m, iset) = 4.0!
                         End If
                     Else ' We must be in Beckman units, and if so, we want the logarithm of the bottom phase, stored in y!
-                        If z > 0 Then
+                        If z > 0 And y > 0 Then
                             ' Here the logarithm is taken of y. For example, y=10 gives 2.
                             RawY(m, iset) = -CSng(Log(y / 1000) / Log(10))
                         Else
@@ -446,12 +446,13 @@ ReadLine1:  'these words need to be printed
                     RawY(m, iset) = y
                 End If
                 m += 1
-                If m > MaxPtsPerScan Then  'this comes up a lot when running big scans - thus the new value 3000, up from 2500, 10/5/95.
+                If m >= MaxPtsPerScan AndAlso Not EOF(filenumb) AndAlso x <> 0.0F Then  'this comes up a lot when running big scans - thus the new value 3000, up from 2500, 10/5/95.
                     MsgBox("The number of data points per scan exceeds the present limit.  This is probably the result of " & _
                         "restoring a fit from an older program version where the maximum was smaller (current default is 2048 to handle interference scans).  Try exiting " & _
                         "and restarting the program.  If this does not work, increase the MaxPtsPerSet value in the " & TheProgramExeName & _
                         ".ini file, and then try again.", MsgBoxStyle.Exclamation, TheProgram)
-                    ' This path leaves SetPoints(iset) unchanged and ReturnCode as it was.
+                    ' This path leaves SetPoints(iset) unchanged, and ReturnCode 1 marks the scan as not read.
+                    ReturnCode = 1
                     GoTo FinishReadData
                 End If
             Else
@@ -571,8 +572,8 @@ FinishReadData:
                     Exit For
                 End If
             Next k
-            i += 1
             If match Then Exit For
+            i += 1
         Next j
         ' i is now the length of the prefix shared case-insensitively by all parts. The root keeps
         ' the case of the first entry.
@@ -803,9 +804,9 @@ erhand2:
 
 
         nscan.DataFromRoot = Me.DataFromRoot
-        ' Comment is assigned by reference, so both objects share one array. The other arrays are
-        ' cloned. DataFromDirectory, UsedScans and UsedPoints are not copied.
-        nscan.Comment = Me.Comment
+        ' Comment and the other arrays are cloned. DataFromDirectory, UsedScans and UsedPoints are
+        ' not copied.
+        nscan.Comment = CType(Me.Comment.Clone(), String())
         nscan.CurrentIndex = Me.CurrentIndex
         nscan.HighestIndex = Me.HighestIndex
         nscan.LastLoadInterval = Me.LastLoadInterval
@@ -916,7 +917,7 @@ erhand2:
             difference += ((DespikedY(k, i) - nexty) * (nextx - currentx))
         Next
 
-        currentx = nextx
+        currentx = DespikedX(Max(yend - 1, ystart), i)
         nextx = DespikedX(yend, i)
         InterpolateData(nextx, j, nexty)
         difference += ((DespikedY(yend, i) - nexty) * (nextx - currentx)) / 2
@@ -1074,6 +1075,13 @@ ReadLine2:  'real data is next
             End If
         Loop Until EOF(filenumb) = True Or x = 0.0F
         FileClose(filenumb)
+        If m = 0 Then
+            MeanIntensity = 0.0F
+            GoodPoints = 0
+            ReturnCode = 1
+            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+            Exit Sub
+        End If
         MeanIntensity = CSng(sum / m)
 
         'Now let's calculate the measured intensity by throwing out the outliers.  This is now going to use
