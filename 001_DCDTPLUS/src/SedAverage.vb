@@ -296,6 +296,7 @@ Friend Class SedAverage
 
         ErrorText = Format(dcTemp, "##0.000") & " +/- "
         MaxRange = Sqrt(Abs(VarianceConTotal)) * gdcCurrentDCDT.SResolution
+        TempVariance = Sqrt(Abs(VarianceTotal)) * gdcCurrentDCDT.SResolution
         If MaxRange > 0.01 Then
             ErrorText = Format(dcTemp, "##0.000") & " +/- " & Format(MaxRange, "##0.000")
         Else
@@ -456,9 +457,9 @@ L0:
             'round to nearest point value
             Dim BigNumber As Single
             ' This snaps the value to a multiple of SResolution counted from zero, e.g. 2.37 /
-            ' 0.05 = 47.4 → 47 → 2.35. The quotient must fit in a Short, because CShort throws
-            ' beyond 32767 and this handler has no error trap.
-            BigNumber = CShort(tmpEnd / gdcCurrentDCDT.SResolution) * gdcCurrentDCDT.SResolution
+            ' 0.05 = 47.4 → 47 → 2.35. The quotient must fit in an Integer, because CInt throws
+            ' beyond its range and this handler has no error trap.
+            BigNumber = CInt(tmpEnd / gdcCurrentDCDT.SResolution) * gdcCurrentDCDT.SResolution
 
             tmpEnd = Rounded(BigNumber, ROUNDING_VALUE)
 
@@ -516,7 +517,7 @@ L0:
             tmpStart = tmpStart / gdcCurrentDCDT.SRatio
             'round to nearest point value
             Dim BigNumber As Single
-            BigNumber = CShort(tmpStart / gdcCurrentDCDT.SResolution) * gdcCurrentDCDT.SResolution
+            BigNumber = CInt(tmpStart / gdcCurrentDCDT.SResolution) * gdcCurrentDCDT.SResolution
             tmpStart = Rounded(BigNumber, ROUNDING_VALUE)
 
             ' bound it to the actual range of the profile
