@@ -329,11 +329,11 @@ Module WGNLLS1
             alpha_predict = coef2 / (-2 * ssq_quad)
             ssq_predict = .SSQPrevious - 0.25 * coef2 * coef2 / ssq_quad
 
-            If ssq_predict < ssq_try And Math.Abs(0.001) <= alpha_try And _
-               Math.Abs(0.001) > 0.0001 Then
+            If ssq_predict < ssq_try And Math.Abs(alpha_predict) <= alpha_try And _
+               Math.Abs(alpha_predict) > 0.0001 Then
                 alpha_try = .Alpha
-                .Alpha = 0.001
-                If 0.001 > alpha_try Then
+                .Alpha = alpha_predict
+                If alpha_predict > alpha_try Then
                     AddIncrement(frm)
                     If .ParameterUnbounded Then .Alpha = alpha_try
                 End If
@@ -450,7 +450,7 @@ L0:
             ' Caps the ratio at 9E37 so the conversion to Single stays finite when a probe lands
             ' far outside the data's range.
             If Math.Abs(.SSQ / ssqmin) > 9.0E+37 Then
-                FDifference = CSng(9.0E+37 * Math.Sign(.SSQ / ssqmin))
+                FDifference = CSng(-9.0E+37 * Math.Sign(.SSQ / ssqmin))
             Else
                 FDifference = CSng(DesiredF - .SSQ / ssqmin)
             End If
@@ -469,7 +469,7 @@ L0:
             If .Iterations = 0 Then
                 ' StartParms is captured only on the first iteration of a fit.
                 ReDim .StartParms(TrueMaxParms - 1)
-                Array.Copy(.Parms, .StartParms, TrueMaxParms - 1)
+                Array.Copy(.Parms, .StartParms, TrueMaxParms)
                 .NoStartParms = False
             End If
             .Iterations += 1
@@ -1089,7 +1089,7 @@ L0:
 
                         frmWaitReport = ""
                         If j > 0 Or Jt > 0 Then
-                            doneOperations = 100 * (2 * j + Jt) / (4.0F * .NParms)
+                            doneOperations = 100 * (2 * j + Jt) / (2.0F * .NParms)
                             frmwait.ProgressBar1.Value = CInt(doneOperations)
                             frmWaitReport &= "; total time remaining ~"
                             TimeRemain = Date.Now.Subtract(Timer1Start)
@@ -1262,7 +1262,7 @@ L0:
             ' caller's tolerance.
             tol1 = 6.0E-8 * Math.Abs(b) + 0.5 * tolerance
             xm = 0.5 * (c - b)
-            If Math.Abs(xm) <= tol1 Or Math.Abs(fa) < 1.0E-18 Then
+            If Math.Abs(xm) <= tol1 Or Math.Abs(fb) < 1.0E-18 Then
                 ZBRENTroot = b
                 rootFound = 1
             Else
@@ -1407,6 +1407,7 @@ L0:
             .ConfidenceIntervalsComputed = False
             .ConfidenceIntervals = New Single(0, 0) {}
             .CalcResiduals(False)
+            ok = .ShowIterations
             ' Snapshot of the fit and data. saveit.Copy(frm.Fit) copies it back into the fit at
             ' the start of every round, after the last round and on error.
             .Copy(saveit)
@@ -1415,7 +1416,10 @@ L0:
 
             Timer1Start = Date.Now
             For m = 0 To Rounds - 1
-                If .WasAborted Then Exit Sub   ' aborts immediately
+                If .WasAborted Then   ' aborts immediately
+                    saveit.Copy(frm.Fit)
+                    Exit Sub
+                End If
                 If frmwait.Visible Then
                     frmWaitReport = "Working on simulation round # " & Format(m + 1, "")
                     If m > 0 Then
@@ -1450,12 +1454,12 @@ L0:
                 If .NSets > 1 Then
                     For j = 0 To .NPts - 1
                         Do
-                            ' CInt rounds, so NSets*Rnd() can round up to NSets. The loop rejects
-                            ' that value.
-                            k = CInt(.NSets * Rnd())  ' Rnd gives a random number from 0 thru 1
+                            ' Int truncates, so each set from 0 to NSets-1 is equally likely. The
+                            ' loop guards the upper end.
+                            k = CInt(Int(.NSets * Rnd()))  ' Rnd gives a random number from 0 thru 1
                         Loop Until k < .NSets
                         Do
-                            i = CInt(Rnd() * saveit.SetCounts(k))
+                            i = CInt(Int(Rnd() * saveit.SetCounts(k)))
                         Loop Until i < saveit.SetCounts(k)
                         ' In the multi-set branch a single set can receive up to NPts points, so X
                         ' and Y need that many rows.
@@ -1467,7 +1471,7 @@ L0:
                     k = 0
                     For j = 0 To .NPts - 1
                         Do
-                            i = CInt(Rnd() * saveit.SetCounts(k))
+                            i = CInt(Int(Rnd() * saveit.SetCounts(k)))
                         Loop Until i < saveit.SetCounts(k)
                         .X(.SetCounts(k), k) = saveit.X(i, k)
                         .Y(.SetCounts(k), k) = saveit.Y(i, k)
@@ -1506,7 +1510,7 @@ L0:
                 ' Suppresses all progress display during the inner fits.
                 .ShowIterations = False
                 PerformFit(frm)
-                If .Iterations > .MaxIterations Then
+                If .Iterations >= .MaxIterations Then
                     If bootstrapFailedFlag Then
                         MsgBox("Exceeded maximum iteration setting of " & Format(.MaxIterations, "") & _
                                 " in two successive bootstrap rounds, aborting...", CInt(MsgBoxStyle.Exclamation + _
@@ -1673,6 +1677,7 @@ L4:
         frmwait.Label2.Text = ""       'set the label
         With frm.Fit
             .CalcResiduals(False)
+            ok = .ShowIterations
             .ConfidenceIntervalsComputed = False
             .ConfidenceIntervals = New Single(0, 0) {}
 
@@ -1746,7 +1751,7 @@ Adjust_noise_and_redo_simul:
                 .FitCompleted = False       'sets enabled property of the menu bar
                 .ShowIterations = 0
                 PerformFit(frm)
-                If .Iterations > .MaxIterations Then
+                If .Iterations >= .MaxIterations Then
                     If montecarloFailedFlag Then
                         MsgBox("Exceeded maximum iteration setting of " & Format(.MaxIterations, "") & _
                                 " in two successive bootstrap rounds, aborting...", CInt(MsgBoxStyle.Exclamation + _
@@ -1927,6 +1932,7 @@ L0:
             .ConfidenceIntervalsComputed = False
             .ConfidenceIntervals = New Single(0, 0) {}
             .CalcResiduals(False)
+            ok = .ShowIterations
 
             .Copy(saveit)
 
@@ -1982,8 +1988,8 @@ L0:
                 'turn resids into array that we'll pick from at random
                 For l = 0 To .NPts - 1
 Retry_rando:
-                    ll = CInt((.NPts * Rnd()))
-                    If ll >= .NPts - 1 Then
+                    ll = CInt(Int(.NPts * Rnd()))
+                    If ll >= .NPts Then
                         GoTo Retry_rando
                     Else
                         BSresid(l) = templateR(ll)
@@ -2011,7 +2017,7 @@ Retry_rando:
                 .FitCompleted = False       'sets enabled property of the menu bar
                 .ShowIterations = False
                 PerformFit(frm)
-                If .Iterations > .MaxIterations Then
+                If .Iterations >= .MaxIterations Then
                     If bootstrapFailedFlag Then
                         MsgBox("Exceeded maximum iteration setting of " & Format(.MaxIterations, "") & _
                                 " in two successive bootstrap rounds, aborting...", CInt(MsgBoxStyle.Exclamation + _
