@@ -199,6 +199,7 @@ Public Class WNLLSQClass
             GoTo cleanup
         End If
         ReadString(ErrStr, filenum)
+        Dim FileVersionString As String = ErrStr
         ch = CShort(InStr(ErrStr, "."))
         foldername = Right(ErrStr, Len(ErrStr) - ch)
         ErrStr = Left(ErrStr, ch)
@@ -230,7 +231,7 @@ Public Class WNLLSQClass
         version = CSng(Val(ErrStr))
         ' Files older than LowestOkVersion are refused before any state is changed.
         If FileVersionNumber < LowestOkVersion Then
-            MsgBox("This file is a fit from version " & ErrStr & " of this program, which cannot be used with the present version (" & TheProgramVersion & ").  Aborting...", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, TheProgram)
+            MsgBox("This file is a fit from version " & FileVersionString & " of this program, which cannot be used with the present version (" & TheProgramVersion & ").  Aborting...", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, TheProgram)
             GoTo cleanup
         End If
         If FileVersionNumber > version Then
@@ -523,7 +524,8 @@ cleanup1:
 cleanup:
         filenum = Tempfilenum
         FileClose(filenum)
-        gfrmMainForm.Cursor = Cursors.WaitCursor
+        gfrmMainForm.Cursor = Cursors.Default
+        gfrmCurrentfrmMain.Cursor = Cursors.Default
         Application.DoEvents()
         WasAborted = True         'flag that Restore is being aborted
     End Sub
@@ -809,6 +811,7 @@ cleanup:
         End If
         SetGraphDefaults(Pesgo1)
         'This determines the maximum and minimum X values in the graph.
+        lowestx = 1.0E+38F
         If xvarflag = 0 Then
             'the residuals may be displayed against the first independent variable...
             For j = 0 To NSets - 1
@@ -834,9 +837,9 @@ cleanup:
                     If discrete < xmin Then xmin = discrete
                     If discrete > xmax Then xmax = discrete
                 Next i
-                xmin *= XScaleFactor
+                xmin *= YScaleFactor
                 If xmin < lowestx Then lowestx = xmin
-                xmax = XScaleFactor * xmax
+                xmax = YScaleFactor * xmax
                 If xmax > highestx Then highestx = xmax
             Next j
         End If
@@ -876,7 +879,7 @@ cleanup:
             mantissa = CSng(j * 10 ^ i)   'make sure that everything is inside the boxes
             Pesgo1.PeGrid.LineControl = GridLineControl.YAxis
             Pesgo1.PeGrid.Style = GridStyle.Dot
-            Pesgo1.PeGrid.Option.AxisFormatY = "0|." & New String("0"c, -i) & "|"
+            Pesgo1.PeGrid.Option.AxisFormatY = "0|." & New String("0"c, Math.Max(0, -i)) & "|"
             Pesgo1.PeGrid.Configure.ManualScaleControlY = ManualScaleControl.MinMax
             Pesgo1.PeGrid.Configure.ManualMaxY = NSets * mantissa
             Pesgo1.PeGrid.Configure.ManualMinY = -mantissa
@@ -1046,7 +1049,7 @@ cleanup:
         j = CShort(AxisLine / 10 ^ i)
         Pesgo1.PeGrid.LineControl = GridLineControl.YAxis
         Pesgo1.PeGrid.Style = GridStyle.Dot
-        Pesgo1.PeGrid.Option.AxisFormatY = "0|." & New String("0"c, -i) & "|"
+        Pesgo1.PeGrid.Option.AxisFormatY = "0|." & New String("0"c, Math.Max(0, -i)) & "|"
         Pesgo1.PeGrid.Configure.ManualScaleControlY = ManualScaleControl.MinMax
         Pesgo1.PeGrid.Configure.ManualMaxY = j * 10 ^ (i + 1)
         Pesgo1.PeGrid.Configure.ManualMinY = -Pesgo1.PeGrid.Configure.ManualMaxY
@@ -1185,26 +1188,33 @@ cleanup:
         ' AddTabs creates and disposes its own Graphics from cntrl; AddSpaces measures with the
         ' caller's g and leaves disposal to the caller.
         g = cntrl.CreateGraphics()
-        ThisStringLength = g.MeasureString(T, cntrl.Font)
+        Dim format As New System.Drawing.StringFormat
+        format.FormatFlags = Drawing.StringFormatFlags.MeasureTrailingSpaces
+        ThisStringLength = g.MeasureString(T, cntrl.Font, New System.Drawing.PointF(0, 0), format)
         Do Until desiredlength - ThisStringLength.Width <= 0
             T = T + tb
-            ThisStringLength = g.MeasureString(T, cntrl.Font)
+            ThisStringLength = g.MeasureString(T, cntrl.Font, New System.Drawing.PointF(0, 0), format)
         Loop
+        format.Dispose()
         g.Dispose()
     End Sub
 
     ''' <summary>
-    ''' Resid = Y - YFit for points up to SetCounts of each set, using YFit as it stands; fcn is not
-    ''' called here. Resid is reallocated each time, so rows past SetCounts are 0, not -3.4E+38F.
+    ''' Resid = Y - YFit for points up to SetCounts of each set; YFit is first rebuilt through
+    ''' CalcSSQ when FunctionComputed is False. Resid is reallocated each time, so rows past SetCounts are 0, not -3.4E+38F.
     ''' With flag True, SSQ is reset and summed from these residuals.
     ''' </summary>
     Public Sub CalcResiduals(ByVal flag As Boolean)
         Dim i, j As Int32
         'This subroutine calculates std dev of the data
         'and must be called each time the data set or model changes.
+        If Not FunctionComputed Then CalcSSQ()
         Resid = Nothing
         ReDim Resid(MaxCount - 1, NSets - 1)
-        If flag Then SSQ = 0.0
+        If flag Then
+            SSQ = 0.0
+            SSQUnWeighted = 0.0
+        End If
         For j = 0 To NSets - 1
             For i = 0 To SetCounts(j) - 1
                 Resid(i, j) = Y(i, j) - YFit(i, j)
@@ -1727,13 +1737,13 @@ cleanup:
                     Pesgo1.PeColor.ViewingStyle = ViewingStyle.Monochrome
                 End If
                 Pesgo1.PeLegend.Location = LegendLocation.Right
-                For i = 0 To NSets - 1
-                    j = numsubsetsactual - NSets + i    'first index of plotting subsets
+                For i = 0 To NSets - 1 Step reducefactor
+                    j = numsubsetsactual - numsubsetsused + i \ reducefactor    'first index of plotting subsets
                     startindex = j * TotalPtsInFile
                     Pesgo1.PePlot.Methods(j) = CType(15, SGraphPlottingMethods)
                     For k = 0 To SetCounts(i) - 1
                         DataSetX(k + startindex) = CSng(XScaleFactor * gfitCurrentFit.X(k, i))   'x coordinates only
-                        DataSetY(k + startindex) = CSng(-(i + 1))
+                        DataSetY(k + startindex) = CSng(-(i \ reducefactor + 1))
                         Dim tempRes As Single = Resid(k, i)
                         If tempRes > Pesgo1.PeGrid.Configure.ManualMaxZ - 0.0001 Then tempRes = CSng(Pesgo1.PeGrid.Configure.ManualMaxZ - 0.0001)
                         If tempRes < Pesgo1.PeGrid.Configure.ManualMinZ + 0.0001 Then tempRes = CSng(Pesgo1.PeGrid.Configure.ManualMinZ + 0.0001)
@@ -1742,7 +1752,7 @@ cleanup:
                     If SetCounts(i) < TotalPtsInFile Then
                         For k = SetCounts(i) To TotalPtsInFile - 1
                             DataSetX(k + startindex) = CSng(DataSetX(SetCounts(i) - 1 + startindex))
-                            DataSetY(k + startindex) = CSng(-(i + 1))
+                            DataSetY(k + startindex) = CSng(-(i \ reducefactor + 1))
                             ResidsY(k + startindex) = 0.0
                         Next k
                     End If
@@ -1995,7 +2005,7 @@ cleanup:
         If graphtype = 1 Then
             ReDim xpts(2 * MaxCount - 1), ypts(2 * MaxCount - 1)
             Pesgo1.PeData.Subsets = 2
-            Pesgo1.PeData.Points = 2 * MaxCount
+            Pesgo1.PeData.Points = MaxCount
             Pesgo1.PeString.SubsetLabels(0) = SetLabels(iset)
             For i = 0 To SetCounts(iset) - 1
                 If gfitCurrentFit.X(i, iset) = -3.4E+38F Then
@@ -2464,6 +2474,7 @@ cleanup:
                 ' fewer than 400 residuals. It doubles while the tallest bar holds more than 1200,
                 ' and stops once it is within 400 to 1200: 200 becomes 133, then 89, and so on.
                 If j < 400 Then
+                    If CInt(2 * (hnumbararound0 / 3)) = hnumbararound0 Then Exit Do
                     hnumbararound0 = CInt(2 * (hnumbararound0 / 3))
                 ElseIf j > 1200 Then
                     hnumbararound0 = 2 * hnumbararound0
