@@ -210,7 +210,7 @@ Partial Friend Class frmMain
 
                     ' The value is read back from the formatted text, so the stored cell base
                     ' equals the displayed one, e.g. 6.98765 becomes 6.988.
-                    Scans.CellBase = Val(txtBaseCutoff.Text)
+                    Scans.CellBase = CDbl(txtBaseCutoff.Text)
                     AddtoLog("Maximum radius being used for dc/dt calculations set to " & txtBaseCutoff.Text & " cm.")
 
                     lblUserPrompt.Text = ""
@@ -220,7 +220,7 @@ Partial Friend Class frmMain
                     ' The clearance is stored as a distance from the meniscus, not as a radius: a
                     ' meniscus at 5.950 and a drop at 6.000 give 0.050.
                     txtMeniscusClearance.Text = Format(dblXAxisAsked - Scans.Meniscus, "0.000")
-                    Scans.MeniscusWidth = Val(txtMeniscusClearance.Text)
+                    Scans.MeniscusWidth = CDbl(txtMeniscusClearance.Text)
                     AddtoLog("Meniscus clearance set to " & txtMeniscusClearance.Text & " cm.")
                     ' Under automatic fringe shifting measured inside the meniscus, a new
                     ' clearance changes the shift, so it is recomputed and the markers are
@@ -292,7 +292,7 @@ Partial Friend Class frmMain
                     ' The meniscus is rounded to the 4 displayed decimals. The clearance line
                     ' (index 1) is moved with it because the clearance is relative to the
                     ' meniscus.
-                    Scans.Meniscus = Val(txtMeniscus.Text)
+                    Scans.Meniscus = CDbl(txtMeniscus.Text)
                     graSetMeniscus.PeAnnotation.Line.XAxis(1) = Scans.Meniscus + Scans.MeniscusWidth
 
                     ' The first time the meniscus is set, CheckYMatchStatus runs while MeniscusSet
