@@ -424,9 +424,9 @@ ErrorHandler:
         ' above, from the copied Fit.
         newfrm.Fit.SavedFileName = newfrm.AnalysisName
         newfrm.TreeRoot.Text = newfrm.AnalysisName
-        AddtoLog("The analyis was cloned to this new window. The log from that cloned analysis has been copied to this log.")
-        ' The note is added to this log before the copy, so the clone's log includes it.
+        ' The log is copied first, then the note is added to the clone's log only.
         newfrm.rtbLog.AppendRTFCodes(rtbLog.Rtf)
+        newfrm.AddtoLog("The analyis was cloned to this new window. The log from that cloned analysis has been copied to this log.")
     End Sub
 
     Public Sub SetWindowText()
