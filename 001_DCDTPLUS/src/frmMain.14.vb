@@ -461,7 +461,7 @@ Partial Friend Class frmMain
 					End If
 					MatchYWithDeviation(sDeviation)
 					If sDeviation <= sngMinDev Then
-						If ii < 3 Then
+						If ii <= 3 Then
 							sngMinDev = sDeviation
 							sngTopXLeft = Scans.MatchLeft
 							sngTopXRight = Scans.MatchRight
