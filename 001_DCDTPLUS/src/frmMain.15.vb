@@ -25,24 +25,27 @@ Partial Friend Class frmMain
         strFilename = Scans.ScanDirectories(scanNumber) + System.IO.Path.DirectorySeparatorChar + Scans.ScanList(scanNumber)
         Dim junk As String
         Dim oldReadTime As DateTime
+        Dim currentState As FormWindowState = gfrmMainForm.WindowState
         Try
             junk = Dir(strFilename)
             ' The timestamp is taken before the editor opens. A later value means the file was
             ' saved, even if it was saved without changes.
             oldReadTime = (New IO.FileInfo(strFilename)).LastWriteTime()
-            Dim currentState As FormWindowState = gfrmMainForm.WindowState
+            currentState = gfrmMainForm.WindowState
             gfrmMainForm.WindowState = FormWindowState.Minimized
             gfrmMainForm.Enabled = False
             ' Wait is True, so this call blocks until Notepad exits. The timestamp check below
             ' therefore runs only after editing is over. The quotes let paths with spaces through.
             Shell("Notepad.exe """ & strFilename & """", AppWinStyle.NormalFocus, True)
         Catch ex As Exception
+            gfrmMainForm.WindowState = currentState
+            gfrmMainForm.Enabled = True
             MsgBox("Unable to locate scan " & strFilename & "; aborting edit.", MsgBoxStyle.Exclamation, TheProgram)
             Exit Sub
         End Try
         ' The window is restored and re-enabled before the reload, so the message boxes below can
         ' be answered.
-        gfrmMainForm.WindowState = FormWindowState.Maximized
+        gfrmMainForm.WindowState = currentState
         gfrmMainForm.Enabled = True
         Dim newReadTime As DateTime = (New IO.FileInfo(strFilename)).LastWriteTime()
         ' Equal write times mean no save happened, so the in-memory scan is kept as it is.
@@ -600,7 +603,7 @@ Partial Friend Class frmMain
         ' millimetres, so the result is ten times the width in mm. For example, 800 px at 96 dpi
         ' gives 8.33 in, which is 211.7 mm, so NewWidth is 2117.
         NewWidth = CInt(100 * 25.4 * (rtbLog.ClientRectangle.Width / rtbLog.DpiX) / 10)
-        rtbLog.AppendGraph(NewWidth, CInt(2 * NewWidth / 3), graFitOverlay)
+        If HeaderFlag Then rtbLog.AppendGraph(NewWidth, CInt(2 * NewWidth / 3), graFitOverlay)
 
         rtbLog.AppendTextLine("")
         ' The overlay graph is cleared after it is copied into the log, so it does not stay drawn
