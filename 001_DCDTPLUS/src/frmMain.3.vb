@@ -360,7 +360,7 @@ Partial Friend Class frmMain
         Me.Panel10.Controls.Add(Me.cmbGraphList)
         Me.Panel10.Controls.Add(Me._lblAny_19)
         Me.Panel10.Controls.Add(Me.graVarious)
-        Me.HelpProvider1.SetHelpKeyword(Me.Panel10, "hs1440")
+        Me.HelpProvider1.SetHelpKeyword(Me.Panel10, "hs1440.html")
         Me.HelpProvider1.SetHelpNavigator(Me.Panel10, System.Windows.Forms.HelpNavigator.Topic)
         Me.Panel10.Location = New System.Drawing.Point(0, 0)
         Me.Panel10.Name = "Panel10"
