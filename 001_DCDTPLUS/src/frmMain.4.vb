@@ -348,9 +348,9 @@ Partial Friend Class frmMain
 
         If chkRezeroGs.CheckState = System.Windows.Forms.CheckState.Checked Then
             graGofS.PeAnnotation.Line.XAxis(-1) = 0
-            ' The marker starts at half the width of the manual X range, e.g. 0 to 10 gives 5, or
-            ' 2 to 10 gives 4.
-            graGofS.PeAnnotation.Line.XAxis(0) = (graGofS.PeGrid.Configure.ManualMaxX - graGofS.PeGrid.Configure.ManualMinX) / 2
+            ' The marker starts at the midpoint of the manual X range, e.g. 0 to 10 gives 5, or
+            ' 2 to 10 gives 6.
+            graGofS.PeAnnotation.Line.XAxis(0) = (graGofS.PeGrid.Configure.ManualMaxX + graGofS.PeGrid.Configure.ManualMinX) / 2
             ' QBColor(10) is light green, matching the prompt text.
             graGofS.PeAnnotation.Line.XAxisColor(0) = System.Drawing.ColorTranslator.FromOle(QBColor(10))
             graGofS.PeAnnotation.Line.XAxisType(0) = 0   'line annotation
