@@ -245,8 +245,8 @@ Partial Friend Class frmMain
         ' 7, the result is 2.
         If Not DCDT.DCDTComputed And HighestStep > 2 Then HighestStep = 2
         If Not DCDT.AverageComputed And HighestStep > 3 Then HighestStep = 3
-        ' A missing G(s) caps at the same step as a missing average.
-        If Not DCDT.GofSComputed And HighestStep > 3 Then HighestStep = 3
+        ' A missing G(s) caps at step 4, where it is computed.
+        If Not DCDT.GofSComputed And HighestStep > 4 Then HighestStep = 4
         If Not Fit.ModelEstablished And HighestStep > 5 Then HighestStep = 5
         If Not Fit.DataLoaded And HighestStep > 6 Then HighestStep = 6
         If Not Fit.FitCompleted And HighestStep > 8 Then HighestStep = 8
@@ -385,13 +385,19 @@ Partial Friend Class frmMain
                 Me.UseWaitCursor = True
                 System.Windows.Forms.Application.DoEvents()
 
-                'erase the contents of the old data list, if necessary
-                If flag Then Scans.ReDimSetArrays(10, True)
-
                 'set the pointer to 0 so that the first scan is at 0
                 ReDim FileList(FileCountOut - 1)
 
                 ParseFileNames(dlgFileOpen.FileNames, FileList, FileCountOut, Fit.DataFromDirectory)
+                If FileCountOut = 0 Then
+                    Fit.WasAborted = True
+                    Me.UseWaitCursor = False
+                    gfrmMainForm.Enabled = True
+                    Exit Sub
+                End If
+
+                'erase the contents of the old data list, if necessary
+                If flag Then Scans.ReDimSetArrays(10, True)
                 ' When appending, names already loaded are dropped. If none remain, the load
                 ' counts as aborted and the form is re-enabled before returning.
                 If Not flag Then
@@ -582,6 +588,7 @@ Partial Friend Class frmMain
                 Catch t As Exception
                     MsgBox("Error - '" & Err.Description & "' during scan loading. Aborting...", MsgBoxStyle.Exclamation, TheProgram)
                     Me.UseWaitCursor = False
+                    Fit.WasAborted = True
                 End Try
             Else
                 Fit.WasAborted = True
