@@ -68,6 +68,7 @@ Partial Friend Class frmMain
             Dim blnLastScanMoving As Boolean
             Dim strUsed As String
             CountScans(intTotalScans, intUsedScans, intFirstScan, intLastScan, blnLastScanMoving)
+            If intUsedScans Mod 2 <> 0 Then intUsedScans -= 1 ' match the even count stored at step 2
 
             strUsed = "Scans used for calculating dc/dt "
 
