@@ -215,7 +215,7 @@ Partial Friend Class frmMain
 			End If
 
             Scans.Interference = False
-            Scans.Fluorescence = True
+            Scans.Fluorescence = False
 
 			chkDespike.Enabled = True
 			txtSpikeThreshold.Enabled = True
