@@ -133,6 +133,7 @@ Friend Class s20wForm
 			Beep()
 			MsgBox("You must enter a positive, non-zero value for solvent density", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, WGNLLS1.TheProgram)
 			DensityInput.Focus()
+			Exit Sub
 		End If
 		' Stores the value only when the relative change exceeds 1e-6. Smaller differences keep
 		' the earlier figure.
@@ -151,7 +152,8 @@ Friend Class s20wForm
 		' event. That is why CalcVBar20 is called directly.
 		If gdcCurrentDCDT.CalcVbar Then
 			chkCalcVbar.CheckState = Windows.Forms.CheckState.Checked
-			VBar20Input.BackColor = System.Drawing.Color.LightGoldenrodYellow
+			VBar20Input.Enabled = False
+			VBar20Input.BackColor = System.Drawing.Color.GhostWhite
 			Call CalcVBar20()
 		Else
 			' Switching to Unchecked here does raise the handler, which enables the box.
@@ -236,9 +238,10 @@ Friend Class s20wForm
 			Beep()
 			MsgBox("You must enter a positive, non-zero value for solvent viscosity", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, WGNLLS1.TheProgram)
 			ViscosityInput.Focus()
+			Exit Sub
 		ElseIf ViscosityVal < 0.1 Then 
 			Beep()
-			If (MsgBox("The value you have entered is less than 0.1, " & "which suggests that it is in poise rather than centipoise. " & "Do you want to convert it to centipoise?", MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, WGNLLS1.TheProgram) = MsgBoxResult.Yes) Then
+			If (MsgBox("The value you have entered is less than 0.1, " & "which suggests that it is in poise rather than centipoise. " & "Do you want to convert it to centipoise?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, WGNLLS1.TheProgram) = MsgBoxResult.Yes) Then
 				' Poise to centipoise: 0.0101 becomes 1.0100.
 				ViscosityVal = ViscosityVal * 100
 				gdcCurrentDCDT.SolventViscosity = ViscosityVal
@@ -314,6 +317,7 @@ Friend Class s20wForm
 			Beep()
 			MsgBox("You must enter a positive, non-zero value for v-bar", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, WGNLLS1.TheProgram)
 			VBarInput.Focus()
+			Exit Sub
 		End If
 		' Relative change threshold of 1e-4.
 		If Math.Abs(Vbar - gdcCurrentDCDT.Vbar(0)) / Vbar > 0.0001 Then gdcCurrentDCDT.Vbar(0) = Vbar
