@@ -236,6 +236,12 @@ Public Class AxisScaleForm
                     CallingGraph.PeGrid.Configure.ManualMinX = OldMin    'Set to min X value
                 End If
                 CallingGraph.PeGrid.Configure.ManualXAxisLine = OldMajor    'Set to #ofXTick
+                CallingGraph.PeGrid.Configure.ManualXAxisTick = OldMinor    'Set to #ofXTick
+                If OldShowMinor Then
+                    CallingGraph.PeGrid.Option.ShowTickMarkX = 0
+                Else
+                    CallingGraph.PeGrid.Option.ShowTickMarkX = 2
+                End If
             Case 1
                 If CallingGraph.PeGrid.Zoom.Mode Then
                     CallingGraph.PeGrid.Zoom.MaxTX = OldMax
@@ -245,6 +251,12 @@ Public Class AxisScaleForm
                     CallingGraph.PeGrid.Configure.ManualMinTX = OldMin    'Set to min X value
                 End If
                 CallingGraph.PeGrid.Configure.ManualTXAxisLine = OldMajor    'Set to #ofXTick
+                CallingGraph.PeGrid.Configure.ManualTXAxisTick = OldMinor    'Set to #ofXTick
+                If OldShowMinor Then
+                    CallingGraph.PeGrid.Option.ShowTickMarkTX = 0
+                Else
+                    CallingGraph.PeGrid.Option.ShowTickMarkTX = 2
+                End If
             Case 2
                 If CallingGraph.PeGrid.Zoom.Mode Then
                     CallingGraph.PeGrid.Zoom.MaxY = OldMax
@@ -254,6 +266,12 @@ Public Class AxisScaleForm
                     CallingGraph.PeGrid.Configure.ManualMinY = OldMin    'Set to min Y value
                 End If
                 CallingGraph.PeGrid.Configure.ManualYAxisLine = OldMajor    'Set to #ofYTick
+                CallingGraph.PeGrid.Configure.ManualYAxisTick = OldMinor    'Set to #ofYTick
+                If OldShowMinor Then
+                    CallingGraph.PeGrid.Option.ShowTickMarkY = 0
+                Else
+                    CallingGraph.PeGrid.Option.ShowTickMarkY = 2
+                End If
             Case 3
                 If CallingGraph.PeGrid.Zoom.Mode Then
                     CallingGraph.PeGrid.Zoom.MaxRY = OldMax
@@ -263,6 +281,12 @@ Public Class AxisScaleForm
                     CallingGraph.PeGrid.Configure.ManualMinRY = OldMin    'Set to min Y value
                 End If
                 CallingGraph.PeGrid.Configure.ManualRYAxisLine = OldMajor    'Set to #ofYTick
+                CallingGraph.PeGrid.Configure.ManualRYAxisTick = OldMinor    'Set to #ofYTick
+                If OldShowMinor Then
+                    CallingGraph.PeGrid.Option.ShowTickMarkRY = 0
+                Else
+                    CallingGraph.PeGrid.Option.ShowTickMarkRY = 2
+                End If
         End Select
         ' The designer gives this button DialogResult.Cancel. When the form is shown with
         ' ShowDialog, that closes it after this handler, so no Close call is made here.
