@@ -179,7 +179,7 @@ Public Class FloatBox
                 ' Answering Yes keeps the stored value. Answering No clamps the value to the
                 ' limit. Either way the text is rewritten and focus returns to the box. The
                 ' relative change test below is skipped.
-                If MsgBox("Input value below lower limit = " & Format(sngLowerLimit, "") & "; revert to former value?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
+                If MsgBox("Input value below lower limit = " & Format(sngLowerLimit, "") & "; revert to former value?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
                 Else
                     sngValue = sngLowerLimit
                 End If
@@ -189,7 +189,7 @@ Public Class FloatBox
             End If
             If sngInputValue > UpperLimit Then
                 Beep()
-                If MsgBox("Input value above upper limit = " & Format(sngUpperLimit, "") & "; revert to former value?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
+                If MsgBox("Input value above upper limit = " & Format(sngUpperLimit, "") & "; revert to former value?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
                 Else
                     sngValue = sngUpperLimit
                 End If
@@ -209,7 +209,7 @@ Public Class FloatBox
     End Sub
 
     Private Sub FormatValue()
-        If blnFormatRounded = True Then
+        If blnFormatRounded = True And Math.Abs(sngValue) < Decimal.MaxValue Then
             Text = Format(RoundPlaces(sngValue, intSignificantFigures), "")
         Else
             ' An empty FormatString falls back to the general format even when FormatWithString is
