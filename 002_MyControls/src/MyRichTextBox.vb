@@ -110,19 +110,19 @@ Public Class MyRichTextBox
                     If BoldFirstRow And row = 0 Then
                         'leave extra spaces to left, subtracted 0.4 from numerator to shift and align column
                         strTableCodes += "\b " + Space((maxcol(col) - lngPix(row, col) - 0.4) / (2 * blspw)) _
-                           + Table(row, col) + "\b0\cell "
+                           + RtfText(Table(row, col)) + "\b0\cell "
                     Else
                         'add extra spaces to left
-                        strTableCodes += Space((maxcol(col) - lngPix(row, col)) / (2 * spw)) + Table(row, col) + "\cell "
+                        strTableCodes += Space((maxcol(col) - lngPix(row, col)) / (2 * spw)) + RtfText(Table(row, col)) + "\cell "
                     End If
                 Else
                     'NOT CENTERED
                     If BoldFirstRow And row = 0 Then
                         ' The first space ends the \b control word; the second is the same visible
                         ' lead space that unbold cells get.
-                        strTableCodes += "\b  " + Table(row, col) + "\b0\cell "
+                        strTableCodes += "\b  " + RtfText(Table(row, col)) + "\b0\cell "
                     Else
-                        strTableCodes += " " + Table(row, col) + "\cell "
+                        strTableCodes += " " + RtfText(Table(row, col)) + "\cell "
                     End If
                 End If
             Next
@@ -135,7 +135,12 @@ Public Class MyRichTextBox
         strTableCodes += crlf
         AppendRTFCodes(strTableCodes)
         BoldFont.Dispose()
+        g.Dispose()
     End Sub
+
+    Private Function RtfText(ByVal s As String) As String
+        Return s.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
+    End Function
 
     'SUPPORT APPENDING TEXT LINE ONLY-------------------------------------------------------------
     <System.ComponentModel.Description("Append text and start new line")> _
@@ -246,8 +251,9 @@ Public Class MyRichTextBox
             j = InStr(i, incell, " ")
             k = InStr(i, incell, "\")
             If k < j Then j = k
-            Mid(incell, i, j - i) = Format(CInt(factor * Val(Mid(incell, i, j - i))), "")
-            i = j
+            Dim num As String = Format(CInt(factor * Val(Mid(incell, i, j - i))), "")
+            incell = Microsoft.VisualBasic.Left(incell, i - 1) & num & Mid(incell, j)
+            i = i + Len(num)
         Loop
         Me.Rtf = incell
 
