@@ -86,10 +86,10 @@ Module NUMINPUT2
 
         u = tb.Text
 
-        ' sslen holds the selection length when text is selected, otherwise the caret position.
+        ' sslen holds the start of the selection, which is the caret position when nothing is selected.
         ' Later tests use it as the position the key goes to.
         If tb.SelectionLength > 0 Then
-            sslen = tb.SelectionLength
+            sslen = tb.SelectionStart
         Else
             sslen = tb.SelectionStart
         End If
@@ -116,10 +116,11 @@ Module NUMINPUT2
         first = -1
 
         Select Case key
-            ' A digit at the very start would land before a leading sign, so it is refused.
+            ' A digit at the very start would land before a leading sign, so it is refused, unless
+            ' a selection there takes the sign.
             Case 48 To 57
                 ' Character  Key
-                If sslen = 0 And _
+                If sslen = 0 And tb.SelectionLength = 0 And _
                  (Mid(u, 1, 1) = "+" Or Mid(u, 1, 1) = "-") Then
                     Beep()
                     key = 0
@@ -211,7 +212,7 @@ Module NUMINPUT2
                             tb.SelectionStart = 1
                         Else
                             If (Mid(u, 1, 1) = "-" Or Mid(u, 1, 1) = "+") And sslen = 1 Then
-                                tb.Text = Mid(u, 1, 1) + "0"
+                                tb.Text = Mid(u, 1, 1) + "0" + Mid(u, 2 + tb.SelectionLength)
                                 tb.SelectionStart = 2
                             End If
                         End If
@@ -302,9 +303,9 @@ Module NUMINPUT2
                 'Note: exponents are not allowed
 
                 'if a - or + sign exists in the first position, ignore
-                If tb.SelectionLength = 0 And tb.SelectionStart > 0 Then
+                If tb.SelectionStart > 0 Then
 
-                    ' A sign is refused when the caret is past the start with nothing selected.
+                    ' A sign is refused when the caret or the selection starts past the start.
                     key = 0
 
                 Else
