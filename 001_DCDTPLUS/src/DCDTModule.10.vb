@@ -502,7 +502,7 @@ L0:
                     End If
                 Next
                 If k Then
-                    If MsgBox("Files exist that will be overwritten.  Overwrite them (Yes) or append these new data as higher numbers in the same sequence (No)?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, TheProgram) = MsgBoxResult.Yes Then
+                    If MsgBox("Files exist that will be overwritten.  Overwrite them (Yes) or append these new data as higher numbers in the same sequence (No)?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, TheProgram) = MsgBoxResult.Yes Then
                         SI = 1
                     Else
                         'need to find first available sequence

@@ -235,7 +235,7 @@ Public Class WNLLSQClass
             GoTo cleanup
         End If
         If FileVersionNumber > version Then
-            If MsgBox("This file is a fit from a newer version of this program than the version you are running. It may not restore correctly, and attempting to read it could cause a crash. Do you want to proceed anyway?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.Critical, TheProgram) <> MsgBoxResult.Yes Then
+            If MsgBox("This file is a fit from a newer version of this program than the version you are running. It may not restore correctly, and attempting to read it could cause a crash. Do you want to proceed anyway?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, TheProgram) <> MsgBoxResult.Yes Then
                 GoTo cleanup
             End If
         End If

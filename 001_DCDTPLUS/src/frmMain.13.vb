@@ -449,12 +449,12 @@ Partial Friend Class frmMain
             End If
             'out of bounds checking
             If sngProposed < Fit.ParmBounds(ParmIndex, 0) Then
-                If MsgBox("The value of " & Fit.ParmLabels(ParmIndex) & " is below the current lower bound of " & Format(Fit.ParmBounds(ParmIndex, 0), Fit.ParmFormats(ParmIndex)) & ".  Do you want to use the new value anyway?", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, WGNLLS1.TheProgram & " - Parameter Out of Bounds") = MsgBoxResult.No Then
+                If MsgBox("The value of " & Fit.ParmLabels(ParmIndex) & " is below the current lower bound of " & Format(Fit.ParmBounds(ParmIndex, 0), Fit.ParmFormats(ParmIndex)) & ".  Do you want to use the new value anyway?", MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, WGNLLS1.TheProgram & " - Parameter Out of Bounds") = MsgBoxResult.No Then
                     txtParmGuess(index).Text = Format(Fit.ParmBounds(ParmIndex, 0), formatString)
                 End If
             End If
             If sngProposed > Fit.ParmBounds(ParmIndex, 1) Then
-                If MsgBox("The value of " & Fit.ParmLabels(ParmIndex) & " is above the current upper bound of " & Format(Fit.ParmBounds(ParmIndex, 1), Fit.ParmFormats(ParmIndex)) & ".  Do you want to use the new value anyway?", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, WGNLLS1.TheProgram & " - Parameter Out of Bounds") = MsgBoxResult.No Then
+                If MsgBox("The value of " & Fit.ParmLabels(ParmIndex) & " is above the current upper bound of " & Format(Fit.ParmBounds(ParmIndex, 1), Fit.ParmFormats(ParmIndex)) & ".  Do you want to use the new value anyway?", MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, WGNLLS1.TheProgram & " - Parameter Out of Bounds") = MsgBoxResult.No Then
                     txtParmGuess(index).Text = Format(Fit.ParmBounds(ParmIndex, 1), formatString)
                     GoTo LeaveBox
                 End If

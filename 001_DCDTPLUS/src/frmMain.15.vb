@@ -461,7 +461,7 @@ Partial Friend Class frmMain
             ' and graphing can still take place
             If Not docPrintDoc.PrinterSettings.IsValid Then
                 If MsgBox("In order to include a graph with the report a valid printer must be available (for image scaling purposes). If you are not currently connected to a physical printer this could be a virtual printer such as a PDF printer. To select a new, valid printer push 'OK', or push 'Cancel' to abort the report", _
-                      MsgBoxStyle.Critical Or MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, TheProgram) = MsgBoxResult.Cancel Then
+                      MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, TheProgram) = MsgBoxResult.Cancel Then
                     Me.UseWaitCursor = False
                     Exit Sub
                 End If
