@@ -89,6 +89,29 @@ Public Class Page0Tests
     End Sub
 
     <Fact>
+    Public Sub ReplacingWithOnlyIgnoredNamesKeepsTheScansLoaded()
+        OnUi(Sub()
+                 Dim frm As frmMain = NewAnalysis()
+                 LoadScans(frm, Run1())
+                 Dim boxes As Integer
+                 AnswerEach(Sub(f)
+                                If f.Text.StartsWith("Select") Then
+                                    ChooseFiles(f, SampleData("faulty", "LIST.RA3"))
+                                Else
+                                    boxes += 1
+                                    ClickButton(f, "OK")
+                                End If
+                            End Sub)
+                 frm.cmdReplaceScans.PerformClick()
+                 mLastAnswer.Stop()
+                 Assert.Equal(0, boxes)
+                 Assert.Equal(24, frm.Scans.HighestIndex)
+                 Assert.Equal("00001.RA1", frm.Scans.ScanList(0))
+                 Assert.True(frm.Scans.ScansLoaded)
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DeleteSelectedScansTakesThemAndTheirDataOut()
         OnUi(Sub()
                  Dim frm As frmMain = NewAnalysis()

@@ -9,7 +9,7 @@ Public Class Pages9and10Tests
     ''' A new analysis of run1_abs cell 1 fitted as a user does it: load, meniscus typed, Next to
     ''' page 8 (new concentration guesses: Yes), Do fit, which moves on to page 9.
     ''' </summary>
-    Private Function FittedRun1Cell1(Optional ByVal classic As Boolean = False) As frmMain
+    Private Function FittedRun1Cell1(Optional ByVal classic As Boolean = False, Optional ByVal onlyS As Boolean = False) As frmMain
         Dim frm As frmMain = NewAnalysis()
         LoadScans(frm, SampleData("run1_abs", "*.RA1"))
         frm.cmdNext.PerformClick()
@@ -18,6 +18,12 @@ Public Class Pages9and10Tests
         Dim yes = Clicking("Yes")
         Do While frm.CurrentStep < 8
             If frm.CurrentStep = 5 And classic Then frm.optClassic.Checked = True
+            ' Page 7, with the fit checks, is shown at the More user level.
+            If frm.CurrentStep = 5 And onlyS And frm.IsNovice Then frm.cmdUserLevel.PerformClick()
+            If frm.CurrentStep = 7 And onlyS Then
+                frm.chkFitParm(0).CheckState = CheckState.Unchecked
+                frm.chkFitParm(2).CheckState = CheckState.Unchecked
+            End If
             frm.cmdNext.PerformClick()
         Loop
         frm.cmdFit.PerformClick()
@@ -186,24 +192,31 @@ Public Class Pages9and10Tests
              End Sub)
     End Sub
 
-    <Fact>
-    Public Sub GraphBootstrapResultsShowsTheRounds()
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub GraphBootstrapResultsShowsTheRounds(ByVal onlyS As Boolean)
         OnUi(Sub()
-                 Dim frm = FittedRun1Cell1()
+                 ' With s the only fitted parameter, each parameter list holds one item.
+                 Dim frm = FittedRun1Cell1(onlyS:=onlyS)
                  ComputeConfidence(frm, Sub(ci)
                                             ci.optBootstrap.Checked = True
                                             ci.spnBootstrapRounds.Value = 20
                                         End Sub)
-                 Dim title As String = Nothing, points As Integer
+                 Dim title As String = Nothing, points, items, second As Integer
                  AnswerNextDialog(Sub(d)
                                       title = d.Text
                                       points = CType(d, BootStrapGraphDialog).Pesgo1.PeData.Points
+                                      items = CType(d, BootStrapGraphDialog).cmbParm2.Items.Count
+                                      second = CType(d, BootStrapGraphDialog).cmbParm2.SelectedIndex
                                       CType(d, BootStrapGraphDialog).OK_Button.PerformClick()
                                   End Sub)
                  Assert.Same(frm.cmdGraphBootstrap, AtCentreOf(frm.cmdGraphBootstrap))
                  frm.cmdGraphBootstrap.PerformClick()
                  Assert.Equal("Graph Bootstrap Results", title)
                  Assert.True(points > 0)
+                 Assert.Equal(If(onlyS, 1, 3), items)
+                 Assert.Equal(0, second)
              End Sub)
     End Sub
 
