@@ -441,7 +441,7 @@ Partial Friend Class BoundsForm
     ''' start at the top of the first column.
     ''' </summary>
     Private Sub LoadParmRow(ByVal i As Integer, ByVal offset As Integer)
-        On Error GoTo RRRTbnd7Err
+        On Error GoTo LoadParmRowErr
         ' The arrays are created on the first call, then grown to fit i. Preserve keeps the rows
         ' that have already been built.
         If ParameterName Is Nothing Then
@@ -497,7 +497,7 @@ Partial Friend Class BoundsForm
 
 ' Resume Next continues with the statement after the one that failed, so a row can be left partly
 ' built.
-RRRTbnd7Err:
+LoadParmRowErr:
         MsgBox("Error:" & Err.Description & "during parameter guess controls addition routine, trying to continue...")
         Resume Next
 
