@@ -405,10 +405,10 @@ Public Class WNLLSQClass
         End If
         ' BoundFlags gets NParms + 1 entries, as in InitFitVariables.
         ReDim BoundFlags(NParms)
-        Dim numbare As Integer, numbareare As Integer
+        Dim numhigh, numhigh2 As Integer
         ' Rebuilds CC from the restored PPt so that the correlation grid is ready; the two counts
         ' are not used here. They start at 0 because CheckCorrelations only adds to them.
-        CheckCorrelations(numbareare, numbare)
+        CheckCorrelations(numhigh, numhigh2)
         If ConfidenceIntervalsComputed Then
             ' DesiredF = 1 + F * NParms / (NPts - NParms), with F the critical F value at 1 -
             ' ConfidenceLevel, as in CalcDesiredF. With NParms = 3, NPts = 103 and F = 2 this is 1
