@@ -76,7 +76,7 @@ Module NUMINPUT2
         ' indicate an error on input.  To do this the subroutine HighLightBox
         ' is called within a loop.
 
-        Dim sslen As Integer 'SelectionLength
+        Dim selStart As Integer
         Dim E_markerPos As Integer
         Dim u As String
 
@@ -86,13 +86,9 @@ Module NUMINPUT2
 
         u = tb.Text
 
-        ' sslen holds the start of the selection, which is the caret position when nothing is selected.
-        ' Later tests use it as the position the key goes to.
-        If tb.SelectionLength > 0 Then
-            sslen = tb.SelectionStart
-        Else
-            sslen = tb.SelectionStart
-        End If
+        ' selStart is where the selection starts, the caret when nothing is selected. Later tests use it as the
+        ' position the key goes to.
+        selStart = tb.SelectionStart
 
         E_markerPos = FindE(tb.Text)
 
@@ -108,7 +104,7 @@ Module NUMINPUT2
                 Case Else
                     tb.Text = ""
                     u = ""
-                    sslen = 0
+                    selStart = 0
             End Select
         End If
 
@@ -120,7 +116,7 @@ Module NUMINPUT2
             ' a selection there takes the sign.
             Case 48 To 57
                 ' Character  Key
-                If sslen = 0 And tb.SelectionLength = 0 And _
+                If selStart = 0 And tb.SelectionLength = 0 And _
                  (Mid(u, 1, 1) = "+" Or Mid(u, 1, 1) = "-") Then
                     Beep()
                     key = 0
@@ -133,10 +129,10 @@ Module NUMINPUT2
 
                 ' Past the start, a minus is accepted only straight after the exponent marker and
                 ' only when no sign follows it yet, e.g. caret 4 in "1.0E".
-                If sslen > 0 Then
+                If selStart > 0 Then
                     If E_markerPos = 0 Then
                         key = 0 'ignore the -
-                    ElseIf sslen = E_markerPos And _
+                    ElseIf selStart = E_markerPos And _
                       Not (Mid(u, E_markerPos + 1, 1) = "+" Or _
                       Mid(u, E_markerPos + 1, 1) = "-") Then
                         'this - is the first character following the number E
@@ -154,10 +150,10 @@ Module NUMINPUT2
 
 
             Case 43 '+
-                If sslen > 0 Then
+                If selStart > 0 Then
                     If E_markerPos = 0 Then
                         key = 0 'ignore the +
-                    ElseIf sslen = E_markerPos And _
+                    ElseIf selStart = E_markerPos And _
                       Not (Mid(u, E_markerPos + 1, 1) = "-" Or _
                       Mid(u, E_markerPos + 1, 1) = "+") Then
                         'this + is the first character following the number E
@@ -180,7 +176,7 @@ Module NUMINPUT2
                 If E_markerPos <> 0 Then
                     key = 0
                 Else
-                    If sslen = Len(u) Then
+                    If selStart = Len(u) Then
                         'change to upper case and accept E key
                         key = Asc(UCase(Chr(key)))
                         ' An empty box becomes "1.0" with the caret after it, so typing E gives
@@ -202,7 +198,7 @@ Module NUMINPUT2
                 Else
                     ' A marker is refused at or after an existing exponent marker. When there is
                     ' no exponent marker, this test is false.
-                    If sslen >= E_markerPos And E_markerPos Then
+                    If selStart >= E_markerPos And E_markerPos Then
                         key = 0
                     Else
                         ' A leading 0 is supplied so the text reads "0." or "-0." rather than
@@ -211,7 +207,7 @@ Module NUMINPUT2
                             tb.Text = "0"
                             tb.SelectionStart = 1
                         Else
-                            If (Mid(u, 1, 1) = "-" Or Mid(u, 1, 1) = "+") And sslen = 1 Then
+                            If (Mid(u, 1, 1) = "-" Or Mid(u, 1, 1) = "+") And selStart = 1 Then
                                 tb.Text = Mid(u, 1, 1) + "0" + Mid(u, 2 + tb.SelectionLength)
                                 tb.SelectionStart = 2
                             End If
