@@ -2427,15 +2427,15 @@ cleanup:
     ''' actually used. RMS must be nonzero.
     ''' </summary>
     Public Sub CalcH(ByRef Bars As Integer)
-        Dim i, j, hnumbararound0, frequencynumberofbars As Integer, ReqResid, BarWidth As Single
+        Dim i, j, numBars, binIndex As Integer, ReqResid, BarWidth As Single
         Dim ResidualTotalSquare, ExpectedSquareTotal As Double, found As Boolean = True
         ' A request above 9 bars is used as given, since 2 * Bars / 2 = Bars. Otherwise the count
         ' starts at 200 and is tuned in the loop below.
         If Bars > 9 Then
-            hnumbararound0 = CInt(2 * Bars / 2)
+            numBars = CInt(2 * Bars / 2)
             found = False
         Else
-            hnumbararound0 = 200 'if Bars <= 9 then the number of bars is chosen automatically, starting from 200
+            numBars = 200 'if Bars <= 9 then the number of bars is chosen automatically, starting from 200
         End If
         If Resid Is Nothing Then CalcResiduals(False)
         'then calculate the max and the min
@@ -2448,36 +2448,36 @@ cleanup:
         Next
         ResidualHistogramScale = ReqResid
         Do
-            ReDim ResidualFrequencies(hnumbararound0 - 1)
-            BarWidth = 2 * ReqResid / hnumbararound0
+            ReDim ResidualFrequencies(numBars - 1)
+            BarWidth = 2 * ReqResid / numBars
             For i = 0 To NSets - 1
                 For j = 0 To SetCounts(i) - 1
                     ' Bin index = Fix((r + R) / width), clamped into range. r = R would give
                     ' exactly the bar count and goes into the last bar. With R = 0.1 and 200 bars
                     ' the width is 0.001, and r = -0.0995 lands in bar 0.
-                    frequencynumberofbars = CInt(Fix((Resid(j, i) + ReqResid) / BarWidth))
-                    If frequencynumberofbars > hnumbararound0 - 1 Then
-                        frequencynumberofbars = hnumbararound0 - 1
-                    ElseIf frequencynumberofbars < 0 Then
-                        frequencynumberofbars = 0
+                    binIndex = CInt(Fix((Resid(j, i) + ReqResid) / BarWidth))
+                    If binIndex > numBars - 1 Then
+                        binIndex = numBars - 1
+                    ElseIf binIndex < 0 Then
+                        binIndex = 0
                     End If
-                    ResidualFrequencies(frequencynumberofbars) += 1
+                    ResidualFrequencies(binIndex) += 1
                 Next
             Next
             If found Then
                 'only adjust the number of bars when it is chosen automatically
                 j = 0  'find the highest frequency
-                For i = 0 To hnumbararound0 - 1
+                For i = 0 To numBars - 1
                     If ResidualFrequencies(i) > j Then j = ResidualFrequencies(i)
                 Next
                 ' In automatic mode the count shrinks to two thirds while the tallest bar holds
                 ' fewer than 400 residuals. It doubles while the tallest bar holds more than 1200,
                 ' and stops once it is within 400 to 1200: 200 becomes 133, then 89, and so on.
                 If j < 400 Then
-                    If CInt(2 * (hnumbararound0 / 3)) = hnumbararound0 Then Exit Do
-                    hnumbararound0 = CInt(2 * (hnumbararound0 / 3))
+                    If CInt(2 * (numBars / 3)) = numBars Then Exit Do
+                    numBars = CInt(2 * (numBars / 3))
                 ElseIf j > 1200 Then
-                    hnumbararound0 = 2 * hnumbararound0
+                    numBars = 2 * numBars
                 Else
                     Exit Do
                 End If
@@ -2485,17 +2485,17 @@ cleanup:
                 Exit Do
             End If
         Loop
-        Bars = hnumbararound0
-        ReDim ExpectedResidualFrequencies(hnumbararound0 - 1)
+        Bars = numBars
+        ReDim ExpectedResidualFrequencies(numBars - 1)
         ' Expected counts are filled outward from the centre with the same value on both sides.
         ' Bar centre + i gets NPts times the normal area between i * width / RMS and (i + 1) *
         ' width / RMS standard deviations.
-        For i = 0 To CInt((hnumbararound0 / 2) - 1)
+        For i = 0 To CInt((numBars / 2) - 1)
             'calculate the expected residual differences
-            ExpectedResidualFrequencies(CInt((i + hnumbararound0 / 2))) = CInt((CDbl(NPts * NormalProbability(i * BarWidth / RMS, (i + 1) * BarWidth / RMS)))) 'number of randomly distributed points with magnitude of i*barwidth
-            ExpectedResidualFrequencies(CInt((hnumbararound0 / 2) - i - 1)) = ExpectedResidualFrequencies(CInt((i + hnumbararound0 / 2))) 'Since it is sign independent, they are the same on the negative side
+            ExpectedResidualFrequencies(CInt((i + numBars / 2))) = CInt((CDbl(NPts * NormalProbability(i * BarWidth / RMS, (i + 1) * BarWidth / RMS)))) 'number of randomly distributed points with magnitude of i*barwidth
+            ExpectedResidualFrequencies(CInt((numBars / 2) - i - 1)) = ExpectedResidualFrequencies(CInt((i + numBars / 2))) 'Since it is sign independent, they are the same on the negative side
         Next
-        For i = 0 To hnumbararound0 - 1
+        For i = 0 To numBars - 1
 
             ResidualTotalSquare += (ResidualFrequencies(i) - ExpectedResidualFrequencies(i)) ^ 2
             ExpectedSquareTotal += ExpectedResidualFrequencies(i) ^ 2
