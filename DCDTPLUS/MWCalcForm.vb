@@ -68,7 +68,7 @@ Friend Class MWCalcForm
 	End Property
 #End Region
 	Sub CalcD()
-		Dim MW, [StoP], DRat, VwaterPart, TKelvin As Double
+		Dim MW, [StoP], DRat, VwaterPart, RT As Double
 		Dim Deriv As Single
 		
 		' A zero mass shows the marker "* * *" instead of dividing by zero. Writing to DInput
@@ -77,13 +77,13 @@ Friend Class MWCalcForm
 			DInput.Text = "* * *"
 		Else
 			[StoP] = CvSng((sInput.Text))
-			' The name says Kelvin, but this holds (T + 273.15) * 0.0831451, not the temperature
-			' alone. At 20.0 °C it is 293.15 * 0.0831451 ≈ 24.374.
-			TKelvin = (CvSng((TempInput.Text)) + 273.15) * 0.0831451
+			' RT, the gas constant 0.0831451 times the temperature in kelvin. At 20.0 °C it is 293.15
+			' * 0.0831451 ≈ 24.374.
+			RT = (CvSng((TempInput.Text)) + 273.15) * 0.0831451
 			' With the defaults vbar 0.7285 and density 1.00535, this is 1 - 0.73240 ≈ 0.26760. If
 			' vbar * density equals 1, the division below has a zero divisor.
 			VwaterPart = 1 - CvSng((VBarInput.Text)) * CvSng((DensityInput.Text))
-			DRat = [StoP] * (TKelvin / VwaterPart)
+			DRat = [StoP] * (RT / VwaterPart)
 			MW = CvSng((MWCalc.Text))
 			Deriv = DRat / MW
 			DInput.Text = Format(Deriv, "#0.000")
@@ -132,15 +132,15 @@ Friend Class MWCalcForm
 	
 	Sub CalcMW()
 		Dim Deriv As Single
-		Dim MW, [StoP], DRat, VwaterPart, TKelvin, DRTpart As Double
+		Dim MW, [StoP], DRat, VwaterPart, RT, DRTpart As Double
         ' A zero D shows the marker instead of dividing by zero.
         If CvSng((DInput.Text)) = 0 Then
             MWCalc.Text = "* * *"
         Else
 			[StoP] = CvSng((sInput.Text))
-			TKelvin = (CvSng((TempInput.Text)) + 273.15) * 0.0831451
+			RT = (CvSng((TempInput.Text)) + 273.15) * 0.0831451
 			VwaterPart = 1 - CvSng((VBarInput.Text)) * CvSng((DensityInput.Text))
-			DRTpart = TKelvin / VwaterPart
+			DRTpart = RT / VwaterPart
 			DRat = CvSng((DInput.Text))
 			' With the defaults s 2.598 and D 9.45, M = 2.598 * (24.374 / 0.26760) / 9.45 ≈ 25.04,
 			' shown as kDa.
