@@ -108,7 +108,7 @@ Module FDISTRIB
             ' For b = 3 this gives 2*3e-8*3 + 5e-6 = 5.18e-6.
             tol1 = 2 * Eps * Math.Abs(b) + 0.5 * Tol
             xm = 0.5 * (c - b)
-            If (Math.Abs(xm) <= tol1) Or (Math.Abs(fa) < Staycon) Then
+            If (Math.Abs(xm) <= tol1) Or (Math.Abs(fb) < Staycon) Then
                 root = b
                 done = 1
                 froot = p - P_of_F(root, v1, v2)
@@ -293,7 +293,7 @@ Module FDISTRIB
             End If
             tol1 = 2 * Eps * Math.Abs(b) + 0.5 * Tol
             xm = 0.5 * (c - b)
-            If (Math.Abs(xm) <= tol1) Or (Math.Abs(fa) < Staycon) Then
+            If (Math.Abs(xm) <= tol1) Or (Math.Abs(fb) < Staycon) Then
                 root = b
                 done = 1
                 froot = P - ErrF(root * 0.7071067)
