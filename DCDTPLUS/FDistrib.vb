@@ -71,7 +71,7 @@ Module FDISTRIB
         'Returns when the bracket is tight enough or after 30 iterations
         Const Tol As Single = 0.00001
         Const Eps As Single = 0.00000003
-        Const Staycon As Single = 1.0E-20
+        Const Tiny As Single = 1.0E-20
         Dim a, b, c, d, e, fa, fb, fc, tol1, xm, sRat, pNum, qDen, rRat, min1, min2, root, froot As Single
         Dim iter, done As Integer
         ' The bracket grows geometrically about 1: [0.5, 2] on the first pass, then [0.25, 4] and
@@ -108,7 +108,7 @@ Module FDISTRIB
             ' For b = 3 this gives 2*3e-8*3 + 5e-6 = 5.18e-6.
             tol1 = 2 * Eps * Math.Abs(b) + 0.5 * Tol
             xm = 0.5 * (c - b)
-            If (Math.Abs(xm) <= tol1) Or (Math.Abs(fb) < Staycon) Then
+            If (Math.Abs(xm) <= tol1) Or (Math.Abs(fb) < Tiny) Then
                 root = b
                 done = 1
                 froot = p - P_of_F(root, v1, v2)
@@ -116,7 +116,7 @@ Module FDISTRIB
                 If (Math.Abs(e) >= tol1) And (Math.Abs(fa) > Math.Abs(fb)) Then
                     'Attempt inverse quadratic interpolation
                     sRat = fb / fa
-                    If (Math.Abs(a - c) < Staycon) Then
+                    If (Math.Abs(a - c) < Tiny) Then
                         pNum = 2.0F * xm * sRat
                         qDen = 1.0F - sRat
                     Else
@@ -126,7 +126,7 @@ Module FDISTRIB
                         qDen = (qDen - 1.0F) * (rRat - 1.0F) * (sRat - 1.0F)
                     End If
                     ' The sign is moved into qDen so that pNum is non-negative.
-                    If (pNum > Staycon) Then qDen = -qDen
+                    If (pNum > Tiny) Then qDen = -qDen
                     pNum = Math.Abs(pNum)
                     min1 = 3.0F * xm * qDen - Math.Abs(tol1 * qDen)
                     min2 = Math.Abs(e * qDen)
@@ -172,21 +172,21 @@ Module FDISTRIB
     Public Function LnGamma(ByRef xx As Single) As Double
         'https://en.wikipedia.org/wiki/Lanczos_approximation
         'Lanczos approximation of the log of the gamma function
-        Static Fels(6) As Single
-        Static Intx As Single
+        Static LanczosCoef(6) As Single
+        Static SqrtTwoPi As Single
         Static g As Double
-        Static Intc1 As Short
-        ' The coefficients are filled once, on the first call. Fels(0) is not used.
-        If (Intc1 = 0) Then
-            Fels(1) = 76.18009
-            Fels(2) = -86.50532
-            Fels(3) = 24.0141
-            Fels(4) = -1.2317395
-            Fels(5) = 0.00120858
-            Fels(6) = -5.36382E-06
-            Intx = 2.5066283
+        Static CoefsLoaded As Short
+        ' The coefficients are filled once, on the first call. LanczosCoef(0) is not used.
+        If (CoefsLoaded = 0) Then
+            LanczosCoef(1) = 76.18009
+            LanczosCoef(2) = -86.50532
+            LanczosCoef(3) = 24.0141
+            LanczosCoef(4) = -1.2317395
+            LanczosCoef(5) = 0.00120858
+            LanczosCoef(6) = -5.36382E-06
+            SqrtTwoPi = 2.5066283
             g = 5.5
-            Intc1 = 1
+            CoefsLoaded = 1
         End If
         Dim c0, xy As Short
         Dim x As Single
@@ -207,14 +207,14 @@ Module FDISTRIB
         sigma = (z + 0.5) * Math.Log(sigma) - sigma
         ser = 1.0
         c0 = 1
-        ' z starts at x-1 and is stepped before each term, so the terms run from Fels(1)/x to
-        ' Fels(6)/(x+5).
+        ' z starts at x-1 and is stepped before each term, so the terms run from LanczosCoef(1)/x to
+        ' LanczosCoef(6)/(x+5).
         Do
             z = z + 1
-            ser = ser + Fels(c0) / z
+            ser = ser + LanczosCoef(c0) / z
             c0 = c0 + 1
         Loop While (c0 <= 6)
-        z = sigma + Math.Log(Intx * ser)
+        z = sigma + Math.Log(SqrtTwoPi * ser)
         If (xy <> 0) Then
             LnGamma = z - Math.Log(xx)
         Else
@@ -264,7 +264,7 @@ Module FDISTRIB
         'Returns when the bracket is tight enough or after 30 iterations
         Const Tol As Single = 0.00001
         Const Eps As Single = 0.00000003
-        Const Staycon As Single = 1.0E-20
+        Const Tiny As Single = 1.0E-20
         Dim a, b, c, d, e, fa, fb, fc, tol1, xm, sRat, pNum, qDen, rRat, min1, min2, root, froot As Single
         Dim iter, done As Integer
         a = 1.0F
@@ -293,7 +293,7 @@ Module FDISTRIB
             End If
             tol1 = 2 * Eps * Math.Abs(b) + 0.5 * Tol
             xm = 0.5 * (c - b)
-            If (Math.Abs(xm) <= tol1) Or (Math.Abs(fb) < Staycon) Then
+            If (Math.Abs(xm) <= tol1) Or (Math.Abs(fb) < Tiny) Then
                 root = b
                 done = 1
                 froot = P - ErrF(root * 0.7071067)
@@ -301,7 +301,7 @@ Module FDISTRIB
                 If (Math.Abs(e) >= tol1) And (Math.Abs(fa) > Math.Abs(fb)) Then
                     'Attempt inverse quadratic interpolation
                     sRat = fb / fa
-                    If (Math.Abs(a - c) < Staycon) Then
+                    If (Math.Abs(a - c) < Tiny) Then
                         pNum = 2.0F * xm * sRat
                         qDen = 1.0F - sRat
                     Else
@@ -310,7 +310,7 @@ Module FDISTRIB
                         pNum = sRat * (2.0F * xm * qDen * (qDen - rRat) - (b - a) * (rRat - 1.0F))
                         qDen = (qDen - 1.0F) * (rRat - 1.0F) * (sRat - 1.0F)
                     End If
-                    If (pNum > Staycon) Then qDen = -qDen
+                    If (pNum > Tiny) Then qDen = -qDen
                     pNum = Math.Abs(pNum)
                     min1 = 3.0F * xm * qDen - Math.Abs(tol1 * qDen)
                     min2 = Math.Abs(e * qDen)
