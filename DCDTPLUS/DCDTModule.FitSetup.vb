@@ -231,7 +231,7 @@ Partial Module DCDTModule
         Dim index As Integer
         Dim MessageStr As String
         Dim RetVal As MsgBoxResult
-        Dim SarDummy As Single
+        Dim ConcEstimate As Single
 
         EstablishLabels()
         SetScaleTable()
@@ -256,55 +256,55 @@ Partial Module DCDTModule
                         ' This estimates the loading concentration from the dc/dt peak height,
                         ' using the current s (Parms(1), in units of 1e-13) and D (Parms(2), in
                         ' units of 1e-7). The exp(2·s·ω²t) factor undoes radial dilution.
-                        SarDummy = CSng(BestFitMax * 2 * Math.Sqrt(4 * .Parms(2) * 1.0E-7 * gdcCurrentDCDT.MeanT / gscnCurrentScans.Meniscus ^ 2) * Math.Exp(2.0E-13 * .Parms(1) * gdcCurrentDCDT.OmegaSquared * gdcCurrentDCDT.MeanT) / (.Parms(1) * 1.0E-13 * gdcCurrentDCDT.OmegaSquared * TwoOverSqrPi))
+                        ConcEstimate = CSng(BestFitMax * 2 * Math.Sqrt(4 * .Parms(2) * 1.0E-7 * gdcCurrentDCDT.MeanT / gscnCurrentScans.Meniscus ^ 2) * Math.Exp(2.0E-13 * .Parms(1) * gdcCurrentDCDT.OmegaSquared * gdcCurrentDCDT.MeanT) / (.Parms(1) * 1.0E-13 * gdcCurrentDCDT.OmegaSquared * TwoOverSqrPi))
                     Else
-                        SarDummy = (.Y(0, 0) + .Y(.NPts - 1, 0)) / 2
+                        ConcEstimate = (.Y(0, 0) + .Y(.NPts - 1, 0)) / 2
                         For index = 1 To .NPts - 2
-                            SarDummy = SarDummy + .Y(index, 0)
+                            ConcEstimate = ConcEstimate + .Y(index, 0)
                         Next index
                         ' Trapezoid rule with step SResolution. The baseline offset, spread over
                         ' NPts - 1 intervals, is subtracted to give the area under g(s).
-                        SarDummy = (SarDummy - .Parms(3 * gfitCurrentFit.MaxSpecies) * (.NPts - 1)) * gdcCurrentDCDT.SResolution
+                        ConcEstimate = (ConcEstimate - .Parms(3 * gfitCurrentFit.MaxSpecies) * (.NPts - 1)) * gdcCurrentDCDT.SResolution
                     End If
                     ' Math.Log needs a positive value, so a zero or negative estimate leaves the
                     ' existing guesses unchanged.
-                    If SarDummy > 0 Then
+                    If ConcEstimate > 0 Then
                         ' Parms holds three slots per species: ln(concentration) at 3k, s at 3k+1,
                         ' and D or molar mass at 3k+2. The offset is at 3·MaxSpecies. Species not
                         ' in use get ln(0.01) as a small nonzero concentration.
                         Select Case gfitCurrentFit.NumSpecies
                             Case 1
-                                .Parms(0) = CSng(Math.Log(SarDummy))
+                                .Parms(0) = CSng(Math.Log(ConcEstimate))
                                 .Parms(3) = CSng(Math.Log(0.01))
                                 .Parms(6) = CSng(Math.Log(0.01))
                                 .Parms(9) = CSng(Math.Log(0.01))
                                 If gfitCurrentFit.MaxSpecies = 5 Then .Parms(12) = CSng(Math.Log(0.01))
                             Case 2
-                                .Parms(0) = CSng(Math.Log(0.5 * SarDummy))
-                                .Parms(3) = CSng(Math.Log(0.5 * SarDummy))
+                                .Parms(0) = CSng(Math.Log(0.5 * ConcEstimate))
+                                .Parms(3) = CSng(Math.Log(0.5 * ConcEstimate))
                                 .Parms(6) = CSng(Math.Log(0.01))
                                 .Parms(9) = CSng(Math.Log(0.01))
                                 If gfitCurrentFit.MaxSpecies = 5 Then .Parms(12) = CSng(Math.Log(0.01))
                             Case 3
-                                .Parms(0) = CSng(Math.Log(0.34 * SarDummy))
-                                .Parms(3) = CSng(Math.Log(0.33 * SarDummy))
-                                .Parms(6) = CSng(Math.Log(0.33 * SarDummy))
+                                .Parms(0) = CSng(Math.Log(0.34 * ConcEstimate))
+                                .Parms(3) = CSng(Math.Log(0.33 * ConcEstimate))
+                                .Parms(6) = CSng(Math.Log(0.33 * ConcEstimate))
                                 .Parms(9) = CSng(Math.Log(0.01))
                                 If gfitCurrentFit.MaxSpecies = 5 Then .Parms(12) = CSng(Math.Log(0.01))
                             Case 4
-                                .Parms(0) = CSng(Math.Log(0.25 * SarDummy))
-                                .Parms(3) = CSng(Math.Log(0.25 * SarDummy))
-                                .Parms(6) = CSng(Math.Log(0.25 * SarDummy))
-                                .Parms(9) = CSng(Math.Log(0.25 * SarDummy))
+                                .Parms(0) = CSng(Math.Log(0.25 * ConcEstimate))
+                                .Parms(3) = CSng(Math.Log(0.25 * ConcEstimate))
+                                .Parms(6) = CSng(Math.Log(0.25 * ConcEstimate))
+                                .Parms(9) = CSng(Math.Log(0.25 * ConcEstimate))
                                 If gfitCurrentFit.MaxSpecies = 5 Then .Parms(12) = CSng(Math.Log(0.01))
                             Case 5
-                                .Parms(0) = CSng(Math.Log(0.2 * SarDummy))
-                                .Parms(3) = CSng(Math.Log(0.2 * SarDummy))
-                                .Parms(6) = CSng(Math.Log(0.2 * SarDummy))
-                                .Parms(9) = CSng(Math.Log(0.2 * SarDummy))
-                                .Parms(12) = CSng(Math.Log(0.2 * SarDummy))
+                                .Parms(0) = CSng(Math.Log(0.2 * ConcEstimate))
+                                .Parms(3) = CSng(Math.Log(0.2 * ConcEstimate))
+                                .Parms(6) = CSng(Math.Log(0.2 * ConcEstimate))
+                                .Parms(9) = CSng(Math.Log(0.2 * ConcEstimate))
+                                .Parms(12) = CSng(Math.Log(0.2 * ConcEstimate))
                         End Select
-                        gfrmCurrentfrmMain.AddtoLog("Made new initial guesses for loading concentration of " & Format(LogBase10.Rounded(SarDummy, 3), "") & " " & gfitCurrentFit.ParmUnits(0) & ".")
+                        gfrmCurrentfrmMain.AddtoLog("Made new initial guesses for loading concentration of " & Format(LogBase10.Rounded(ConcEstimate, 3), "") & " " & gfitCurrentFit.ParmUnits(0) & ".")
                     End If
                 End If
                 .IsNewData = False

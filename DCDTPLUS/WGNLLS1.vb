@@ -619,20 +619,20 @@ L0:
     ''' solution for the limit routines.
     ''' </summary>
     Public Sub FinishFit(ByVal frm As frmMain)
-        Dim zeroJunk As Integer
+        Dim StatusTagSet As Integer
         With gfitCurrentFit
             If .ShowIterations Then
                 frm.lblFitStatus.Text = "Converged, last sum"
                 ' A nonblank Tag suppresses the status updates in AccumSums and CalcIncrement, so
                 ' this message stays visible.
                 frm.lblFitStatus.Tag = "1"
-                zeroJunk = -1
+                StatusTagSet = -1
             Else
-                zeroJunk = 0
+                StatusTagSet = 0
             End If
             AccumSums(frm)
             CalcIncrement(frm)
-            If (zeroJunk And .ShowIterations) Then
+            If (StatusTagSet And .ShowIterations) Then
                 frm.lblFitStatus.Tag = ""
             End If
             'no need to call adjustincr, since it was just called

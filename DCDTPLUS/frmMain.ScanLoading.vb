@@ -425,8 +425,8 @@ Partial Friend Class frmMain
                 ' intensity dialog path.
                 If UCase(VB.Mid(gstrTheFileName, InStr(gstrTheFileName, ".") + 1, 2)) = "RI" Then
                     'check to see if RI is already defined... if so, no munging required
-                    Dim aafrmIntensity As New frmIntensity
-                    aafrmIntensity.ShowDialog()
+                    Dim IntensityDialog As New frmIntensity
+                    IntensityDialog.ShowDialog()
                     Interference = True
                     If Not gscnCurrentScans.PseudoAbsorbance Then
                         Intchannel = 0
