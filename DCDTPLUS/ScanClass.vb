@@ -359,8 +359,8 @@ ReadLine1:  'these words need to be printed
         [char] = Right([char], Len([char]) - 3)
         [char] = LTrim([char])
         spot = CShort(InStr([char], " "))
-        Temperature(iset) = CSng(CDbl(Val(Left([char], spot))))
-        temper = CSng(CDbl(Temperature(iset)))
+        Temperature(iset) = CSng(Val(Left([char], spot)))
+        temper = Temperature(iset)
 
         [char] = LTrim(Right([char], Len([char]) - spot))
         spot = CShort(InStr([char], " "))
@@ -376,11 +376,11 @@ ReadLine1:  'these words need to be printed
         runtime = ElapsedTime(iset)
         [char] = LTrim(Right([char], Len([char]) - spot))
         spot = CShort(InStr([char], " "))
-        ForceIntegral(iset) = CSng(CDbl(Val(Left([char], spot))))
+        ForceIntegral(iset) = CSng(Val(Left([char], spot)))
         w2t = ForceIntegral(iset)
         [char] = LTrim(Right([char], Len([char]) - spot))
         spot = CShort(InStr([char], " "))
-        Wavelength(iset) = CSng(CDbl(Val(Left([char], spot))))
+        Wavelength(iset) = CSng(Val(Left([char], spot)))
         [char] = LTrim(Right([char], Len([char]) - spot))
         NumAverages(iset) = CShort(Val(Left([char], spot)))
         ' An average count of zero or a missing one is treated as 1.
@@ -394,11 +394,11 @@ ReadLine1:  'these words need to be printed
             ' Consecutive separators produce empty entries, so y and z are the first and second
             ' non-empty tokens after x.
             Dim words() As String = temp.Split(New Char() {" "c, ","c, vbTab})
-            x = CSng(CDbl(Val(words(0))))
+            x = CSng(Val(words(0)))
             itemp2 = 1
             Do
                 If Len(words(itemp2)) > 0 Then
-                    y = CSng(CDbl(Val(words(itemp2))))
+                    y = CSng(Val(words(itemp2)))
                     itemp2 += 1
                     Exit Do
                 End If
@@ -408,7 +408,7 @@ ReadLine1:  'these words need to be printed
             If itemp2 <= UBound(words) Then
                 Do
                     If Len(words(itemp2)) > 0 Then
-                        z = CSng(CDbl(Val(words(itemp2))))
+                        z = CSng(Val(words(itemp2)))
                         Exit Do
                     End If
                     itemp2 += 1
@@ -1043,11 +1043,11 @@ ReadLine2:  'real data is next
             Input(filenumb, temp)
             temp = LTrim(temp)
             Dim words() As String = temp.Split(New Char() {" "c, ","c, vbTab})
-            x = CSng(CDbl(Val(words(0))))
+            x = CSng(Val(words(0)))
             itemp2 = 1
             Do
                 If Len(words(itemp2)) > 0 Then
-                    y = CSng(CDbl(Val(words(itemp2))))
+                    y = CSng(Val(words(itemp2)))
                     itemp2 += 1
                     Exit Do
                 End If
@@ -1057,7 +1057,7 @@ ReadLine2:  'real data is next
             If itemp2 <= UBound(words) Then
                 Do
                     If Len(words(itemp2)) > 0 Then
-                        z = CSng(CDbl(Val(words(itemp2))))
+                        z = CSng(Val(words(itemp2)))
                         Exit Do
                     End If
                     itemp2 += 1
