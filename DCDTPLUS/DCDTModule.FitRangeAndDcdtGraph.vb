@@ -461,14 +461,14 @@ RegisterErrorhandler:
     If Not gdcCurrentDCDT.AverageComputed Then gdcCurrentDCDT.CalcAverageDCDT()
 
     ' The average must exist before its length is read below.
-    LenArray = CInt(UBound(gdcCurrentDCDT.DCDTX) + 1)
+    LenArray = UBound(gdcCurrentDCDT.DCDTX) + 1
     ' Keeps the per-pair length after LenArray may grow to the average's length.
-    SamPtsPerScan = CInt(UBound(gdcCurrentDCDT.DCDTX) + 1)
+    SamPtsPerScan = UBound(gdcCurrentDCDT.DCDTX) + 1
     NeedPad = False
 
     'get max lengths, cut down to parity if priblem
-    If CInt(UBound(gdcCurrentDCDT.DCDTAverage) + 1) > LenArray Then
-      LenArray = CInt(UBound(gdcCurrentDCDT.DCDTAverage) + 1)
+    If UBound(gdcCurrentDCDT.DCDTAverage) + 1 > LenArray Then
+      LenArray = UBound(gdcCurrentDCDT.DCDTAverage) + 1
       NeedPad = True
     End If
 
@@ -500,14 +500,14 @@ RegisterErrorhandler:
 
     'fill the average slot
     ndc = LenArray * gdcCurrentDCDT.NPairs
-    For i = 0 To CInt(UBound(gdcCurrentDCDT.DCDTAverage))
+    For i = 0 To UBound(gdcCurrentDCDT.DCDTAverage)
       DCDTX(i + ndc) = gdcCurrentDCDT.DCDTAverage(i, 0)
       DCDTY(i + ndc) = gdcCurrentDCDT.DCDTAverage(i, 1)
     Next i
     ' When the pairs are at least as long as the average, the average's tail is padded instead.
     ' When the lengths are equal, this loop does nothing.
     If Not NeedPad Then
-      For i = CInt(UBound(gdcCurrentDCDT.DCDTAverage) + 1) To LenArray - 1
+      For i = UBound(gdcCurrentDCDT.DCDTAverage) + 1 To LenArray - 1
         DCDTX(i + ndc) = -3.4E+38F  'NullDataValue
         DCDTY(i + ndc) = -3.4E+38F  'NullDataValue
       Next i
@@ -525,7 +525,7 @@ RegisterErrorhandler:
         Next i
       Next n
       ndc = LenArray * gdcCurrentDCDT.NPairs
-      For i = 0 To CInt(UBound(gdcCurrentDCDT.DCDTAverage))
+      For i = 0 To UBound(gdcCurrentDCDT.DCDTAverage)
         DCDTX(i + ndc) = DCDTX(i + ndc) * gdcCurrentDCDT.SRatio
       Next i
     End If

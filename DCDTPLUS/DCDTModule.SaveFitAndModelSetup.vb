@@ -365,7 +365,7 @@ Partial Module DCDTModule
         fHigh = CType(fLow + 0.04, Single)
         ' Every other scan starts its search 20 points before the first-pass peak. This assumes
         ' the meniscus sits near the same index in each scan.
-        lStart = CType(System.Math.Max(kTemp - 20, 0), Integer)
+        lStart = System.Math.Max(kTemp - 20, 0)
         For i = FirstScan - 1 To 0 Step -1
             If gscnCurrentScans.ScansIncluded(i) Then
                 FirstScan = i

@@ -1945,7 +1945,7 @@ L0:
             For k = 0 To .NSets - 1
                 For j = 0 To .SetCounts(k) - 1
                     templateR(yct) = .Resid(j, k)
-                    yct += CShort(1)
+                    yct += 1
                 Next j
             Next k
 

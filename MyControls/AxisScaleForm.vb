@@ -127,8 +127,8 @@ Public Class AxisScaleForm
         ' 100.0001 and shown again as 100, and a minimum of 50 is stored as 49.99995 and shown
         ' again as 50.
         txtMinimum.Value = CSng(OldMin / 0.999999)
-        txtMajor.Value = CSng(OldMajor)
-        txtMinor.Value = CSng(OldMinor)
+        txtMajor.Value = OldMajor
+        txtMinor.Value = OldMinor
         ' This is taken after the box has been set from the graph, so it holds the graph's setting
         ' and not the designer default.
         OldShowMinor = chkShowMinor.Checked
