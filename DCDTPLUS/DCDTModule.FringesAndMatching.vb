@@ -57,7 +57,6 @@ Partial Module DCDTModule
         Dim io As Integer
         Dim cm As Single
         Dim iCM As Integer
-        Dim VertRange As Single
 
         With gfitCurrentFit
             If .IsWeighted Then
@@ -70,8 +69,7 @@ Partial Module DCDTModule
             ' A zero RMS would give Log of zero below. NaN comes from 0/0 when NPts equals NParms.
             If .RMS = 0 Then .RMS = 1 / 10
             If Double.IsNaN(.RMS) Then .RMS = 1
-            VertRange = Math.Abs(.RMS * .YScaleFactor)
-            cm = CSng(VertRange)
+            cm = Math.Abs(.RMS * .YScaleFactor)
             ' io is the floor of log10, and the limit is the rounded leading digit times
             ' 10^(io+1), about ten times the RMS: 0.0034 gives io -3, iCM 3 and limits of ±0.03.
             io = CInt(Int(Math.Log(cm) / Math.Log(10)))
@@ -571,7 +569,6 @@ ErrHandle:
         Dim tempmen As Integer
         Dim imenmax As Integer
         Dim LeftIndex As Integer
-        Dim Aomtemp As Single
         Dim Rtemp As Single
         Dim icount As Integer  'For counting coamparing more than 1 meniscus candidate
         Dim MaxAbs As Single
@@ -622,10 +619,9 @@ ErrHandle:
                     Next imen
 
                     If LeftIndex > 1 Then    'perform association only if singular meniscus
-                        Aomtemp = AU(LeftIndex)
                         ' A peak counts only if it stands more than 0.2 above the mean of the
                         ' points two either side. At index 0 or 1 it is taken without this test.
-                        If Aomtemp - (AU(LeftIndex - 2) + AU(LeftIndex + 2)) / 2 > 0.2 Then
+                        If AU(LeftIndex) - (AU(LeftIndex - 2) + AU(LeftIndex + 2)) / 2 > 0.2 Then
                             TempArray(icount) = R(LeftIndex)
                             sqm = sqm + R(LeftIndex)
                             icount += 1
@@ -650,9 +646,7 @@ ErrHandle:
             Next ipt
 
             If icount2 > 0 Then
-                Dim tempdd As Single
-                tempdd = tempx / icount2
-                .Meniscus = LogBase10.Rounded(tempdd, 5)
+                .Meniscus = LogBase10.Rounded(tempx / icount2, 5)
             Else
                 MsgBox("Unable to locate meniscus peak, leaving position unchanged.", MsgBoxStyle.Information, TheProgram)
             End If

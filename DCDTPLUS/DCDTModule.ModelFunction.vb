@@ -64,7 +64,7 @@ Partial Module DCDTModule
                     Next f
                 End If
             End If
-            Dim Parm1 As Integer, Parm2 As Integer, Log10 As Single
+            Dim Parm1 As Integer, Parm2 As Integer
             Dim WhichSp As Integer
             Dim DTemp As Single
             Dim ix As Single
@@ -72,7 +72,6 @@ Partial Module DCDTModule
                 WhichSp = 3 * f
                 Parm1 = WhichSp + 1
                 Parm2 = WhichSp + 2
-                Log10 = Math.Exp(.Parms(WhichSp))
                 ' Concentration is stored as a natural log (see ExtToInt), so the species value
                 ' itself serves as the derivative with respect to it.
                 If .ParmsFitted(WhichSp) > -1 Then .DER(.ParmsFitted(WhichSp)) = gdcCurrentDCDT.Species(pt, f)
