@@ -380,8 +380,8 @@ Partial Class ClavForm
         graClaverie.PeString.SubTitle = ""
         graClaverie.PePlot.SubsetColors(0) = System.Drawing.ColorTranslator.FromOle(QBColor(9))
         graClaverie.PePlot.SubsetLineTypes(0) = Gigasoft.ProEssentials.Enums.LineType.ExtraThickSolid
-        Call Gigasoft.ProEssentials.Api.PEvset(graClaverie.PeSpecial.HObject, 2135, R(0), gclvCurrentClavParms.numpts)
-        Call Gigasoft.ProEssentials.Api.PEvset(graClaverie.PeSpecial.HObject, 2140, AU(0), gclvCurrentClavParms.numpts)
+        Call Gigasoft.ProEssentials.Api.PEvset(graClaverie.PeSpecial.HObject, Gigasoft.ProEssentials.Api.PEP_faXDATA, R(0), gclvCurrentClavParms.numpts)
+        Call Gigasoft.ProEssentials.Api.PEvset(graClaverie.PeSpecial.HObject, Gigasoft.ProEssentials.Api.PEP_faYDATA, AU(0), gclvCurrentClavParms.numpts)
         graClaverie.PeFunction.Reinitialize()
         graClaverie.PeGrid.Configure.ManualMinY = 0
         ' The Y range is fixed from 0 to the loading concentration.
@@ -449,7 +449,7 @@ Partial Class ClavForm
                     Call System.Windows.Forms.Application.DoEvents()
                     If ESCFlag2 Then Exit For
                     Call ClaverieOuterIterEnd2(i, AU)
-                    Call Gigasoft.ProEssentials.Api.PEvset(graClaverie.PeSpecial.HObject, 2140, AU(0), gclvCurrentClavParms.numpts)
+                    Call Gigasoft.ProEssentials.Api.PEvset(graClaverie.PeSpecial.HObject, Gigasoft.ProEssentials.Api.PEP_faYDATA, AU(0), gclvCurrentClavParms.numpts)
                     graClaverie.PeFunction.ReinitializeResetImage()
                     graClaverie.Refresh()
                     fraction = Iteration / RowCount
@@ -544,7 +544,7 @@ Partial Class ClavForm
                     ' Only the live plot buffer AU is refreshed here; the stored scan comes from
                     ' the call after the inner loop.
                     Call ClaverieOuterIterEnd2(i, AU)
-                    Call Gigasoft.ProEssentials.Api.PEvset(graClaverie.PeSpecial.HObject, 2140, AU(0), gclvCurrentClavParms.numpts)
+                    Call Gigasoft.ProEssentials.Api.PEvset(graClaverie.PeSpecial.HObject, Gigasoft.ProEssentials.Api.PEP_faYDATA, AU(0), gclvCurrentClavParms.numpts)
                     graClaverie.PeFunction.ReinitializeResetImage()
                     graClaverie.Refresh()
                     fraction = Iteration / RowCount

@@ -118,8 +118,8 @@ Partial Module DCDTModule
         Pesgo1.PeLegend.Show = False
 
         'send xValues and yValues to graph
-        Api.PEvset(Pesgo1.PeSpecial.HObject, 2135, xValues(0), UBound(xValues) + 1)
-        Api.PEvset(Pesgo1.PeSpecial.HObject, 2140, yValues(0), UBound(yValues) + 1)
+        Api.PEvset(Pesgo1.PeSpecial.HObject, Api.PEP_faXDATA, xValues(0), UBound(xValues) + 1)
+        Api.PEvset(Pesgo1.PeSpecial.HObject, Api.PEP_faYDATA, yValues(0), UBound(yValues) + 1)
 
         'draw a line at y=0
         Pesgo1.PeAnnotation.Line.YAxis(0) = 0.0#
@@ -347,8 +347,8 @@ Partial Module DCDTModule
 
         'send xValues and yValues to graph
         Pesgo1.PeString.SubTitle = gfitCurrentFit.SetLabels(0)
-        Api.PEvset(Pesgo1.PeSpecial.HObject, 2135, xValues, UBound(xValues) + 1)
-        Api.PEvset(Pesgo1.PeSpecial.HObject, 2140, yValues, UBound(yValues) + 1)
+        Api.PEvset(Pesgo1.PeSpecial.HObject, Api.PEP_faXDATA, xValues, UBound(xValues) + 1)
+        Api.PEvset(Pesgo1.PeSpecial.HObject, Api.PEP_faYDATA, yValues, UBound(yValues) + 1)
 
         'draw the graph
         Pesgo1.PeFunction.Reinitialize()

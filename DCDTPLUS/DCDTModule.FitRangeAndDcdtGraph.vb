@@ -217,8 +217,8 @@ Partial Module DCDTModule
           Pesgo1.PeAnnotation.Line.XAxisColor(n + 2) = System.Drawing.ColorTranslator.FromOle(QBColor(13))
           Pesgo1.PeAnnotation.Line.XAxisType(n + 2) = CType(10, Global.Gigasoft.ProEssentials.Enums.LineAnnotationType)
         Next n
-        Api.PEvset(Pesgo1.PeSpecial.HObject, 2135, R(0), nptsr)
-        Api.PEvset(Pesgo1.PeSpecial.HObject, 2140, AU(0), nptsr)
+        Api.PEvset(Pesgo1.PeSpecial.HObject, Api.PEP_faXDATA, R(0), nptsr)
+        Api.PEvset(Pesgo1.PeSpecial.HObject, Api.PEP_faYDATA, AU(0), nptsr)
       End With
       .PeFunction.Reinitialize()
     End With
@@ -551,8 +551,8 @@ RegisterErrorhandler:
     Next i
 
     'Graph the points
-    Api.PEvset(Pesgo1.PeSpecial.HObject, 2135, DCDTX, LenArray * (gdcCurrentDCDT.NPairs + 1))
-    Api.PEvset(Pesgo1.PeSpecial.HObject, 2140, DCDTY, LenArray * (gdcCurrentDCDT.NPairs + 1))
+    Api.PEvset(Pesgo1.PeSpecial.HObject, Api.PEP_faXDATA, DCDTX, LenArray * (gdcCurrentDCDT.NPairs + 1))
+    Api.PEvset(Pesgo1.PeSpecial.HObject, Api.PEP_faYDATA, DCDTY, LenArray * (gdcCurrentDCDT.NPairs + 1))
 
     'add in legend
     Pesgo1.PeUserInterface.Menu.ShowLegend = CType(1, Global.Gigasoft.ProEssentials.Enums.MenuControl)

@@ -157,8 +157,8 @@ Partial Module DCDTModule
                 ' Each subset is written at offset Currentsubset·MinPoints, so the subsets sit
                 ' back to back in one flat array.
                 Api.PEvsetEx(pe3do1.PeSpecial.HObject, 2900, Currentsubset * MinPoints, MinPoints, TempArr1, 0)
-                Api.PEvsetEx(pe3do1.PeSpecial.HObject, 2140, Currentsubset * MinPoints, MinPoints, TempArr2, 0)
-                Api.PEvsetEx(pe3do1.PeSpecial.HObject, 2135, Currentsubset * MinPoints, MinPoints, TempArr3, 0)
+                Api.PEvsetEx(pe3do1.PeSpecial.HObject, Api.PEP_faYDATA, Currentsubset * MinPoints, MinPoints, TempArr2, 0)
+                Api.PEvsetEx(pe3do1.PeSpecial.HObject, Api.PEP_faXDATA, Currentsubset * MinPoints, MinPoints, TempArr3, 0)
                 Currentsubset += 1
                 ' j walks the DespikedX columns backwards, once per included scan. This assumes
                 ' the included, non-empty scans map one to one, in order, onto the

@@ -25,12 +25,12 @@ Partial Module DCDTModule
                     For j = 0 To .NPts - 1
                         Buf(j) = gdcCurrentDCDT.Species(j, jj) * .YScaleFactor
                     Next j
-                    Gigasoft.ProEssentials.Api.PEvsetEx(gra.PeSpecial.HObject, 2140, (jj + 1) * .NPts, .NPts, Buf, 0)
+                    Gigasoft.ProEssentials.Api.PEvsetEx(gra.PeSpecial.HObject, Gigasoft.ProEssentials.Api.PEP_faYDATA, (jj + 1) * .NPts, .NPts, Buf, 0)
                 Next jj
                 For j = 0 To .NPts - 1
                     Buf(j) = .YFit(j, 0) * Factor
                 Next j
-                Gigasoft.ProEssentials.Api.PEvsetEx(gra.PeSpecial.HObject, 2140, (gfitCurrentFit.NumSpecies + 1) * .NPts, .NPts, Buf, 0)
+                Gigasoft.ProEssentials.Api.PEvsetEx(gra.PeSpecial.HObject, Gigasoft.ProEssentials.Api.PEP_faYDATA, (gfitCurrentFit.NumSpecies + 1) * .NPts, .NPts, Buf, 0)
 
                 ' Resid must be filled before the residuals are copied into the graph below.
                 .CalcResiduals(False)
@@ -45,7 +45,7 @@ Partial Module DCDTModule
                 Next j
                 ' This offset uses PeData.Points while the others use NPts, so the graph's point
                 ' count must equal NPts.
-                Gigasoft.ProEssentials.Api.PEvsetEx(gra.PeSpecial.HObject, 2140, (gra.PeData.Subsets - 1) * gra.PeData.Points, .NPts, Buf, 0)
+                Gigasoft.ProEssentials.Api.PEvsetEx(gra.PeSpecial.HObject, Gigasoft.ProEssentials.Api.PEP_faYDATA, (gra.PeData.Subsets - 1) * gra.PeData.Points, .NPts, Buf, 0)
 
                 gra.PeFunction.ReinitializeResetImage()
                 gra.Refresh()

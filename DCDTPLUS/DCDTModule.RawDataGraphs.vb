@@ -238,10 +238,10 @@ Partial Module DCDTModule
         End If
 
         '  send values to the graph
-        Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, 2135, Mxtra, J * MaxDespikedPoints)
+        Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, Gigasoft.ProEssentials.Api.PEP_faXDATA, Mxtra, J * MaxDespikedPoints)
         ' The count passed here equals the full padded array length, matching Subsets times
         ' Points.
-        Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, 2140, Mdata, J * MaxDespikedPoints)
+        Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, Gigasoft.ProEssentials.Api.PEP_faYDATA, Mdata, J * MaxDespikedPoints)
 
         '  we want to reinitialize this graph object and reset the zero point
         '     of the magnification window outline
@@ -351,8 +351,8 @@ Partial Module DCDTModule
         Pesgo1.PePlot.SubsetLineTypes(0) = (LineType.MediumSolid)
 
         ' The first element is passed as the start of the buffer, so an empty GofS throws here.
-        Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, 2135, Mxdata(0), NoPoints)
-        Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, 2140, Mydata(0), NoPoints)
+        Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, Gigasoft.ProEssentials.Api.PEP_faXDATA, Mxdata(0), NoPoints)
+        Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, Gigasoft.ProEssentials.Api.PEP_faYDATA, Mydata(0), NoPoints)
 
         Pesgo1.PeFunction.Reinitialize()
 
@@ -417,8 +417,8 @@ Partial Module DCDTModule
         Pesgo1.PePlot.Allow.PointsPlusLine = True
 
         '  send values to the graph
-        Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, 2135, Mxdata(0), NoPoints)
-        Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, 2140, Mydata(0), NoPoints)
+        Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, Gigasoft.ProEssentials.Api.PEP_faXDATA, Mxdata(0), NoPoints)
+        Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, Gigasoft.ProEssentials.Api.PEP_faYDATA, Mydata(0), NoPoints)
 
         '  we want to reinitialize this graph object
         Pesgo1.PeFunction.Reinitialize()

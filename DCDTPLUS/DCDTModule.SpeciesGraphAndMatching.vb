@@ -303,10 +303,10 @@ Partial Module DCDTModule
         End With
 
         'send new graph x and y data to MultiGraph
-        Api.PEvset(Pesgo1.PeSpecial.HObject, 2135, gGX, UBound(gGX) + 1)
+        Api.PEvset(Pesgo1.PeSpecial.HObject, Api.PEP_faXDATA, gGX, UBound(gGX) + 1)
         ' Both buffers must hold exactly Subsets * Points values, which matches the sizes set
         ' above.
-        Api.PEvset(Pesgo1.PeSpecial.HObject, 2140, gGY, UBound(gGY) + 1)
+        Api.PEvset(Pesgo1.PeSpecial.HObject, Api.PEP_faYDATA, gGY, UBound(gGY) + 1)
 
         Pesgo1.PeFunction.Reinitialize() 'clear line annotations
 

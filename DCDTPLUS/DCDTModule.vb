@@ -374,9 +374,9 @@ Partial Module DCDTModule
                     ReDim xarray((gfrmCurrentfrmMain.graSetMeniscus.PeData.Points * gfrmCurrentfrmMain.graSetMeniscus.PeData.Subsets) - 1)
                     ReDim yarray((gfrmCurrentfrmMain.graSetMeniscus.PeData.Points * gfrmCurrentfrmMain.graSetMeniscus.PeData.Subsets) - 1)
                     'get the x array 
-                    Api.PEvget(gfrmCurrentfrmMain.graSetMeniscus.PeSpecial.HObject, 2135, xarray)
+                    Api.PEvget(gfrmCurrentfrmMain.graSetMeniscus.PeSpecial.HObject, Api.PEP_faXDATA, xarray)
                     'get the y array 
-                    Api.PEvget(gfrmCurrentfrmMain.graSetMeniscus.PeSpecial.HObject, 2140, yarray)
+                    Api.PEvget(gfrmCurrentfrmMain.graSetMeniscus.PeSpecial.HObject, Api.PEP_faYDATA, yarray)
 
                     setlen = gfrmCurrentfrmMain.graSetMeniscus.PeData.Points
                     For i = 0 To (gfrmCurrentfrmMain.graSetMeniscus.PeData.Points - 1) 'each row

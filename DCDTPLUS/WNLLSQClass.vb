@@ -957,8 +957,8 @@ cleanup:
         If NSets > 20 And LocFlag = 0 Then
             Pesgo1.PeFont.SizeLegendCntl = 0.75
         End If
-        PEvset(Pesgo1.PeSpecial.HObject, 2135, DataPts(0), MaxCount * NSets)
-        PEvset(Pesgo1.PeSpecial.HObject, 2140, ResidPts(0), MaxCount * NSets)
+        PEvset(Pesgo1.PeSpecial.HObject, PEP_faXDATA, DataPts(0), MaxCount * NSets)
+        PEvset(Pesgo1.PeSpecial.HObject, PEP_faYDATA, ResidPts(0), MaxCount * NSets)
         Pesgo1.PeFunction.Reinitialize()
         AutoscaleAxes(Pesgo1)
         Pesgo1.PeFunction.ReinitializeResetImage()
@@ -1084,8 +1084,8 @@ cleanup:
         If (DirFlag And Len(DataFromDirectory)) <> 0 Then
             Pesgo1.PeString.SubTitle = RTrim(Pesgo1.PeString.SubTitle) & "; data from " & DataFromDirectory
         End If
-        PEvset(Pesgo1.PeSpecial.HObject, 2135, xpts, SetCounts(iset))
-        PEvset(Pesgo1.PeSpecial.HObject, 2140, ypts, SetCounts(iset))
+        PEvset(Pesgo1.PeSpecial.HObject, PEP_faXDATA, xpts, SetCounts(iset))
+        PEvset(Pesgo1.PeSpecial.HObject, PEP_faYDATA, ypts, SetCounts(iset))
         Pesgo1.PeFunction.Reinitialize()
         AutoscaleAxes(Pesgo1)
         Pesgo1.PeFunction.ReinitializeResetImage()
@@ -1809,8 +1809,8 @@ cleanup:
             ' ResidsY is handed over only for the bitmapped layout.
             PEvset(Pesgo1.PeSpecial.HObject, 2900, ResidsY(0), TotalPtsInFile * numsubsetsactual)
         End If
-        PEvset(Pesgo1.PeSpecial.HObject, 2135, DataSetX, TotalPtsInFile * numsubsetsactual)
-        PEvset(Pesgo1.PeSpecial.HObject, 2140, DataSetY, TotalPtsInFile * numsubsetsactual)
+        PEvset(Pesgo1.PeSpecial.HObject, PEP_faXDATA, DataSetX, TotalPtsInFile * numsubsetsactual)
+        PEvset(Pesgo1.PeSpecial.HObject, PEP_faYDATA, DataSetY, TotalPtsInFile * numsubsetsactual)
         If GraphOptions.SuppressLegend Then
             Pesgo1.PeLegend.Show = False
         Else
@@ -1958,8 +1958,8 @@ cleanup:
         If Pesgo1.PeData.Subsets > 20 Then
             Pesgo1.PeFont.SizeLegendCntl = 0.75
         End If
-        PEvset(Pesgo1.PeSpecial.HObject, 2135, xpts, UBound(xpts) + 1)
-        PEvset(Pesgo1.PeSpecial.HObject, 2140, ypts, UBound(xpts) + 1)
+        PEvset(Pesgo1.PeSpecial.HObject, PEP_faXDATA, xpts, UBound(xpts) + 1)
+        PEvset(Pesgo1.PeSpecial.HObject, PEP_faYDATA, ypts, UBound(xpts) + 1)
         Pesgo1.PeFunction.Reinitialize()
         Pesgo1.PeFunction.Reinitialize()
         AutoscaleAxes(Pesgo1)
@@ -2037,8 +2037,8 @@ cleanup:
         If (DirFlag And Len(DataFromDirectory)) <> 0 Then
             Pesgo1.PeString.SubTitle = "Data from: " & DataFromDirectory
         End If
-        PEvset(Pesgo1.PeSpecial.HObject, 2135, xpts, UBound(xpts) + 1)
-        PEvset(Pesgo1.PeSpecial.HObject, 2140, ypts(0), UBound(ypts) + 1)
+        PEvset(Pesgo1.PeSpecial.HObject, PEP_faXDATA, xpts, UBound(xpts) + 1)
+        PEvset(Pesgo1.PeSpecial.HObject, PEP_faYDATA, ypts(0), UBound(ypts) + 1)
         Pesgo1.PeFunction.Reinitialize()
         AutoscaleAxes(Pesgo1)
         Pesgo1.PeFunction.ReinitializeResetImage()
