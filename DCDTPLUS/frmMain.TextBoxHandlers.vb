@@ -42,7 +42,6 @@ Partial Friend Class frmMain
 
                 'Adjust scans to reflect new position
                 For i = 1 To lngOffset
-                    '#959 04/14/2010...  Ticket 959 choice of magnitude calculation changes
                     Scans.ScansIncluded(FirstScan - i) = True
                     ' With i = 1 this drops LastScan itself, so the removed scans are the top
                     ' lngOffset scans of the old window.
@@ -60,7 +59,6 @@ Partial Friend Class frmMain
 
                 'Adjust scans to reflect new position
                 For i = 1 To lngOffset
-                    '#959 04/14/2010...  Ticket 959 choice of magnitude calculation changes
                     Scans.ScansIncluded(FirstScan + i - 1) = False
                     ' With i = 1 this drops the old FirstScan and adds the scan just above the old
                     ' LastScan.
@@ -193,7 +191,6 @@ Partial Friend Class frmMain
             ' The loop runs from 0 to lngOffset - 1, so an offset of 0 changes nothing.
             lngScanRange = lngOffset - 1
             For i = 0 To lngScanRange
-                '#959 04/14/2010...  Ticket 959 choice of magnitude calculation changes
                 Scans.ScansIncluded(FirstScan + i) = False
                 Scans.ScansIncluded(LastScan - i) = False
             Next
@@ -210,7 +207,6 @@ Partial Friend Class frmMain
             If FirstScan - lngOffset < 0 Then 'set range for included data
                 lngScanRange = newScrollValue - 1
                 For i = 0 To lngScanRange
-                    '#959 04/14/2010...  Ticket 959 choice of magnitude calculation changes
                     Scans.ScansIncluded(i) = True
                 Next
                 FirstScan = 0
@@ -220,7 +216,6 @@ Partial Friend Class frmMain
                 ' placed downward from there.
                 lngScanRange = newScrollValue - 1
                 For i = 0 To lngScanRange
-                    '#959 04/14/2010...  Ticket 959 choice of magnitude calculation changes
                     Scans.ScansIncluded(TotalScans - 1 - i) = True
                 Next
                 LastScan = TotalScans - 1
@@ -229,7 +224,6 @@ Partial Friend Class frmMain
                 ' Otherwise the window grows by lngOffset scans at each end around its current
                 ' centre.
                 For i = 1 To lngOffset
-                    '#959 04/14/2010...  Ticket 959 choice of magnitude calculation changes
                     Scans.ScansIncluded(FirstScan - i) = True
                     Scans.ScansIncluded(LastScan + i) = True
                 Next
