@@ -230,10 +230,10 @@ Partial Module DCDTModule
             ' at this point, and zeros are unaffected. y is divided as x is multiplied, so g times
             ' ds keeps its area.
             For Size = 0 To UBound(xValues) Step 1
-                If xValues(Size) <> -3.4E+38F Then
+                If xValues(Size) <> cMissingValue Then
                     xValues(Size) *= gdcCurrentDCDT.SRatio
                 End If
-                If yValues(Size) <> -3.4E+38F Then
+                If yValues(Size) <> cMissingValue Then
                     yValues(Size) /= gdcCurrentDCDT.SRatio
                 End If
             Next Size

@@ -492,8 +492,8 @@ RegisterErrorhandler:
       For n = 0 To gdcCurrentDCDT.NPairs - 1
         ndc = n * LenArray
         For i = SamPtsPerScan To LenArray - 1
-          DCDTX(i + ndc) = -3.4E+38F  'NullDataValue
-          DCDTY(i + ndc) = -3.4E+38F  'NullDataValue
+          DCDTX(i + ndc) = cMissingValue  'NullDataValue
+          DCDTY(i + ndc) = cMissingValue  'NullDataValue
         Next i
       Next n
     End If
@@ -508,8 +508,8 @@ RegisterErrorhandler:
     ' When the lengths are equal, this loop does nothing.
     If Not NeedPad Then
       For i = UBound(gdcCurrentDCDT.DCDTAverage) + 1 To LenArray - 1
-        DCDTX(i + ndc) = -3.4E+38F  'NullDataValue
-        DCDTY(i + ndc) = -3.4E+38F  'NullDataValue
+        DCDTX(i + ndc) = cMissingValue  'NullDataValue
+        DCDTY(i + ndc) = cMissingValue  'NullDataValue
       Next i
     End If
 

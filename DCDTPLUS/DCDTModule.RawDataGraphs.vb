@@ -166,8 +166,8 @@ Partial Module DCDTModule
                         ' Padding slots get this near-minimum Single value as a "no data" marker,
                         ' so every subset has the same length and the flat arrays map evenly onto
                         ' Subsets by Points.
-                        Mxtra(L + K) = -3.4E+38F
-                        Mdata(L + K) = -3.4E+38F
+                        Mxtra(L + K) = cMissingValue
+                        Mdata(L + K) = cMissingValue
                     Next L
                 End If
 

@@ -388,7 +388,7 @@ Partial Module DCDTModule
                                 txt2 = txt2 + TAB
                             End If
                             ' -3.4E+38 marks an empty point. A lone tab stands in for "x TAB y".
-                            If xarray(ct3) = -3.4E+38F Then
+                            If xarray(ct3) = cMissingValue Then
                                 txt2 = txt2 + TAB
                             Else
                                 txt2 = txt2 & Format(xarray(ct3), "") & TAB & Format(yarray(ct3), "")
@@ -409,7 +409,7 @@ Partial Module DCDTModule
                         For j = 0 To gdcCurrentDCDT.NPairs - 1
                             ' -3.4E+38 marks a pair with no point in this row; two tabs are
                             ' written instead of x and y.
-                            If gdcCurrentDCDT.DCDTX(i, j) = -3.4E+38F Then
+                            If gdcCurrentDCDT.DCDTX(i, j) = cMissingValue Then
                                 arraydata(i) &= (TAB & TAB)
                             Else
                                 If j > 0 Then

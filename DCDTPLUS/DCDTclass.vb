@@ -320,8 +320,8 @@ Public Class DCDTclass
                     ' -3.4E+38 marks padding past the end of a shorter set. FindSMinMax,
                     ' FindSMinMax2, CalcAverageDCDT and CalcGofS2 all compare against this exact
                     ' value to skip entries, so every writer must use the same literal.
-                    DCDTX(i, k) = -3.4E+38!
-                    DCDTY(i, k) = -3.4E+38!
+                    DCDTX(i, k) = cMissingValue
+                    DCDTY(i, k) = cMissingValue
                 Next
             End If
 
@@ -543,8 +543,8 @@ L0:
                     G2(i, k) = XXX
                     GHatArray(i, k) = XXX * SRNT / XX
                 Else
-                    G2(i, k) = -3.4E+38!
-                    GHatArray(i, k) = -3.4E+38!
+                    G2(i, k) = cMissingValue
+                    GHatArray(i, k) = cMissingValue
                 End If
             Next
 
@@ -562,7 +562,7 @@ L0:
                 For i = 1 To count - 1
                     ' The sum only advances across neighbours that both lie inside this pair's
                     ' range. Sentinel points keep their sentinel.
-                    If GHatArray(i, k) <> -3.4E+38! And GHatArray(i - 1, k) <> -3.4E+38! Then
+                    If GHatArray(i, k) <> cMissingValue And GHatArray(i - 1, k) <> cMissingValue Then
                         sss = sss + (GHatofS(i, 0) * GHatArray(i, k) + GHatofS(i - 1, 0) * GHatArray(i - 1, k)) / 2.0
                         'G(s*) uncorrected
                         G2(i, k) = S0(i, k) - SSCORR * sss
@@ -580,7 +580,7 @@ L0:
             ss3 = 0
             ic = 0
             For k = 0 To NPairs - 1
-                If GHatArray(i, k) <> -3.4E+38! Then
+                If GHatArray(i, k) <> cMissingValue Then
                     GX = GHatArray(i, k)
                     ss2 = ss2 + GX
                     ss3 = ss3 + GX * GX
@@ -701,7 +701,7 @@ L0:
                     InterpolateDCDT(DCDTAverage(j, 0), k, YY)
                     GS1(j, k) = YY
                 Else
-                    GS1(j, k) = -3.4E+38!
+                    GS1(j, k) = cMissingValue
                 End If
             Next j
 
@@ -721,7 +721,7 @@ L0:
             A2 = 0.0!
             ic = 0
             For j = 0 To NPairs - 1
-                If GS1(i, j) <> -3.4E+38! Then
+                If GS1(i, j) <> cMissingValue Then
                     HOLD1 = GS1(i, j)
                     A = A + HOLD1
                     A2 = A2 + HOLD1 * HOLD1
@@ -767,12 +767,12 @@ L0:
         ipts = UBound(DCDTX, 2)
 
         SMin = DCDTX(0, ipts)
-        If SMin = -3.4E+38! Then SMin = DCDTX(0, 0)
+        If SMin = cMissingValue Then SMin = DCDTX(0, 0)
         ' Each set's last valid point is read through DCDTSetCounts, so the sentinel padding is
         ' never used as a maximum.
         SMax = DCDTX(DCDTSetCounts(0) - 1, 0)
         For ic = 1 To ipts
-            If DCDTX(0, ic) < SMin And DCDTX(0, ic) <> -3.4E+38! Then SMin = DCDTX(0, ic)
+            If DCDTX(0, ic) < SMin And DCDTX(0, ic) <> cMissingValue Then SMin = DCDTX(0, ic)
         Next
 
         For ic = 1 To ipts
@@ -797,7 +797,7 @@ L0:
         Do
             iGoodSets = 0
             For i = 0 To NPairs - 1
-                If (DCDTX(0, i) <= SMin) And (DCDTX(0, i) <> -3.4E+38!) Then iGoodSets += 1
+                If (DCDTX(0, i) <= SMin) And (DCDTX(0, i) <> cMissingValue) Then iGoodSets += 1
             Next
             If iGoodSets < 2 Then SMin += SResolution
         Loop While iGoodSets < 2

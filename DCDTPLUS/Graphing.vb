@@ -145,8 +145,8 @@ Module Graphing
         Pesgo1.PeFunction.Reset()
         ' A value of -3.4E+38, close to the most negative Single, marks a missing point. With
         ' NullDataGaps on, lines break there.
-        Pesgo1.PeData.NullDataValue = -3.4E+38F
-        Pesgo1.PeData.NullDataValueX = -3.4E+38F
+        Pesgo1.PeData.NullDataValue = cMissingValue
+        Pesgo1.PeData.NullDataValueX = cMissingValue
         Pesgo1.PePlot.Method = Gigasoft.ProEssentials.Enums.SGraphPlottingMethod.Line
         Pesgo1.PePlot.ComparisonSubsets = 0
         Pesgo1.PeConfigure.PrepareImages = True
@@ -246,7 +246,7 @@ Module Graphing
     ''' </summary>
     Public Sub SetGraphDefaults(ByRef Pe3do1 As Gigasoft.ProEssentials.Pe3do)
         Pe3do1.PeFunction.Reset()
-        Pe3do1.PeData.NullDataValue = -3.4E+38F
+        Pe3do1.PeData.NullDataValue = cMissingValue
         Pe3do1.PeData.NullDataValueX = Pe3do1.PeData.NullDataValue
         Pe3do1.PePlot.Method = CType(0, Gigasoft.ProEssentials.Enums.ThreeDGraphPlottingMethod)
         Pe3do1.PePlot.ComparisonSubsets = 0

@@ -6,7 +6,7 @@ Imports Gigasoft.ProEssentials.Api
 ''' <summary>
 ''' One fit: data for several sets, the model parameters, fit status and results, and their saving,
 ''' restoring and plotting. Data arrays are indexed (point, set) and sized MaxCount x NSets. Each
-''' set uses its first SetCounts(set) rows, and -3.4E+38F in X marks a point to skip.
+''' set uses its first SetCounts(set) rows, and cMissingValue in X marks a point to skip.
 ''' </summary>
 Public Class WNLLSQClass
     Public GraphOptions As GraphOptionsStructure
@@ -323,7 +323,7 @@ Public Class WNLLSQClass
             'read in data points one set at a time
             ReDim XTemp(MaxCount - 1)
             ' Each set is read as a block of MaxCount values. The slots from SetCounts up are then
-            ' overwritten with -3.4E+38F, the value the plotting and residual loops test to skip a
+            ' overwritten with cMissingValue, the value the plotting and residual loops test to skip a
             ' point.
             For SwitchNum = 0 To NSets - 1
                 FileGet(filenum, XTemp)
@@ -332,7 +332,7 @@ Public Class WNLLSQClass
                 Next i
                 If SetCounts(SwitchNum) < MaxCount Then
                     For i = SetCounts(SwitchNum) To MaxCount - 1
-                        gfitCurrentFit.X(i, SwitchNum) = -3.4E+38F
+                        gfitCurrentFit.X(i, SwitchNum) = cMissingValue
                     Next i
                 End If
             Next SwitchNum
@@ -350,7 +350,7 @@ Public Class WNLLSQClass
                 Next i
                 If SetCounts(SwitchNum) < MaxCount Then
                     For i = SetCounts(SwitchNum) To MaxCount - 1
-                        Y(i, SwitchNum) = -3.4E+38F
+                        Y(i, SwitchNum) = cMissingValue
                     Next i
                 End If
             Next SwitchNum
@@ -381,7 +381,7 @@ Public Class WNLLSQClass
                 Next i
                 If SetCounts(SwitchNum) < MaxCount Then
                     For i = SetCounts(SwitchNum) To MaxCount - 1
-                        YFit(i, SwitchNum) = -3.4E+38F
+                        YFit(i, SwitchNum) = cMissingValue
                     Next i
                 End If
             Next SwitchNum
@@ -784,7 +784,7 @@ cleanup:
     ''' <summary>
     ''' Plots the residuals of all sets against X (xvarflag = 0) or against Y (otherwise). Set j
     ''' fills indices j * MaxCount to j * MaxCount + MaxCount - 1 of the flat arrays. Points whose X
-    ''' is -3.4E+38F, and slots past SetCounts, are passed as -3.4E+38F.
+    ''' is cMissingValue, and slots past SetCounts, are passed as cMissingValue.
     ''' </summary>
     Public Sub ResidualPlot(ByRef XLogFlag As Short, ByRef LocFlag As Short, ByRef xvarflag As Short, ByRef XLabel As String, ByRef Title As String, ByRef DirFlag As Short, ByRef Pesgo1 As MyControls.MyPesgo)
         Dim i, j As Int32, discrete, mantissa As Single
@@ -801,7 +801,7 @@ cleanup:
             pts = 0
             For j = 0 To NSets - 1
                 For i = 0 To SetCounts(j) - 1
-                    If gfitCurrentFit.X(i, j) <> -3.4E+38F Then
+                    If gfitCurrentFit.X(i, j) <> cMissingValue Then
                         SSQ1 += Resid(i, j) ^ 2
                         pts += 1
                     End If
@@ -920,7 +920,7 @@ cleanup:
             Pesgo1.PePlot.SubsetColors(j) = System.Drawing.ColorTranslator.FromOle(DefaultScrColors((j + 1) Mod 14))
             pts = j * MaxCount
             For i = 0 To SetCounts(j) - 1
-                If gfitCurrentFit.X(i, j) <> -3.4E+38F Then
+                If gfitCurrentFit.X(i, j) <> cMissingValue Then
                     If xvarflag = 0 Then
                         DataPts(i + pts) = XScaleFactor * gfitCurrentFit.X(i, j)
                     Else
@@ -934,14 +934,14 @@ cleanup:
                         ResidPts(i + pts) = YScaleFactor * Resid(i, j)
                     End If
                 Else
-                    DataPts(i + pts) = -3.4E+38F
-                    ResidPts(i + pts) = -3.4E+38F
+                    DataPts(i + pts) = cMissingValue
+                    ResidPts(i + pts) = cMissingValue
                 End If
             Next
             If SetCounts(j) < MaxCount Then
                 For i = SetCounts(j) To MaxCount - 1
-                    DataPts(i + pts) = -3.4E+38F
-                    ResidPts(i + pts) = -3.4E+38F
+                    DataPts(i + pts) = cMissingValue
+                    ResidPts(i + pts) = cMissingValue
                 Next i
             End If
         Next j
@@ -982,10 +982,10 @@ cleanup:
         'first calc residuals for all currently existing data sets
 
         CalcResiduals(False)        'residuals come only from current sets
-        ' Summing stops at the first point whose X is -3.4E+38F, so residuals after it do not
+        ' Summing stops at the first point whose X is cMissingValue, so residuals after it do not
         ' enter this RMS.
         For i = 0 To SetCounts(iset) - 1
-            If gfitCurrentFit.X(i, iset) = -3.4E+38F Then
+            If gfitCurrentFit.X(i, iset) = cMissingValue Then
                 Exit For
             End If
             SSQ += Resid(i, iset) ^ 2
@@ -1069,9 +1069,9 @@ cleanup:
         ReDim xpts(SetCounts(iset) - 1), ypts(SetCounts(iset) - 1)
         Pesgo1.PeString.SubsetLabels(0) = SetLabels(iset)
         For j = 0 To SetCounts(iset) - 1
-            If gfitCurrentFit.X(j, iset) = -3.4E+38F Then
-                xpts(j) = -3.4E+38F
-                ypts(j) = -3.4E+38F
+            If gfitCurrentFit.X(j, iset) = cMissingValue Then
+                xpts(j) = cMissingValue
+                ypts(j) = cMissingValue
             Else
                 If xvarflag = 0 Then
                     xpts(j) = XScaleFactor * gfitCurrentFit.X(j, iset)
@@ -1201,7 +1201,7 @@ cleanup:
 
     ''' <summary>
     ''' Resid = Y - YFit for points up to SetCounts of each set; YFit is first rebuilt through
-    ''' CalcSSQ when FunctionComputed is False. Resid is reallocated each time, so rows past SetCounts are 0, not -3.4E+38F.
+    ''' CalcSSQ when FunctionComputed is False. Resid is reallocated each time, so rows past SetCounts are 0, not cMissingValue.
     ''' With flag True, SSQ is reset and summed from these residuals.
     ''' </summary>
     Public Sub CalcResiduals(ByVal flag As Boolean)
@@ -1532,7 +1532,7 @@ cleanup:
         End If
         If GraphOptions.ShowExtraData Then numsubsetsactual += 1
         ' Flat buffers: subset s fills indices s * TotalPtsInFile to s * TotalPtsInFile +
-        ' TotalPtsInFile - 1. Slots past SetCounts are sent as -3.4E+38F.
+        ' TotalPtsInFile - 1. Slots past SetCounts are sent as cMissingValue.
         ReDim DataSetX(TotalPtsInFile * numsubsetsactual - 1), DataSetY(TotalPtsInFile * numsubsetsactual - 1), ResidsY(TotalPtsInFile * numsubsetsactual - 1)
 
         Pesgo1.PeData.Subsets = numsubsetsactual
@@ -1584,9 +1584,9 @@ cleanup:
                 startindex = 2 * i * TotalPtsInFile  'skip 2*iset data sets of data
                 indexactual = (2 * i + 1) * TotalPtsInFile
                 For j = 0 To SetCounts(indexused) - 1
-                    If gfitCurrentFit.X(j, indexused) = -3.4E+38F Then
-                        DataSetY(j + indexactual) = -3.4E+38F
-                        DataSetY(j + startindex) = -3.4E+38F
+                    If gfitCurrentFit.X(j, indexused) = cMissingValue Then
+                        DataSetY(j + indexactual) = cMissingValue
+                        DataSetY(j + startindex) = cMissingValue
                     Else
                         DataSetX(j + startindex) = gfitCurrentFit.X(j, indexused) * XScaleFactor
                         DataSetX(j + indexactual) = gfitCurrentFit.X(j, indexused) * XScaleFactor
@@ -1596,10 +1596,10 @@ cleanup:
                 Next
                 If SetCounts(indexused) < TotalPtsInFile Then
                     For j = SetCounts(indexused) To TotalPtsInFile - 1
-                        DataSetX(j + startindex) = -3.4E+38F
-                        DataSetX(j + indexactual) = -3.4E+38F
-                        DataSetY(j + startindex) = -3.4E+38F
-                        DataSetY(j + indexactual) = -3.4E+38F
+                        DataSetX(j + startindex) = cMissingValue
+                        DataSetX(j + indexactual) = cMissingValue
+                        DataSetY(j + startindex) = cMissingValue
+                        DataSetY(j + indexactual) = cMissingValue
                     Next j
                 End If
             Next i
@@ -1639,8 +1639,8 @@ cleanup:
                 Pesgo1.PePlot.SubsetLineTypes(i) = LineType.ThinSolid
                 startindex = i * TotalPtsInFile
                 For j = 0 To SetCounts(indexused) - 1
-                    If gfitCurrentFit.X(j, indexused) = -3.4E+38F Then
-                        DataSetY(j + startindex) = -3.4E+38F
+                    If gfitCurrentFit.X(j, indexused) = cMissingValue Then
+                        DataSetY(j + startindex) = cMissingValue
                     Else
                         DataSetX(j + startindex) = gfitCurrentFit.X(j, indexused) * XScaleFactor
                         If graphtype = 0 Then
@@ -1652,8 +1652,8 @@ cleanup:
                 Next
                 If SetCounts(indexused) < TotalPtsInFile Then
                     For j = SetCounts(indexused) To TotalPtsInFile - 1
-                        DataSetX(j + startindex) = -3.4E+38F
-                        DataSetY(j + startindex) = -3.4E+38F
+                        DataSetX(j + startindex) = cMissingValue
+                        DataSetY(j + startindex) = cMissingValue
                     Next j
                 End If
             Next i
@@ -1689,8 +1689,8 @@ cleanup:
             Next
             If UBound(GraphOptions.ExtraData) < TotalPtsInFile - 1 Then
                 For j = UBound(GraphOptions.ExtraData) + 1 To TotalPtsInFile - 1
-                    DataSetX(indexactual + j) = -3.4E+38F
-                    DataSetY(indexactual + j) = -3.4E+38F
+                    DataSetX(indexactual + j) = cMissingValue
+                    DataSetY(indexactual + j) = cMissingValue
                 Next j
             End If
         End If
@@ -1798,8 +1798,8 @@ cleanup:
                     Next
                     If SetCounts(i) < TotalPtsInFile Then
                         For k = SetCounts(i) To TotalPtsInFile - 1
-                            DataSetX(k + startindex) = -3.4E+38F
-                            DataSetY(k + startindex) = -3.4E+38F
+                            DataSetX(k + startindex) = cMissingValue
+                            DataSetY(k + startindex) = cMissingValue
                         Next k
                     End If
                 Next i
@@ -1898,9 +1898,9 @@ cleanup:
                 End If
                 Pts3 = (k + NSets) * MaxCount
                 For i = 0 To SetCounts(k) - 1
-                    If gfitCurrentFit.X(i, k) = -3.4E+38F Then
-                        ypts(i + Pts3) = -3.4E+38F
-                        ypts(i + j) = -3.4E+38F
+                    If gfitCurrentFit.X(i, k) = cMissingValue Then
+                        ypts(i + Pts3) = cMissingValue
+                        ypts(i + j) = cMissingValue
                     Else
                         xpts(i + j) = gfitCurrentFit.X(i, k) * XScaleFactor
                         xpts(i + Pts3) = gfitCurrentFit.X(i, k) * XScaleFactor
@@ -1910,10 +1910,10 @@ cleanup:
                 Next
                 If SetCounts(k) < MaxCount Then
                     For i = SetCounts(k) To MaxCount - 1
-                        xpts(i + j) = -3.4E+38F
-                        xpts(i + Pts3) = -3.4E+38F
-                        ypts(i + j) = -3.4E+38F
-                        ypts(i + Pts3) = -3.4E+38F
+                        xpts(i + j) = cMissingValue
+                        xpts(i + Pts3) = cMissingValue
+                        ypts(i + j) = cMissingValue
+                        ypts(i + Pts3) = cMissingValue
                     Next i
                 End If
             Next k
@@ -1932,8 +1932,8 @@ cleanup:
                 Pesgo1.PePlot.SubsetColors(k) = System.Drawing.ColorTranslator.FromOle(DefaultScrColors((k + 1) Mod 14))
                 j = k * MaxCount
                 For i = 0 To SetCounts(k) - 1
-                    If gfitCurrentFit.X(i, k) = -3.4E+38F Then
-                        ypts(i + j) = -3.4E+38F
+                    If gfitCurrentFit.X(i, k) = cMissingValue Then
+                        ypts(i + j) = cMissingValue
                     Else
                         xpts(i + j) = gfitCurrentFit.X(i, k) * XScaleFactor
                         If graphtype = 0 Then
@@ -1945,8 +1945,8 @@ cleanup:
                 Next
                 If SetCounts(k) < MaxCount Then
                     For i = SetCounts(k) To MaxCount - 1
-                        xpts(i + j) = -3.4E+38F
-                        ypts(i + j) = -3.4E+38F
+                        xpts(i + j) = cMissingValue
+                        ypts(i + j) = cMissingValue
                     Next i
                 End If
             Next k
@@ -2008,9 +2008,9 @@ cleanup:
             Pesgo1.PeData.Points = MaxCount
             Pesgo1.PeString.SubsetLabels(0) = SetLabels(iset)
             For i = 0 To SetCounts(iset) - 1
-                If gfitCurrentFit.X(i, iset) = -3.4E+38F Then
-                    ypts(i) = -3.4E+38F
-                    ypts(i + MaxCount) = -3.4E+38F
+                If gfitCurrentFit.X(i, iset) = cMissingValue Then
+                    ypts(i) = cMissingValue
+                    ypts(i + MaxCount) = cMissingValue
                 Else
                     xpts(i) = gfitCurrentFit.X(i, iset) * XScaleFactor
                     xpts(i + MaxCount) = gfitCurrentFit.X(i, iset) * XScaleFactor
@@ -2025,8 +2025,8 @@ cleanup:
             ReDim xpts(SetCounts(iset) - 1), ypts(SetCounts(iset) - 1)
             Pesgo1.PeString.SubsetLabels(0) = SetLabels(iset)
             For i = 0 To SetCounts(iset) - 1
-                If gfitCurrentFit.X(i, iset) = -3.4E+38F Then
-                    ypts(i) = -3.4E+38F
+                If gfitCurrentFit.X(i, iset) = cMissingValue Then
+                    ypts(i) = cMissingValue
                 Else
                     xpts(i) = gfitCurrentFit.X(i, iset) * XScaleFactor
                     ypts(i) = YFit(i, iset) * YScaleFactor
