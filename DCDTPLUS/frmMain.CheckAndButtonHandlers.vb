@@ -500,7 +500,7 @@ Partial Friend Class frmMain
         ' stages.
         Select Case CurrentStep
 
-            Case eStep.step10_SetupFit 'enabling/disabling of buttons is moderately complex
+            Case eStep.step8_SetupFit 'enabling/disabling of buttons is moderately complex
 
                 If Fit.DoingFit Then
                     ProgressBar1.Style = System.Windows.Forms.ProgressBarStyle.Continuous
@@ -511,7 +511,7 @@ Partial Friend Class frmMain
                 ' Novice users skip back past the stage before fit setup.
                 If IsNovice Then CurrentStep -= 1
 
-            Case eStep.step12_GraphVariousDepths 'if error, cannot proceed
+            Case eStep.step10_GraphVariousDepths 'if error, cannot proceed
                 'past this (or maybe even to here)
 
                 If Not Fit.FitCompleted Then

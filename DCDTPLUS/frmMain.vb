@@ -67,8 +67,8 @@ Partial Friend Class frmMain
 
     ' Wizard pages that cmdBack treats specially.
     Private Enum eStep
-        step10_SetupFit = 8
-        step12_GraphVariousDepths = 10
+        step8_SetupFit = 8
+        step10_GraphVariousDepths = 10
     End Enum
 
 #End Region
