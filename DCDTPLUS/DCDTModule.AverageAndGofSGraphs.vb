@@ -143,7 +143,7 @@ Partial Module DCDTModule
     ''' </summary>
     Public Sub GraphGofS(ByRef flag As Short, ByRef flag2 As Short, ByRef Pesgo1 As MyPesgo)
         'plots g(s)
-        Dim V, VL As Single
+        Dim V As Single
         Dim i, Size, j, k, n As Integer
         Dim points As Integer
         Dim average1, average2, error2, erravg As Single

@@ -1014,7 +1014,6 @@ erhand2:
         'This is going to hold the various intensities, and it is really big!!!
 
         Dim storeintensities(WGNLLS1.MaxPtsPerSet) As Single
-        Dim cellpath2(WGNLLS1.MaxPtsPerSet) As Single
 
         ReturnCode = 0
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor

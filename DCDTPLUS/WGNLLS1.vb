@@ -1179,7 +1179,6 @@ L0:
         ' Finds the step length along EP where FDifference crosses zero, by bracketing and then
         ' Brent's method. On return, distance holds the root, and Parms hold the values from the
         ' last FDifference probe. Each probe costs a full CalcSSQ.
-        Dim eps As Single
         Dim b As Single
         Dim c As Single
         Dim d As Single
@@ -1204,7 +1203,6 @@ L0:
         Dim ZBRENTroot As Single
         '********** End absorption of satisfyF and ZBRENT definitions *********
 
-        eps = 0
         a = distance
         b = distance
         'the following in ZBRAC corresponds to

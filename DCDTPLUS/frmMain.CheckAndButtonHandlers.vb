@@ -681,12 +681,8 @@ Partial Friend Class frmMain
 
     Private Sub cmdComputeConfidence_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdComputeConfidence.Click
 
-        Dim TabCharacter As String
-        Dim CrReturn As String
         Dim Accum As String
         Dim OldConfLevel As Single
-        TabCharacter = Chr(9)
-        CrReturn = Chr(13) & Chr(10)
         ' Keep the previous confidence level so a cancelled dialog leaves it unchanged.
         OldConfLevel = Fit.ConfidenceLevel
 

@@ -114,7 +114,6 @@ Partial Friend Class frmMain
 
 	Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
 		Static wstateprev As System.Windows.Forms.FormWindowState = System.Windows.Forms.FormWindowState.Normal
-		Dim thiscontrol As System.Windows.Forms.Control
 
 		' Overlay availability is rechecked whenever the window leaves or enters the minimized
 		' state.
@@ -124,7 +123,6 @@ Partial Friend Class frmMain
 			CheckOverlayStatus()
 		End If
 		wstateprev = Me.WindowState
-		thiscontrol = CType(sender, System.Windows.Forms.Control)
 	End Sub
 
 	Private Sub chkGofSRange_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkGofSRange.CheckedChanged

@@ -169,7 +169,6 @@ Partial Friend Class frmMain
 		Dim TxVal As String
 		Dim Scrolling As Boolean
 		Dim firstShown As Short
-		Dim StartLeft As Short
 		Dim RowNumber As Short
 		Dim j As Integer
 		
@@ -235,7 +234,6 @@ Partial Friend Class frmMain
 			firstShown = Fix((ShownParms + 1) / 2) - 1
 			If RowNumber <> 0 Then firstShown = MaxGuessRows - 1
 			
-			StartLeft = firstShown + 1
 			If Not mblnGuessPage Then
 				_lblGuess1_1.Visible = True
 				_lblGuess2_1.Visible = True
@@ -437,7 +435,6 @@ Partial Friend Class frmMain
 	
 	Public Sub ShowFitMon()
 		Dim i As Integer
-		Dim ArrayNumber As Short
 		Dim Scrolling As Boolean
 		Dim j As Integer
 		Dim SecondColumnLeft As Integer
@@ -509,10 +506,8 @@ Partial Friend Class frmMain
 		If Fit.NParms > MaxMonRows Then
 			If Fit.NParms > 2 * MaxMonRows Then
 				mblnFitMonPage2 = True
-				ArrayNumber = 2 * MaxMonRows - 1
 			Else
 				mblnFitMonPage2 = False
-				ArrayNumber = Fit.NParms
 			End If
 			Scrolling = True
 			LastShownRow = MaxMonRows - 1

@@ -32,7 +32,6 @@ Public Class MyRichTextBox
         Dim row, col As Integer
         Dim lngPix(UBound(Table, 1), UBound(Table, 2)) As Integer 'length in pix of each element
         Dim g As Graphics = Me.CreateGraphics()
-        Dim SF As System.Drawing.StringFormat = StringFormat.GenericTypographic
         Dim TF As TextFormatFlags = TextFormatFlags.NoPadding
         Dim tstr1 As String = ""
         Dim tstr2 As String = ""
