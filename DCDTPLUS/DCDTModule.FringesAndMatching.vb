@@ -572,12 +572,12 @@ ErrHandle:
         Dim Rtemp As Single
         Dim icount As Integer  'For counting coamparing more than 1 meniscus candidate
         Dim MaxAbs As Single
-        Dim RangeMax As Single    'Maximum radial value for fitting range
+        Dim RangeBottom As Single    'Lower radius of the search band around the meniscus
         Dim RangeTop As Single
 
         ' The search band reaches 0.02 either side of the current meniscus.
-        RangeMax = CSng(gscnCurrentScans.Meniscus - 0.02)
-        RangeTop = CSng(RangeMax + 0.04)
+        RangeBottom = CSng(gscnCurrentScans.Meniscus - 0.02)
+        RangeTop = CSng(RangeBottom + 0.04)
 
         With gscnCurrentScans
             For ipt = .MaxScans - 1 To 0 Step -1
@@ -607,9 +607,9 @@ ErrHandle:
                     End If
                     MaxAbs = -1.0E+38
                     ' Looks only in the first third of the points for the highest signal from
-                    ' RangeMax on, stopping at the first point past RangeTop.
+                    ' RangeBottom on, stopping at the first point past RangeTop.
                     For imen = tempmen To imenmax / 3
-                        If R(imen) >= RangeMax Then
+                        If R(imen) >= RangeBottom Then
                             If AU(imen) > MaxAbs Then
                                 MaxAbs = AU(imen)
                                 LeftIndex = imen
