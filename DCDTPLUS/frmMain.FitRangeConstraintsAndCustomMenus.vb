@@ -459,13 +459,10 @@ Partial Friend Class frmMain
 					End If
 					MatchYWithDeviation(sDeviation)
 					If sDeviation <= sngMinDev Then
-						If ii <= 3 Then
-							sngMinDev = sDeviation
-							sngTopXLeft = Scans.MatchLeft
-							sngTopXRight = Scans.MatchRight
-							Array.Copy(Scans.Offset, sngAirYTop, Scans.MaxScans)
-						Else
-						End If
+						sngMinDev = sDeviation
+						sngTopXLeft = Scans.MatchLeft
+						sngTopXRight = Scans.MatchRight
+						Array.Copy(Scans.Offset, sngAirYTop, Scans.MaxScans)
 					Else
 					End If
 
