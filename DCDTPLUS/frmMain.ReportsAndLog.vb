@@ -31,7 +31,6 @@ Partial Friend Class frmMain
             ' The timestamp is taken before the editor opens. A later value means the file was
             ' saved, even if it was saved without changes.
             oldReadTime = (New IO.FileInfo(strFilename)).LastWriteTime()
-            currentState = gfrmMainForm.WindowState
             gfrmMainForm.WindowState = FormWindowState.Minimized
             gfrmMainForm.Enabled = False
             ' Wait is True, so this call blocks until Notepad exits. The timestamp check below
