@@ -323,7 +323,7 @@ Partial Module DCDTModule
                 If .ParmsFitted(3 * (i1 - 1)) = -2 Then .ParmsFitted(3 * (i1 - 1)) = CShort(3 * (i1 - 1))
                 If .ParmsFitted(1 + 3 * (i1 - 1)) = -2 Then .ParmsFitted(1 + 3 * (i1 - 1)) = CShort(1 + 3 * (i1 - 1))
                 If .ParmsFitted(2 + 3 * (i1 - 1)) = -2 Then .ParmsFitted(2 + 3 * (i1 - 1)) = CShort(2 + 3 * (i1 - 1))
-                If .Parms(3 * i1) < Math.Log(0.01) Then .Parms(3 * i1) = CSng(Math.Log(0.01))
+                If .Parms(3 * (i1 - 1)) < Math.Log(0.01) Then .Parms(3 * (i1 - 1)) = CSng(Math.Log(0.01))
             Next i1
             If gfitCurrentFit.NumSpecies < gfitCurrentFit.MaxSpecies Then
                 For i1 = gfitCurrentFit.MaxSpecies To gfitCurrentFit.NumSpecies + 1 Step -1 'turn off unused species

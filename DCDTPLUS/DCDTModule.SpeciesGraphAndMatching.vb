@@ -116,12 +116,14 @@ Partial Module DCDTModule
                         gGX(i) = gdcCurrentDCDT.DCDTAverage(i, 0) * .XScaleFactor
                         gGY(i) = gdcCurrentDCDT.DCDTAverage(i, 1)
                         .X(i, 0) = gdcCurrentDCDT.DCDTAverage(i, 0)   'need this for split graph...may change by 11
+                        .Y(i, 0) = gdcCurrentDCDT.DCDTAverage(i, 1)
                     Next
                 Else
                     For i = 0 To NewMaxScans - 1
                         gGX(i) = gdcCurrentDCDT.GofS(i, 0) * .XScaleFactor
                         gGY(i) = gdcCurrentDCDT.GofS(i, 1) * .YScaleFactor
                         .X(i, 0) = gdcCurrentDCDT.GofS(i, 0) 'need this for split graph...may change by 11
+                        .Y(i, 0) = gdcCurrentDCDT.GofS(i, 1)
                     Next
                 End If
                 ' Every subset needs its own X values, so the data X is copied into each block.
@@ -133,14 +135,14 @@ Partial Module DCDTModule
                 Next
                 gfitCurrentFit.WasAborted = False
                 For i = 0 To NewMaxScans - 1
-                    ' fcn is evaluated across the full X range into the last subset block.
-                    ' WasAborted is checked after each call, and an abort leaves the plot and the
-                    ' switched arrays as they are.
-                    gGY(i + (TotalSubsets - 1) * NewMaxScans) = fcn(i, 0) * .YScaleFactor
+                    ' fcn is evaluated across the full X range into the last subset block before
+                    ' the residuals. WasAborted is checked after each call, and an abort leaves the
+                    ' plot as it is and puts the restricted arrays back.
+                    gGY(i + If(ShowResiduals, TotalSubsets - 2, TotalSubsets - 1) * NewMaxScans) = fcn(i, 0) * .YScaleFactor
                     If gfitCurrentFit.WasAborted Then
                         gfitCurrentFit.WasAborted = False
                         MsgBox("Error " & ErrorToString(Err.Number) & " during GraphSpecies routine", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, TheProgram)
-                        Return
+                        GoTo RestoreRange
                     End If
                     For j = 1 To .NumSpecies
                         gGY(i + j * NewMaxScans) = gdcCurrentDCDT.Species(i, j - 1) * .YScaleFactor
@@ -326,6 +328,7 @@ Partial Module DCDTModule
         'If restricting the x axis (ShowFullRange = 'False) and there were offsets, then
         'switch back some quantities here to allow further fitting without taking into
         '- restricted quantities.
+RestoreRange:
         With gfitCurrentFit
             ' This restores what was switched for the full range. It must run after the graph data
             ' has been sent, or the plot would use the restricted arrays. OriginalNumPts is set

@@ -474,14 +474,17 @@ Module Graphing
         Else
             If intMultiplier = 5 Then intMultiplier = 2
         End If
-        Pesgo1.PeGrid.Configure.ManualXAxisTick = Pesgo1.PeGrid.Configure.ManualXAxisLine / intMultiplier
-        ' Fix plus one always moves the maximum up a whole step, even when it already lies on one:
-        ' with a step of 50, 730 becomes 750 and 750 becomes 800. Fix truncates toward zero, so
-        ' -730 becomes -650.
-        Pesgo1.PeGrid.Configure.ManualMaxX = (Fix(Pesgo1.PeGrid.Configure.ManualMaxX / dblDecade) + 1) * dblDecade
-        ' Int floors toward minus infinity, so the minimum never moves up: -730 becomes -750, and
-        ' 0 stays 0.
-        Pesgo1.PeGrid.Configure.ManualMinX = Int(Pesgo1.PeGrid.Configure.ManualMinX / dblDecade) * dblDecade
+        ' The log branch sets no step (intMultiplier stays 0), so a log axis keeps its limits.
+        If intMultiplier <> 0 Then
+            Pesgo1.PeGrid.Configure.ManualXAxisTick = Pesgo1.PeGrid.Configure.ManualXAxisLine / intMultiplier
+            ' Fix plus one always moves the maximum up a whole step, even when it already lies on
+            ' one: with a step of 50, 730 becomes 750 and 750 becomes 800. Fix truncates toward
+            ' zero, so -730 becomes -650.
+            Pesgo1.PeGrid.Configure.ManualMaxX = (Fix(Pesgo1.PeGrid.Configure.ManualMaxX / dblDecade) + 1) * dblDecade
+            ' Int floors toward minus infinity, so the minimum never moves up: -730 becomes -750,
+            ' and 0 stays 0.
+            Pesgo1.PeGrid.Configure.ManualMinX = Int(Pesgo1.PeGrid.Configure.ManualMinX / dblDecade) * dblDecade
+        End If
         ' If rounding left less than ExtraRange (3%) headroom and there are more than 7 lines, one
         ' more step is added. For 0 to 730, (750 - 730) / 750 = 0.027, so the maximum becomes 800.
         If ((Pesgo1.PeGrid.Configure.ManualMaxX - dblOldMax) / (Pesgo1.PeGrid.Configure.ManualMaxX - Pesgo1.PeGrid.Configure.ManualMinX)) < ExtraRange Then
@@ -577,9 +580,12 @@ Module Graphing
             If intMultiplier = 5 Then intMultiplier = 2
         Else
         End If
-        Pesgo1.PeGrid.Configure.ManualYAxisTick = Pesgo1.PeGrid.Configure.ManualYAxisLine / intMultiplier
-        Pesgo1.PeGrid.Configure.ManualMaxY = (Fix(Pesgo1.PeGrid.Configure.ManualMaxY / dblDecade) + 1) * dblDecade
-        Pesgo1.PeGrid.Configure.ManualMinY = Int(Pesgo1.PeGrid.Configure.ManualMinY / dblDecade) * dblDecade
+        ' As on X, a log axis keeps its limits.
+        If intMultiplier <> 0 Then
+            Pesgo1.PeGrid.Configure.ManualYAxisTick = Pesgo1.PeGrid.Configure.ManualYAxisLine / intMultiplier
+            Pesgo1.PeGrid.Configure.ManualMaxY = (Fix(Pesgo1.PeGrid.Configure.ManualMaxY / dblDecade) + 1) * dblDecade
+            Pesgo1.PeGrid.Configure.ManualMinY = Int(Pesgo1.PeGrid.Configure.ManualMinY / dblDecade) * dblDecade
+        End If
         If ((Pesgo1.PeGrid.Configure.ManualMaxY - dblOldMax) / (Pesgo1.PeGrid.Configure.ManualMaxY - Pesgo1.PeGrid.Configure.ManualMinY)) < ExtraRange Then
             If intLinesThatFit > 7 Then
                 Pesgo1.PeGrid.Configure.ManualMaxY = Pesgo1.PeGrid.Configure.ManualMaxY + dblDecade
@@ -681,9 +687,11 @@ Module Graphing
                 Pesgo1.PeGrid.Configure.ManualYAxisTick = Pesgo1.PeGrid.Configure.ManualYAxisLine / intMultiplier
             End If
             ' Unlike the unzoomed Fix + 1, this rounds up only when the value is not already on a
-            ' step: 7.3 with step 0.5 becomes 7.5, and 7.5 stays 7.5.
-            Pesgo1.PeGrid.Zoom.MaxY = -Int(-Pesgo1.PeGrid.Zoom.MaxY / dblDecade) * dblDecade
-            Pesgo1.PeGrid.Zoom.MinY = Int(Pesgo1.PeGrid.Zoom.MinY / dblDecade) * dblDecade
+            ' step: 7.3 with step 0.5 becomes 7.5, and 7.5 stays 7.5. A log axis keeps its zoom.
+            If intMultiplier <> 0 Then
+                Pesgo1.PeGrid.Zoom.MaxY = -Int(-Pesgo1.PeGrid.Zoom.MaxY / dblDecade) * dblDecade
+                Pesgo1.PeGrid.Zoom.MinY = Int(Pesgo1.PeGrid.Zoom.MinY / dblDecade) * dblDecade
+            End If
             ' The right axis takes the same zoom limits, so both Y scales stay aligned.
             Pesgo1.PeGrid.Zoom.MaxRY = Pesgo1.PeGrid.Zoom.MaxY
             Pesgo1.PeGrid.Zoom.MinRY = Pesgo1.PeGrid.Zoom.MinY
@@ -775,10 +783,13 @@ Module Graphing
                 Pesgo1.PeGrid.Option.ShowTickMarkX = CType(0, Gigasoft.ProEssentials.Enums.ShowTickMarks)
                 Pesgo1.PeGrid.Configure.ManualXAxisTick = Pesgo1.PeGrid.Configure.ManualXAxisLine / intMultiplier
             End If
-            Pesgo1.PeGrid.Zoom.MaxX = -Int(-Pesgo1.PeGrid.Zoom.MaxX / dblDecade) * dblDecade
-            ' The minimum is also scaled by 0.999999, which moves it toward zero: 2 becomes
-            ' 1.999998.
-            Pesgo1.PeGrid.Zoom.MinX = 0.999999 * Int(Pesgo1.PeGrid.Zoom.MinX / dblDecade) * dblDecade
+            ' A log axis keeps its zoom.
+            If intMultiplier <> 0 Then
+                Pesgo1.PeGrid.Zoom.MaxX = -Int(-Pesgo1.PeGrid.Zoom.MaxX / dblDecade) * dblDecade
+                ' The minimum is also scaled by 0.999999, which moves it toward zero: 2 becomes
+                ' 1.999998.
+                Pesgo1.PeGrid.Zoom.MinX = 0.999999 * Int(Pesgo1.PeGrid.Zoom.MinX / dblDecade) * dblDecade
+            End If
             Pesgo1.PeGrid.Zoom.MaxTX = Pesgo1.PeGrid.Zoom.MaxX
             Pesgo1.PeGrid.Zoom.MinTX = Pesgo1.PeGrid.Zoom.MinX
             Pesgo1.PeGrid.Configure.ManualTXAxisTick = Pesgo1.PeGrid.Configure.ManualXAxisTick

@@ -292,6 +292,7 @@ Partial Friend Class frmMain
             lngScanMinIndex = CInt(((graGofS.PeGrid.Zoom.MinX / DCDT.SRatio) - DCDT.GofS(0, 0)) / DCDT.SResolution)
             lngScanMaxIndex = CInt(lngScanMinIndex + (graGofS.PeGrid.Zoom.MaxX - graGofS.PeGrid.Zoom.MinX) / (DCDT.SRatio * DCDT.SResolution))
             If lngScanMinIndex < 0 Then lngScanMinIndex = 0
+            If lngScanMinIndex > UBound(DCDT.GofS, 1) Then lngScanMinIndex = UBound(DCDT.GofS, 1) - 1
             ' Keeps the selected range at least one row wide, even when the box is narrower than
             ' one step.
             If lngScanMaxIndex <= lngScanMinIndex Then lngScanMaxIndex = lngScanMinIndex + 1

@@ -274,9 +274,14 @@ Partial Friend Class frmMain
 					Next 
 				End If
 			Else
+				' The rows already reach the second column, so the column break moves: rows up to
+				' firstShown go left and the rest are laid out again from firstShown + 1.
+				For j = 0 To firstShown
+					LoadGuessRow(j, 0, 0)
+				Next 
 				If RowNumber Then LastIndex = 2 * MaxGuessRows - 1
-				For j = mintParmCount - 1 To LastIndex
-					LoadGuessRow(j, SecondColumnLeft, mintParmCount - 1)
+				For j = firstShown + 1 To LastIndex
+					LoadGuessRow(j, SecondColumnLeft, firstShown + 1)
 					txtParmGuess(j).Tag = Format(ShownParmsMap(j))
 					lblParameterName(j).Visible = True
 					txtParmGuess(j).Visible = True

@@ -765,8 +765,8 @@ Partial Friend Class frmMain
                         If .Meniscus > Meniscus Then
                             If chkJitterAuto.Checked Then
                                 If .MatchMethod = ScanClass.MatchMethods.matcMeniscus Then
-                                    .MatchLeft = .MatchLeft - .Meniscus + Meniscus
-                                    .MatchRight = .MatchRight - .Meniscus + Meniscus
+                                    .MatchLeft = .MatchLeft + .Meniscus - Meniscus
+                                    .MatchRight = .MatchRight + .Meniscus - Meniscus
                                     MatchY()
                                     blnJitterChanged = True
                                 Else

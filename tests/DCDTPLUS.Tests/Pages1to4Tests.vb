@@ -192,6 +192,11 @@ Public Class Pages1to4Tests
                  frm.cmdBack.PerformClick()
                  frm.IsNovice = False
                  frm.SetButtons(frm.CurrentStep)
+                 ' Where the meniscus region matched better, that region follows a meniscus moved right.
+                 frm.Scans.MatchMethod = ScanClass.MatchMethods.matcMeniscus
+                 Dim matchLeft As Single = frm.Scans.MatchLeft, meniscus As Single = frm.Scans.Meniscus
+                 TypeAndEnter(frm.txtMeniscus, Format(meniscus + 0.01, "0.000##"))
+                 Assert.Equal(matchLeft + frm.Scans.Meniscus - meniscus, frm.Scans.MatchLeft, 4)
                  Click(frm.chkJitterAuto)
                  ' Without it the fringe-shift check finds the step: +1 for scans 15 to 24; dc/dt is to be redone.
                  Assert.Equal(Enumerable.Repeat(0S, 14).Concat(Enumerable.Repeat(1S, 10)), frm.Scans.FringeShift.Take(24))
@@ -314,17 +319,23 @@ Public Class Pages1to4Tests
                  Assert.InRange(Lead(shown(6)), 3.9, Lead(shown(5)))
                  frm.cmdIntegrate.PerformClick()
                  Dim y As Double = frm.graGofS.PeGrid.Configure.ManualMaxY / 2
-                 AnswerNextDialog(Sub(dlg)
-                                      Dim f As SedAverage = DirectCast(dlg, SedAverage)
-                                      shown = {f.txtStart.Text, f.txtEnd.Text}
-                                      f.cmdOK.PerformClick()
-                                  End Sub)
+                 Dim range As Action(Of Form) = Sub(dlg)
+                                                    Dim f As SedAverage = DirectCast(dlg, SedAverage)
+                                                    shown = {f.txtStart.Text, f.txtEnd.Text}
+                                                    f.cmdOK.PerformClick()
+                                                End Sub
+                 AnswerNextDialog(range)
                  Drag(frm.graGofS, 3, y, 6, y / 2)
                  Assert.Equal({"3", "6"}, shown)
                  frm.cmdIntegrate.PerformClick()
                  DragLine(frm.graGofS, frm.DCDT.IntegrateSMin, 2)
                  DragLine(frm.graGofS, frm.DCDT.IntegrateSMax, 7)
                  Assert.Equal({"2", "7"}, Integrals(frm.cmdShowAverages).Take(2))
+                 ' A box past the last point (12.56) takes the last row.
+                 frm.cmdIntegrate.PerformClick()
+                 AnswerNextDialog(range)
+                 Drag(frm.graGofS, 12.7, y, 12.9, y / 2)
+                 Assert.Equal("12.56", shown(1))
              End Sub)
     End Sub
 

@@ -256,6 +256,19 @@ Public Class Pages5to8Tests
              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub FitSetupRaisesAConcentrationGuessBelowTheFloor()
+        OnUi(Sub()
+                 Dim frm As frmMain = ToPage5("*.RA1", "6.050")
+                 frm.cmdNext.PerformClick()
+                 frm.cmdNext.PerformClick()
+                 Enter(frm, frm.txtParmGuess(0), "0.001")
+                 Assert.Equal(0.001, Parm(frm, 0), 4)
+                 frm.cmdNext.PerformClick()
+                 Assert.Equal(0.01, Parm(frm, 0), 4)
+             End Sub)
+    End Sub
+
     <Theory>
     <InlineData(False)>
     <InlineData(True)>
@@ -292,6 +305,24 @@ Public Class Pages5to8Tests
                  Assert.Equal("0.00000", frm.txtParmGuess(rows - 1).Text)
                  frm.cmdPage2.PerformClick()
                  Assert.True(frm.txtParmGuess(0).Visible)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MoreGuessRowsMoveTheColumnBreak()
+        OnUi(Sub()
+                 Dim frm As frmMain = ToPage5("*.RA1", "6.050")
+                 frm.spnSpecies.Value = 4
+                 frm.cmdNext.PerformClick()
+                 frm.cmdNext.PerformClick()
+                 frm.cmdBack.PerformClick()
+                 frm.cmdBack.PerformClick()
+                 frm.spnSpecies.Value = 5
+                 frm.cmdNext.PerformClick()
+                 frm.cmdNext.PerformClick()
+                 ' 16 rows: 0 to 7 on the left, 8 to 15 on the right, none on top of another.
+                 Assert.Equal(16, frm.txtParmGuess.Select(Function(t) t.Location).Distinct.Count)
+                 Assert.Equal(frm.txtParmGuess(0).Top, frm.txtParmGuess(8).Top)
              End Sub)
     End Sub
 
